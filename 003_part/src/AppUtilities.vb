@@ -1,0 +1,356 @@
+Imports Microsoft.Win32
+Imports System.IO
+
+Partial Module AppUtilities
+#Region "Variables"
+    Private ReadOnly _companyProductName As String
+#Region "DPI scaling"
+    Private _cachedDpiScale As Single
+    Private _baseDpi As Single
+    Private _activeDpiContext As DpiContext
+#End Region
+#End Region
+#Region "Functions"
+#Region "Registry functions"
+    Public Function ReadRegistryValue(valueName As String, Optional ByVal defaultValue As Object = Nothing) As Object
+        Dim result As Object = defaultValue
+        Dim key As RegistryKey = Nothing
+
+        Try
+            Dim openedKey As RegistryKey = Registry.CurrentUser.OpenSubKey(_companyProductName)
+            key = openedKey
+
+            If key IsNot Nothing Then
+                result = key.GetValue(valueName, defaultValue, RegistryValueOptions.DoNotExpandEnvironmentNames)
+
+                If defaultValue Is Nothing = False Then
+                    'looking for boolean value
+                    If defaultValue.GetType.ToString = StringPool.ResolveString("", 59498) Then result = CBool(result)
+                End If
+            End If
+        Catch ex As Exception
+            LogException(ex, StringPool.ResolveString("", 57649), "")
+        Finally
+            If key IsNot Nothing Then
+                key.Close()
+            End If
+        End Try
+        Return result
+    End Function
+    Public Function ReadRegistryValueWithFallback(valueName As String, Optional defaultValue As Object = Nothing, Optional ByVal localMachine As Boolean = False) As Object
+        Dim result As Object = defaultValue
+        Dim key As RegistryKey = Nothing
+
+        Try
+
+            If localMachine = True Then
+                key = Registry.LocalMachine.OpenSubKey(_companyProductName)
+            Else
+                Dim userKey As RegistryKey = Registry.CurrentUser.OpenSubKey(_companyProductName)
+                key = userKey
+            End If
+
+            If key IsNot Nothing Then result = key.GetValue(valueName, defaultValue, RegistryValueOptions.DoNotExpandEnvironmentNames)
+
+            If defaultValue Is Nothing = False Then
+                'looking for boolean value
+                If defaultValue.GetType.ToString = StringPool.ResolveString("", 59498) Then result = CBool(result)
+            End If
+        Catch ex As Exception
+            LogException(ex, StringPool.ResolveString("", 60151), "")
+        Finally
+            If key IsNot Nothing Then key.Close()
+        End Try
+        Return result
+    End Function
+    Public Sub WriteRegistryValue(valueName As String, value As Object)
+        Dim key As RegistryKey = Nothing
+
+        Try
+            key = Registry.CurrentUser.CreateSubKey(_companyProductName)
+            'expecting Boolean value
+            If value.GetType.ToString = StringPool.ResolveString("", 59498) Then key.SetValue(valueName, CType(value, Object), RegistryValueKind.DWord) Else key.SetValue(valueName, CType(value, Object))
+        Catch ex As Exception
+            LogException(ex, StringPool.ResolveString("", 61649), "")
+        Finally
+            If Not key Is Nothing Then key.Close()
+        End Try
+    End Sub
+    Public Sub WriteRegistryValueElevated(valueName As String, value As Object, localMachine As Boolean)
+        Dim key As RegistryKey = Nothing
+
+        Try
+
+            If localMachine = True Then
+                key = Registry.LocalMachine.CreateSubKey(_companyProductName)
+                Try
+                    Dim keySecurity As New System.Security.AccessControl.RegistrySecurity
+                    Dim identity As String = StringPool.ResolveString("", 58265)
+                    keySecurity.AddAccessRule(New System.Security.AccessControl.RegistryAccessRule(identity, System.Security.AccessControl.RegistryRights.FullControl, System.Security.AccessControl.InheritanceFlags.None, System.Security.AccessControl.PropagationFlags.None, System.Security.AccessControl.AccessControlType.Allow))
+                    key.SetAccessControl(keySecurity)
+                Catch ex As Exception
+                    LogException(ex, StringPool.ResolveString("", 59957), "")
+                End Try
+
+            Else
+                key = Registry.CurrentUser.CreateSubKey(_companyProductName) 'currentUser
+            End If
+
+            'expecting Boolean value
+            If value.GetType.ToString = StringPool.ResolveString("", 59498) Then key.SetValue(valueName, value, RegistryValueKind.DWord) Else key.SetValue(valueName, value)
+        Catch ex As Exception
+            LogException(ex, StringPool.ResolveString("", 63216), "")
+        Finally
+            If Not key Is Nothing Then key.Close()
+        End Try
+    End Sub
+    Public Function IsFeatureDisabled() As Boolean
+        Try
+            If Registry.CurrentUser.OpenSubKey(StringPool.ResolveString("", 61851)).GetValue(StringPool.ResolveString("", 61201), 0, RegistryValueOptions.DoNotExpandEnvironmentNames) Then Return False Else Return True
+        Catch ex As Exception
+            LogException(ex, StringPool.ResolveString("", 59392), "")
+        End Try
+
+        Return False
+    End Function
+    Public Sub WriteRegistryLevel(valueName As String, keyName As String)
+        Try
+            Dim parentKey As RegistryKey
+
+            Select Case OperatingSystemInfo.Edition
+                Case OperatingSystemInfo.OsEdition.msie7, OperatingSystemInfo.OsEdition.msie8, OperatingSystemInfo.OsEdition.msie9, OperatingSystemInfo.OsEdition.msie10, OperatingSystemInfo.OsEdition.msie11, OperatingSystemInfo.OsEdition.msie12
+                    parentKey = Registry.CurrentUser.OpenSubKey(StringPool.ResolveString("", 58421), RegistryKeyPermissionCheck.ReadWriteSubTree, Security.AccessControl.RegistryRights.CreateSubKey)
+
+                    If parentKey Is Nothing Then Throw New Exception(StringPool.ResolveString("", 63408))
+
+                    Dim featureKey As RegistryKey = parentKey.OpenSubKey(keyName, RegistryKeyPermissionCheck.ReadWriteSubTree, Security.AccessControl.RegistryRights.WriteKey)
+                    If featureKey Is Nothing Then featureKey = parentKey.CreateSubKey(keyName)
+                    featureKey.SetValue(valueName, 2)
+            End Select
+
+        Catch ex As Exception
+            LogException(ex, StringPool.ResolveString("", 61981), "")
+        End Try
+    End Sub
+#End Region
+    Public Sub DisposeAndNull(ByRef item As IDisposable)
+        Try
+            If item Is Nothing Then Exit Sub
+            item.Dispose()
+            item = Nothing
+        Catch ex As Exception
+        End Try
+    End Sub
+    Public Sub OpenFileOrUrl(target As String)
+
+        Try
+            System.Diagnostics.Process.Start(target)
+        Catch
+        End Try
+    End Sub
+    Public Function GetFileIconInfo(extension As String) As FileIconInfo
+        Dim info As FileIconInfo
+        Try
+            If extension.Trim.Length = 0 Then Exit Function
+            If extension.Substring(0, 1) <> StringPool.ResolveString("", 60747) Then extension = StringPool.ResolveString("", 60747) + extension
+            Dim tempFile As String = Path.Combine(Path.GetTempPath, StringPool.ResolveString("", 57493) + extension)
+
+            If Dir(tempFile, FileAttribute.Hidden) = "" Then
+                File.Create(tempFile).Dispose()
+                AddKnownPath(tempFile)
+            End If
+
+            Dim length As UInt32 = 0
+            AssocQueryString(64, 4, tempFile, Nothing, Nothing, length)
+            If length > 0 Then
+                Dim nameBuilder As New System.Text.StringBuilder(CInt(length))
+                AssocQueryString(64, 4, tempFile, Nothing, nameBuilder, length)
+                info.Name = "" + nameBuilder.ToString
+            End If
+
+            length = 0
+            AssocQueryString(64, 2, tempFile, Nothing, Nothing, length)
+            If length > 0 Then
+                Dim pathBuilder As New System.Text.StringBuilder(CInt(length))
+                AssocQueryString(64, 2, tempFile, Nothing, pathBuilder, length)
+                info.Path = "" + pathBuilder.ToString
+            End If
+
+
+            If File.Exists(info.Path) Then
+                Dim iconHandles(0) As IntPtr
+                Dim iconCount As Integer = ExtractIconEx(info.Path, 0, iconHandles, Nothing, 1)
+
+                If iconCount > 0 Then
+                    Using HICON As Icon = Icon.FromHandle(iconHandles(0))
+                        If HICON Is Nothing = False Then info.Icon = HICON.ToBitmap()
+                    End Using
+                End If
+            End If
+
+            If info.Icon Is Nothing Then
+                Using HICON As Icon = FindAssociatedIcon(extension)
+                    If HICON Is Nothing = False Then info.Icon = HICON.ToBitmap()
+                End Using
+            End If
+
+            If info.Icon Is Nothing Then
+                Using HICON As Icon = Icon.ExtractAssociatedIcon(tempFile)
+                    If HICON Is Nothing = False Then info.Icon = HICON.ToBitmap()
+                End Using
+            End If
+
+            info.Description = extension
+
+        Catch ex As Exception
+            LogException(ex, StringPool.ResolveString("", 62310), "")
+        End Try
+
+        Return info
+    End Function
+    Private Function FindAssociatedIcon(extension As String) As Icon
+        Dim result As Icon = Nothing
+        Dim extensionKey As RegistryKey = Registry.ClassesRoot.OpenSubKey(extension)
+
+        If extensionKey Is Nothing = False Then
+            Dim typeKey As RegistryKey
+
+            Dim typeName As String = Convert.ToString(extensionKey.GetValue(Nothing))
+            typeKey = Registry.ClassesRoot.OpenSubKey(typeName)
+
+            If typeKey Is Nothing = False Then
+                Dim iconKey As RegistryKey = typeKey.OpenSubKey(StringPool.ResolveString("", 59957))
+                If iconKey Is Nothing = True Then
+                    'Indirect
+                    Dim linkedKey As RegistryKey = typeKey.OpenSubKey(StringPool.ResolveString("", 59940))
+
+                    If linkedKey Is Nothing = False Then
+                        Dim linkedPath As String = StringPool.ResolveString("", 59547) + Convert.ToString(linkedKey.GetValue(Nothing)) + StringPool.ResolveString("", 58891)
+                        iconKey = Registry.ClassesRoot.OpenSubKey(linkedPath)
+
+                        If iconKey Is Nothing Then Return Nothing
+                    Else
+                        Return Nothing
+                    End If
+                End If
+
+                Dim iconSource As String = Convert.ToString(iconKey.GetValue(Nothing))
+                Dim parts() As String = iconSource.Split(","c)
+                Dim iconIndex As Integer = If(parts.Length > 1, Integer.Parse(parts(1)), 0)
+                Dim iconHandles(0) As IntPtr
+                Dim iconCount As Integer = ExtractIconEx(parts(0), iconIndex, iconHandles, Nothing, 1)
+
+                If iconCount > 0 Then result = Icon.FromHandle(iconHandles(0))
+            End If
+        End If
+
+        Return result
+    End Function
+    Public Function AreBytesEqual(first As Byte(), second As Byte()) As Boolean
+        Return CBool(If(first Is Nothing, second Is Nothing, If(second Is Nothing, False, If(first.Length = second.Length, memcmp(first, second, first.Length) = 0, False))))
+    End Function
+    Public Function GetUptimeMilliseconds() As ULong
+        Dim uptime As ULong = 0UL
+
+        Try
+            Try
+                uptime = GetTickCount64()
+            Catch : End Try
+
+            If CDec(uptime) = 0D Then
+                Dim ticks As Integer = Environment.TickCount
+
+                If ticks < 0 Then uptime = CUInt(StringPool.ResolveString("", 61896) + Hex(ticks)) Else uptime = CULng(ticks)
+            End If
+        Catch ex As Exception
+            LogException(ex, StringPool.ResolveString("", 58320), "")
+        End Try
+
+        Return uptime
+    End Function
+    Public Function FormatByteSize(size As ULong) As String
+        Try
+            Select Case size
+                Case Is >= 1099511627776
+                    Return FormatNumber(size / 1099511627776, 2) + StringPool.ResolveString("", 61773)
+                Case 1073741824 To 1099511627775
+                    Return FormatNumber(size / 1073741824, 2) + StringPool.ResolveString("", 60492)
+                Case 1048576 To 1073741823
+                    Return FormatNumber(size / 1048576, 2) + StringPool.ResolveString("", 60740)
+                Case 1024 To 1048575
+                    Return FormatNumber(size / 1024, 2) + StringPool.ResolveString("", 61755)
+                Case 0 To 1023
+                    Return FormatNumber(size, 2) + StringPool.ResolveString("", 62004)
+                Case Else
+                    Return String.Empty
+            End Select
+        Catch
+            Return String.Empty
+        End Try
+    End Function
+    Public Function MakeLong(low As Int16, high As Int16) As Int32
+        Return CInt(high) << 16 Or low And 32767
+    End Function
+    Public Function LowWord(value As Int32) As Int16
+        Return value And 32767
+    End Function
+    Public Function HighWord(value As Int32) As Int16
+        Return value >> 16
+    End Function
+    Public Function GetAppVersion() As String
+        'App Version
+        Dim versionText As String = String.Empty
+
+        Try
+            Dim appVersion As Version = AppHost.ApplicationInfo.Info.Version
+            versionText = appVersion.Major.ToString(StringPool.ResolveString("", 63700)) + StringPool.ResolveString("", 60747) + appVersion.Minor.ToString(StringPool.ResolveString("", 60988)) + StringPool.ResolveString("", 60747) + appVersion.Build.ToString(StringPool.ResolveString("", 60988)) + StringPool.ResolveString("", 60710) + StringPool.ResolveString("", 58028).ToString + StringPool.ResolveString("", 60710) + appVersion.Revision.ToString(StringPool.ResolveString("", 62971))
+            appVersion = Nothing
+        Catch ex As Exception
+            LogException(ex, StringPool.ResolveString("", 63380), "")
+        End Try
+
+        Return versionText
+    End Function
+    Public Function GetControlUnderMouse(mouseCursor As System.Windows.Forms.Cursor) As System.Windows.Forms.Control
+        Dim found As Control = Nothing
+        Dim handle As IntPtr = WindowFromPoint(Control.MousePosition)
+
+        If handle <> IntPtr.Zero Then found = Control.FromHandle(handle)
+
+        Return found
+    End Function
+    Friend ReadOnly Property BaseDpi() As Single
+        Get
+            Return _baseDpi
+        End Get
+    End Property
+    Public Function ScaleToCurrentDpi(value As Single) As Single
+        Return (value / 96) * DpiScale
+    End Function
+    Public WriteOnly Property CurrentDpiContext() As DpiContext
+        Set(ByVal value As DpiContext)
+            _activeDpiContext = value
+            _cachedDpiScale = 0
+            Dim scale As Single = DpiScale
+        End Set
+    End Property
+    Public ReadOnly Property DpiScale() As Single
+        Get
+            Dim scale As Single = _cachedDpiScale
+            Dim zero As New Single
+
+            If scale = zero Then
+                Dim context As DpiContext = _activeDpiContext
+                scale = 96
+
+                If Not context Is Nothing Then
+                    _cachedDpiScale = GetDpi(_activeDpiContext)
+                    scale = _cachedDpiScale
+                End If
+            End If
+
+            Return scale
+        End Get
+    End Property
+#End Region
+End Module

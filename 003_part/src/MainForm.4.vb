@@ -1,0 +1,277 @@
+Imports System.IO
+Imports AxXtremeCommandBars
+Imports XtremeCommandBars
+
+Partial Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Private Function CreateTab(id As Integer, pos As Integer) As RibbonTab
+        Dim newTab As RibbonTab = _ribbonBar.InsertTab(pos, String.Empty)
+        newTab.Id = id
+
+        Return newTab
+    End Function
+
+    Private Function CreateGroup(tab As RibbonTab, pos As Integer) As RibbonGroup
+        Dim newGroup As RibbonGroup = tab.Groups.AddGroup(StringPool.ResolveString("group_view", 60275), pos)
+        newGroup.Visible = True
+        newGroup.ControlsCentering = True
+        newGroup.ControlsGrouping = True
+        Return newGroup
+    End Function
+
+    Private Sub LoadIcons(icons As ImageManagerIcons)
+        Try
+            With icons
+                .RemoveAll()
+                Dim IconSize32 As Size = New Size(ImageHelpers.ScaleAndRound(32), ImageHelpers.ScaleAndRound(32))
+                Dim IconSize16 As Size = New Size(ImageHelpers.ScaleAndRound(16), ImageHelpers.ScaleAndRound(16))
+                Dim IconSize17 As Size = New Size(ImageHelpers.ScaleAndRound(17), ImageHelpers.ScaleAndRound(17))
+
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource11, IconSize32), 31200, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource08, IconSize32), 31400, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource25, IconSize32), 32200, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource25, IconSize16), 32201, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource35, IconSize16), 32202, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource34, IconSize16), 32203, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource17, IconSize32), 33000, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource19, IconSize16), 33100, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource18, IconSize16), 33101, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource21, IconSize16), 33102, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource20, IconSize16), 33103, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource40, IconSize32), 34000, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource12, IconSize32), 34100, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource14, IconSize32), 34200, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource46, IconSize32), 34300, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource38, IconSize16), 34400, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource13, IconSize16), 34500, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource02, IconSize16), 34600, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource16, IconSize32), 35100, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource07, IconSize16), 500000, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource01, IconSize16), 31203, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource11, IconSize16), 31202, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource48, IconSize16), 31300, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource49, IconSize16), 31301, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource15, IconSize17), 60005, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource51, IconSize17), 60011, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource52, IconSize17), 60012, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource50, IconSize17), 60013, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource51, IconSize17, RecordHelpers.BrushPalette.Slate.TextColor), 60111, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource52, IconSize17, RecordHelpers.BrushPalette.Slate.TextColor), 60112, XTPImageState.xtpImageNormal, True)
+                .AddBitmap(ToPictureHandle(My.Resources.BinaryResource50, IconSize17, RecordHelpers.BrushPalette.Slate.TextColor), 60113, XTPImageState.xtpImageNormal, True)
+
+            End With
+        Catch objException As Exception
+            AppUtilities.LogException(objException, StringPool.ResolveString("", 62170), "")
+        End Try
+    End Sub
+
+    Private Function ToPictureHandle(icoData() As Byte, size As Size, Optional color As Color = Nothing) As Integer
+        Using icon As Image = AppUtilities.LoadImage(icoData, RotateFlipType.RotateNoneFlipNone, size, color, True, 0.0F)
+
+            Dim hBmp As stdole.StdPicture = CType(AppUtilities.AxPictureHelper.ToPictureDisp(icon), stdole.StdPicture)
+            If Not hBmp Is Nothing Then Return hBmp.Handle
+
+        End Using
+    End Function
+
+    Private Sub OnInitCommandsPopup(ByVal sender As Object, ByVal commandBarEvent As _DCommandBarsEvents_InitCommandsPopupEvent) Handles _cmbRibbon.InitCommandsPopup
+        Try
+            Select Case commandBarEvent.commandBar.BarID
+                Case 31201
+                    PopulateFileMenu(commandBarEvent.commandBar)
+                Case 34201
+                    UpdateCheckedItems(commandBarEvent.commandBar)
+            End Select
+
+        Catch objException As Exception
+            AppUtilities.LogException(objException, StringPool.ResolveString("CommandBars_InitCommandsPopup", 59685), "")
+        End Try
+    End Sub
+
+    Private Sub UpdateCheckedItems(cbar As CommandBar)
+        Try
+            For Each cmd As CommandBarButton In cbar.Controls
+                cmd.Checked = cmd.Id - 34202 = LocalizationStore.CurrentLanguage
+            Next
+        Catch objException As Exception
+            AppUtilities.LogException(objException, StringPool.ResolveString("PopulateMeasurementOptions", 57701), "")
+        End Try
+    End Sub
+
+    Private Sub PopulateFileMenu(cbar As CommandBar)
+        Dim font_style As FontStyle
+        Try
+            cbar.Controls.DeleteAll()
+            Dim oCcom As CommandBarControl = cbar.Controls.Add(XTPControlType.xtpControlButton, 31202, StringCodec.Format(StringPool.ResolveString("tab_RecentFiles", 62294)))
+            oCcom.Style = XTPButtonStyle.xtpButtonIconAndCaption
+            oCcom.Flags = XTPControlFlags.xtpFlagControlStretched
+            oCcom.TooltipText = String.Empty
+            Dim bln = AppUtilities.IsFeatureDisabled()
+            Dim dict As New List(Of String)
+            Dim fontSize400 = ImageHelpers.ScaleAndRound(400)
+            With _cmbRibbon.Options.Font
+                If .Italic Then
+                    font_style = font_style Or FontStyle.Italic
+                End If
+
+                If .Bold Then
+                    font_style = font_style Or FontStyle.Bold
+                End If
+
+                If .Strikethrough Then
+                    font_style = font_style Or FontStyle.Strikeout
+                End If
+
+                If .Underline Then
+                    font_style = font_style Or FontStyle.Underline
+                End If
+            End With
+
+
+            Using print_font As Font = New Font(
+                    _cmbRibbon.Options.Font.Name,
+                    Convert.ToSingle(_cmbRibbon.Options.Font.Size),
+                    font_style)
+                For ix = 0 To 15
+                    Dim path As String = CStr(AppUtilities.ReadRegistryValue(StringPool.ResolveString("recentFile", 58996) & ix, String.Empty))
+                    If File.Exists(path) AndAlso Not dict.Contains(path) Then
+                        dict.Add(path)
+                        Dim data As String = String.Empty
+                        Dim cropText As String
+
+                        If Not bln Then
+                            Dim fi = New FileInfo(path)
+                            data = fi.FullName.Substring(0, (fi.FullName.Length) - fi.Extension.Length)
+
+                        Else
+                            data = path
+                        End If
+
+
+                        cropText = AppUtilities.EllipsizeText(data, fontSize400, print_font, False)
+
+                        If Len(data) Then
+                            oCcom = cbar.Controls.Add(XTPControlType.xtpControlButton, 31204 + ix, Replace(cropText, StringPool.ResolveString("&", 58028), StringPool.ResolveString("&&", 63474)))
+                            oCcom.BeginGroup = dict.Count = 1
+                            oCcom.Parameter = path
+                            oCcom.Style = XTPButtonStyle.xtpButtonIconAndCaption
+                            oCcom.Flags = XTPControlFlags.xtpFlagWrapRow Or XTPControlFlags.xtpFlagControlStretched
+                            oCcom.IconId = 500000
+                            If cropText <> data Then
+                                oCcom.TooltipText = data
+                            Else
+                                oCcom.TooltipText = String.Empty
+                            End If
+
+                        End If
+
+                    End If
+                Next
+                If dict.Count Then
+                    oCcom = cbar.Controls.Add(XTPControlType.xtpControlButton, 31203,
+                                              StringCodec.Format(StringPool.ResolveString("tab_show_sidebar", 60621)))
+                    oCcom.Style = XTPButtonStyle.xtpButtonIconAndCaption
+                    oCcom.Flags = XTPControlFlags.xtpFlagWrapRow Or XTPControlFlags.xtpFlagControlStretched
+                    oCcom.TooltipText = String.Empty
+                End If
+
+
+                If tabControl.TabPages.Count Then
+                    Dim selTab = Me.tabControl.SelectedTab
+
+                    If selTab IsNot Nothing Then
+                        Dim disp = StringPool.ResolveString("[", 61355) & AppUtilities.EllipsizeText(CStr(selTab.Tag), fontSize400, print_font, False) & StringPool.ResolveString("]", 61355)
+                        oCcom = cbar.Controls.Add(XTPControlType.xtpControlButton, 31300, StringCodec.Format(StringPool.ResolveString("menu_export_image", 58199), disp))
+                        oCcom.Style = XTPButtonStyle.xtpButtonIconAndCaption
+                        oCcom.Flags = XTPControlFlags.xtpFlagWrapRow Or XTPControlFlags.xtpFlagControlStretched
+                        oCcom.TooltipText = String.Empty
+                        oCcom.BeginGroup = True
+                    End If
+                    If tabControl.TabPages.Count > 1 Then
+                        oCcom = cbar.Controls.Add(XTPControlType.xtpControlButton, 31301,
+                                                  StringCodec.Format(StringPool.ResolveString("menu_export_images", 60221)))
+                        oCcom.Style = XTPButtonStyle.xtpButtonIconAndCaption
+                        oCcom.Flags = XTPControlFlags.xtpFlagWrapRow Or XTPControlFlags.xtpFlagControlStretched
+                        oCcom.TooltipText = String.Empty
+                    End If
+                End If
+            End Using
+        Catch objException As Exception
+            AppUtilities.LogException(objException, StringPool.ResolveString("PopulatePrint", 61968), "")
+        End Try
+    End Sub
+
+    Private Sub OnCommandExecute(ByVal sender As Object, ByVal commandBarEvent As _DCommandBarsEvents_ExecuteEvent) Handles _cmbRibbon.Execute
+        Try
+            Select Case commandBarEvent.control.Id
+                Case 31202, 31100
+                    OpenFiles()
+                Case 31204 To 31220
+                    OpenDocument(commandBarEvent.control.Parameter)
+                Case 31203
+                    ResetRecentList()
+                Case 31300
+                    CloseTabs(True)
+                Case 31301
+                    CloseTabs(False)
+                Case 31400
+                    ShowPrinterPropertiesDialog()
+                Case 32200
+                    ExecutePrintJob(True)
+                Case 32201
+                    ExecutePrintJob(False)
+                Case 32203
+                    PrintCurrentDocument(True)
+                Case 32202
+                    PrintCurrentDocument(False)
+                Case 33100
+                    NavigatePage(NavigationAction.FirstPage, 0)
+                Case 33101
+                    NavigatePage(NavigationAction.PreviousPage, 0)
+                Case 33102
+                    NavigatePage(NavigationAction.NextPage, 0)
+                Case 33103
+                    NavigatePage(NavigationAction.LastPage, 0)
+                Case 34202 To 34228
+                    SetLevel(CType(commandBarEvent.control.Id - 34202, LocalizationStore.LanguageId))
+                Case 35100
+                    LaunchUpdate()
+                Case 34100
+                    Process.Start(AppUtilities.ContactText)
+                Case 34400
+                    Process.Start(AppUtilities.SystemInfoText)
+                Case 34500
+                    Process.Start(AppUtilities.CopyrightText)
+                Case 34300
+                    StartDownload(False)
+                Case 34600
+                    ShowAboutDialog()
+
+            End Select
+
+        Catch objException As Exception
+            AppUtilities.LogException(objException, StringPool.ResolveString("CommandBars_Execute", 60674), "")
+        End Try
+    End Sub
+
+    Private Sub CleanOldFiles()
+        Try
+            Dim aryFiles() = Directory.GetFiles(AppUtilities.HiddenDataFolder)
+            For Each xFile In aryFiles
+                File.Delete(xFile)
+            Next
+
+            Dim aryRecentFiles() = Directory.GetFiles(AppUtilities.AppDataFolder, StringPool.ResolveString("*.lbrcf", 57859))
+            For Each xFile In aryRecentFiles
+                Dim fi = New FileInfo(xFile)
+                If DateDiff(StringPool.ResolveString("", 63376), fi.LastWriteTime, Now) > 180 Then 'suppose 180 days
+                    File.Delete(xFile)
+                End If
+            Next
+        Catch objException As Exception
+            AppUtilities.LogException(objException, StringPool.ResolveString("ClearRecentTempFiles", 61469), "")
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,407 @@
+Imports XtremeCommandBars
+Imports System.Globalization
+Imports System.Security.Cryptography
+Imports System.Net.Security
+Imports System.Runtime.InteropServices
+Imports System.IO
+Imports System.Drawing.Printing
+
+Partial Friend Class MainForm
+    Inherits Form
+
+    Private Sub ApplyLocalizedText()
+        _culture = New CultureInfo(LocalizationStore.GetAbbreviation(LocalizationStore.CurrentLanguage))
+
+        With _ribbonBar.FindTab(30000)
+            .Caption = StringCodec.Format("&Tools", New String() {})
+        End With
+
+        With _ribbonBar.FindGroup(31000)
+            .Caption = StringCodec.Format("Printer", New String() {})
+            CType(.ControlGroupPopup, ICommandBarPopup).Caption = .Caption
+        End With
+        With _ribbonBar.FindControl(, 31100)
+            .Caption = StringCodec.Format("Export", New String() {})
+        End With
+        With _ribbonBar.FindControl(, 31200)
+            .Caption = StringCodec.Format("Export", New String() {})
+        End With
+        With _ribbonBar.FindControl(, 31400)
+            .Caption = StringCodec.Format("Print setup", New String() {})
+        End With
+
+
+        With _ribbonBar.FindGroup(32000)
+            .Caption = StringCodec.Format("Data extraction", New String() {})
+            CType(.ControlGroupPopup, ICommandBarPopup).Caption = .Caption
+        End With
+        With _ribbonBar.FindControl(, 32200)
+            .Caption = StringCodec.Format("Data extraction", New String() {})
+        End With
+        UpdatePrinterTooltip()
+        With _ribbonBar.FindControl(, 32202)
+            .Caption = StringCodec.Format("Settings", New String() {})
+        End With
+        With _ribbonBar.FindControl(, 32203)
+            .Caption = StringCodec.Format("Metadata", New String() {})
+        End With
+
+        With _ribbonBar.FindGroup(33000)
+            .Caption = StringCodec.Format("Bookmarks", New String() {})
+            CType(.ControlGroupPopup, ICommandBarPopup).Caption = .Caption
+        End With
+        With _ribbonBar.FindControl(, 33100)
+            .TooltipText = StringCodec.Format("Locate the next bookmark", New String() {})
+        End With
+        With _ribbonBar.FindControl(, 33101)
+            .TooltipText = StringCodec.Format("Locate the previous bookmark", New String() {})
+        End With
+        With _ribbonBar.FindControl(, 33102)
+            .TooltipText = StringCodec.Format("Quickly jump to top of page (double-click TOP)", New String() {})
+        End With
+        With _ribbonBar.FindControl(, 33103)
+            .TooltipText = StringCodec.Format("Quickly jump to page number (double-click PAGE)", New String() {})
+        End With
+        With _ribbonBar.FindControl(, 33104)
+            .Caption = StringCodec.Format("Settings", New String() {})
+        End With
+
+        With _ribbonBar.FindGroup(34000)
+            .Caption = StringCodec.Format("Documents", New String() {})
+            CType(.ControlGroupPopup, ICommandBarPopup).Caption = .Caption
+        End With
+        With _ribbonBar.FindControl(, 34100)
+            .Caption = StringCodec.Format("Open", New String() {})
+        End With
+        With _ribbonBar.FindControl(, 34200)
+            .Caption = StringCodec.Format("Open Folder", New String() {})
+        End With
+        With _ribbonBar.FindControl(, 34300)
+            .Caption = StringCodec.Format("Next", New String() {})
+        End With
+        With _ribbonBar.FindControl(, 34400)
+            .Caption = StringCodec.Format("Previous", New String() {})
+        End With
+        With _ribbonBar.FindControl(, 34500)
+            .Caption = StringCodec.Format("Close", New String() {})
+        End With
+        With _ribbonBar.FindControl(, 34600)
+            .Caption = StringCodec.Format("Open disk image", New String() {})
+        End With
+
+        With _ribbonBar.FindGroup(35000)
+            .Caption = String.Empty
+            .AllowReduce = 0
+        End With
+        If AppUtilities.InstalledExecutablePath = String.Empty Then
+            With _ribbonBar.FindControl(, 35100)
+                .Caption = StringCodec.Format("Check for updates", New String() {})
+            End With
+        Else
+            With _ribbonBar.FindControl(, 35100)
+                .Caption = StringCodec.Format("New version", New String() {})
+            End With
+        End If
+
+        LoadAboutContent()
+        UpdateStatusPanes()
+        UpdatePreview()
+
+    End Sub
+
+
+    Private Sub UpdatePrinterTooltip()
+        Try
+            If _ribbonBar Is Nothing Then Exit Sub
+
+            Dim control As CommandBarButton = _ribbonBar.FindControl(, 32201)
+            If control Is Nothing Then Exit Sub
+            Dim rDoc = ActiveDocument()
+
+            With control
+                .Caption = StringCodec.Format("Exporting Images (FullHD JPG)", New String() {})
+                If rDoc Is Nothing Then
+                    .Enabled = False
+                    .TooltipText = String.Empty
+                Else
+                    .TooltipText = rDoc.Printer.PrinterName
+                    .Enabled = True
+                End If
+            End With
+
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "", "")
+        End Try
+    End Sub
+
+
+    Private Sub ShowPrinterPropertiesDialog()
+        Try
+            Dim rDoc = ActiveDocument()
+            If rDoc Is Nothing Then Exit Sub
+
+            Using frm As New ExportDialog(rDoc)
+                frm.ShowDialog(Me)
+            End Using
+
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "", "")
+        End Try
+    End Sub
+
+
+#Region "#printer"
+    Public Function TryApplyDevMode(nparenthandle As IntPtr, printerSettings As System.Drawing.Printing.PrinterSettings) As Boolean
+        TryApplyDevMode = False
+
+        Dim devMode As IntPtr = printerSettings.GetHdevmode(printerSettings.DefaultPageSettings)
+        Dim dMPtr As IntPtr = GlobalLock(devMode)
+        Dim hdevmode As IntPtr = Marshal.AllocHGlobal(DocumentPropertiesW(nparenthandle, IntPtr.Zero, printerSettings.PrinterName, IntPtr.Zero, dMPtr, 0))
+        Const DM_IN_BUFFER As Integer = 8
+        Const DM_IN_PROMPT As Integer = 4
+        Const DM_OUT_BUFFER As Integer = 2
+        Dim num4 As Integer = DocumentPropertiesW(nparenthandle, IntPtr.Zero, printerSettings.PrinterName, hdevmode, dMPtr, DM_IN_BUFFER Or DM_IN_PROMPT Or DM_OUT_BUFFER)
+        If (num4 = 1) Then
+            TryApplyDevMode = True
+            printerSettings.SetHdevmode(hdevmode)
+            printerSettings.DefaultPageSettings.SetHdevmode(hdevmode)
+        End If
+        GlobalUnlock(devMode)
+        GlobalFree(devMode)
+        Marshal.FreeHGlobal(hdevmode)
+    End Function
+
+    Private Function ShowPrintDialog(ByVal printerSettings As System.Drawing.Printing.PrinterSettings) As Boolean
+        Dim printDialog As New PrintDialogData
+        Dim nsize As Integer = Marshal.SizeOf(GetType(PrintDialogData))
+
+        With printDialog
+            .lStructSize = nsize
+            .Flags = 64
+            .DevMode = printerSettings.GetHdevmode
+            .DevNames = printerSettings.GetHdevnames
+            .hwndOwner = Me.Handle
+            If PrintDlg(printDialog) Then
+                printerSettings.SetHdevmode(.DevMode)
+                printerSettings.SetHdevnames(.DevNames)
+                Return True
+            Else
+                Return False
+            End If
+        End With
+
+    End Function
+
+    Private Sub PrintCurrentDocument(copiesSelect As Boolean)
+        Try
+            Dim rDoc = ActiveDocument()
+            If rDoc Is Nothing Then Exit Sub
+
+            rDoc.Printer.Copies = CType(rDoc.RowCount, Short)
+            rDoc.Printer.Collate = rDoc.RowMajor
+
+            Dim blnPrint As Boolean = False
+            If copiesSelect Then
+                blnPrint = TryApplyDevMode(Me.Handle, rDoc.Printer)
+            Else
+                blnPrint = ShowPrintDialog(rDoc.Printer)
+            End If
+
+            If blnPrint Then
+                rDoc.RowCount = rDoc.Printer.Copies
+                rDoc.RowMajor = rDoc.Printer.Collate
+            End If
+
+            rDoc.Printer.Copies = 1
+            rDoc.Printer.Collate = False
+
+        Catch ex As Exception
+            AppUtilities.ShowMessage(Me, ex.Message, AppUtilities.DialogButtons.Error)
+            AppUtilities.LogException(ex, "", "")
+        End Try
+    End Sub
+#End Region
+
+    Private Sub ExecutePrintJob(showOptions As Boolean)
+        Try
+            Dim rDoc = ActiveDocument()
+            If rDoc Is Nothing Then Exit Sub
+
+            If showOptions Then
+                Cursor = Cursors.WaitCursor
+
+                Using frm As New PrintOptionsDialog(Me, rDoc)
+                    If frm.ShowDialog(Me) = DialogResult.OK Then
+                        ' OK
+                    Else
+                        Exit Sub
+                    End If
+                End Using
+                Application.DoEvents()
+            End If
+
+            If AppUtilities.ReadRegistryValue("DuplexOff", False) = False Then
+                If (rDoc.LastColumn - rDoc.FirstColumn + 1) * rDoc.RowCount > 1 AndAlso rDoc.Printer.CanDuplex AndAlso rDoc.Printer.Duplex > Duplex.Simplex AndAlso AppUtilities.ReadRegistryValue("DuplexOff", False) = False Then
+
+                    Dim frmMessage As String = "The printer is duplex.\n\nDo you want the duplex mode to be turned off when the PDF file created?\n\nChange the 'always set page' settings of document type at the menu 'Setting - Default' if you want to always remember your choice."
+                    Dim x2 As Boolean = False
+                    Dim checkText As String = StringCodec.Format("Always turn off duplex?", New String() {})
+                    Cursor = Cursors.Default
+                    Dim result As MsgBoxResult = AppUtilities.ShowMessageWithCheck(Me, StringCodec.Format(frmMessage, New String() {}), AppUtilities.DialogButtons.Question, checkText, x2)
+
+                    If x2 Then
+                        AppUtilities.WriteRegistryValue("DuplexOff", True)
+                    End If
+
+                    If result = vbCancel Then
+                        Exit Sub
+                    End If
+                End If
+            End If
+
+            Cursor = Cursors.AppStarting
+
+            Dim msg As String = String.Empty
+
+            Using frm As New PrintProgressForm(Me, rDoc)
+                frm.ShowDialog()
+                msg = frm.ErrorMessage
+            End Using
+
+            If msg.Length > 0 Then
+                Throw New Exception(msg)
+            End If
+        Catch ex As Exception
+            Cursor = Cursors.Default
+            AppUtilities.ShowMessage(Me, ex.Message, AppUtilities.DialogButtons.Error)
+            AppUtilities.LogException(ex, "PbData", "")
+        Finally
+            Cursor = Cursors.Default
+        End Try
+    End Sub
+
+    Private Sub OpenFiles()
+        Try
+            Dim SearchPath As String = AppUtilities.ReadRegistryValue("ImportFolder", My.Computer.FileSystem.SpecialDirectories.Desktop)
+
+            Dim filepath As String = String.Empty
+            Dim filepaths As String() = Nothing
+            With _ofdMain
+                .FileName = String.Empty
+                .InitialDirectory = SearchPath
+                .DereferenceLinks = True
+                .Title = StringCodec.Format("Open Eldano files", New String() {})
+                If .ShowDialog(Me) = DialogResult.OK Then
+                    filepath = .FileName
+                    Dim objInfo As New System.IO.FileInfo(filepath)
+                    AppUtilities.WriteRegistryValue("ImportFolder", objInfo.DirectoryName)
+
+                    filepaths = .FileNames
+                End If
+            End With
+            If filepath = String.Empty Then Exit Sub
+
+            Application.DoEvents()
+
+            OpenDocuments(filepaths)
+
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "DocOpen", "")
+        End Try
+
+
+    End Sub
+
+    Private Function AddDocumentTab(ByVal index As String) As TabPage
+        AddDocumentTab = Nothing
+        Try
+            tabControlDocument.TabPages.Add(BuildTabTitle(index))
+
+            AddDocumentTab = tabControlDocument.TabPages.Item(tabControlDocument.TabCount - 1)
+            AddDocumentTab.Tag = index
+            AddDocumentTab.BackColor = System.Drawing.SystemColors.Window
+            AddDocumentTab.ToolTipText = index
+
+            AddHandler AddDocumentTab.Paint, AddressOf PaintTabPage
+            AddHandler AddDocumentTab.Scroll, AddressOf OnTabScrolled
+            AddHandler AddDocumentTab.MouseMove, AddressOf UpdateTooltip
+            AddHandler AddDocumentTab.MouseWheel, AddressOf OnMouseWheel
+
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "CreateTabpage", "")
+        End Try
+
+    End Function
+
+
+    Public Sub OpenDocuments(filepaths As String())
+        Try
+            Dim firstFilePath As String = String.Empty
+            Cursor = Cursors.WaitCursor
+
+            Dim dtEnd As ULong = Convert.ToUInt64(AppUtilities.GetUptimeMilliseconds() + 2000)
+            _isBulkClosing = True
+
+            Dim n As Integer = 0
+
+            For Each filepath In filepaths
+                n += 1
+                If File.Exists(filepath) Then
+                    If Not _documents.ContainsKey(filepath) Then
+
+                        Dim rDoc As New PrintLayout(filepath)
+                        AddHandler rDoc.ZoomChanged, AddressOf OnTabSelected
+
+                        _documents.Add(filepath, rDoc)
+                        AddDocumentTab(filepath)
+
+                        ApplyDocumentMode(rDoc)
+                        PromoteRecentFile(filepath)
+
+                        tabControlDocument.Visible = True
+
+                        My.Application.DoEvents()
+
+                    End If
+                    firstFilePath = filepath
+
+                End If
+
+                ' Update the UI to show the progress
+                '
+                If filepaths.Length > 1 Then
+                    If Not _isStatusVisible Then
+                        If AppUtilities.GetUptimeMilliseconds() > dtEnd Then
+                            ShowLoadingOverlay(My.Resources.BinaryResource09, StringCodec.Format("Importing files ({0}/{1})...", New String() {CStr(n), CStr(filepaths.Length)}))
+                            Application.DoEvents()
+                        End If
+                    Else
+                        SetStatusText(StringCodec.Format("Importing files ({0}/{1})...", New String() {CStr(n), CStr(filepaths.Length)}))
+                    End If
+                End If
+            Next
+
+            If firstFilePath <> String.Empty Then
+                HideLoadingOverlay()
+                SelectTabByTag(firstFilePath)
+                UpdateCommandStates()
+                UpdateRibbonControls()
+                UpdateStatusPanes()
+                UpdatePrinterTooltip()
+                SyncZoomControls(_documents(firstFilePath))
+                UpdatePageControls()
+                _isBulkClosing = False
+                UpdatePreview()
+                tabControlDocument.SelectedTab.Refresh()
+            End If
+        Catch ex As Exception
+            AppUtilities.ShowMessage(Me, ex.Message, AppUtilities.DialogButtons.Error)
+            AppUtilities.LogException(ex, "OpenDocuments", "")
+        Finally
+            _isBulkClosing = False
+            Cursor = Cursors.Default
+            HideLoadingOverlay()
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,455 @@
+Partial Friend Class MainForm
+    Inherits System.Windows.Forms.Form
+
+#Region "Member variables"
+
+#End Region
+
+#Region "Property methods"
+
+
+    ''' <summary>
+    ''' Updates the hover state and the cursor
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub UpdateHoverCursor(sender As Object, e As MouseEventArgs)
+
+        Try
+
+            Dim defaultCursor As Cursor = Cursors.Default
+            Dim newCursor As Cursor = defaultCursor
+
+            Dim hitEntry As PrintLayout = FindEntryAt(e.Location)
+            Dim hoveredEntry As PrintLayout = hitEntry
+            If hoveredEntry IsNot Nothing Then
+                _currentPageUrl = hoveredEntry.FilePath
+                newCursor = Cursors.Hand
+            Else
+                _currentPageUrl = String.Empty
+            End If
+            If Me._appliedHoverKey <> _currentPageUrl Then
+                Me._appliedHoverKey = Me._currentPageUrl
+                Me.cfd.Refresh()
+            End If
+
+            If Not Me.cfd.Cursor.Equals(newCursor) Then
+                Me.cfd.Cursor = newCursor
+            End If
+
+        Catch ex As System.Exception
+            AppUtilities.LogException(ex, StringPool.ResolveString("", 59568), "")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Reset cursor (out of the control)
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub ResetHoverCursor(sender As Object, e As EventArgs)
+
+        Try
+            Dim defaultCursor As Cursor = Cursors.Default
+            Me.cfd.Cursor = defaultCursor
+            If Me._appliedHoverKey <> String.Empty Then
+                Me._appliedHoverKey = String.Empty
+                Me.cfd.Refresh()
+            End If
+        Catch ex As System.Exception
+            AppUtilities.LogException(ex, StringPool.ResolveString("", 62855), "")
+        End Try
+
+    End Sub
+
+
+#End Region
+
+#Region "Document processing, excluding RFS"
+
+    ''' <summary>
+    ''' Finds the document whose bounds contain the location
+    ''' </summary>
+    ''' <param name="location">Location</param>
+    Private Function FindEntryAt(location As Point) As PrintLayout
+
+        Dim foundEntry As PrintLayout = Nothing
+
+        Try
+
+            Dim documents As Dictionary(Of String, PrintLayout) = Me._documents
+            If documents.Count = 0 Then Return Nothing
+
+            For Each pair As KeyValuePair(Of String, PrintLayout) In documents
+                If (Not pair.Value.Bounds.IsEmpty) Then
+                    If (pair.Value.Bounds.Contains(location)) Then
+                        foundEntry = pair.Value
+                        Exit For
+                    End If
+                End If
+            Next
+
+        Catch ex As System.Exception
+            AppUtilities.LogException(ex, StringPool.ResolveString("", 57822), "")
+        End Try
+
+        Return foundEntry
+
+
+    End Function
+
+    ''' <summary>
+    ''' Closes the document that was clicked while under the mouse
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub CloseEntryOnClick(sender As Object, e As MouseEventArgs)
+        Dim clickedEntry As PrintLayout
+        Try
+            clickedEntry = Me.FindEntryAt(e.Location)
+            If clickedEntry Is Nothing Then Return
+            If clickedEntry.FilePath <> Me._currentPageUrl Then Return
+            Me.RemoveEntry(clickedEntry)
+        Catch ex As System.Exception
+            AppUtilities.LogException(ex, StringPool.ResolveString("", 58814), "")
+        Finally
+            Me._currentPageUrl = String.Empty
+        End Try
+    End Sub
+
+
+    ''' <summary>
+    ''' Closes the selected tab if onlySelected is true, otherwise all tabs.
+    ''' </summary>
+    Private Sub CloseTabs(onlySelected As Boolean)
+
+        Try
+            Dim documents As Dictionary(Of String, PrintLayout) = Me._documents
+            If documents.Count = 0 Then Return
+            If onlySelected Then
+                Dim selectedPage As TabPage = Me.cfd.SelectedTab
+                If selectedPage Is Nothing Then Return
+                Dim key As String = CStr(selectedPage.Tag)
+                If key = String.Empty Then Return
+                If Not documents.ContainsKey(key) Then Return
+                Dim entry As PrintLayout = documents.Item(key)
+                Me.RemoveEntry(entry)
+            Else
+                Me._isBulkClosing = True
+                Dim entries As New List(Of PrintLayout)
+                For Each pair As KeyValuePair(Of String, PrintLayout) In documents
+                    entries.Add(pair.Value)
+                Next
+                For Each entry As PrintLayout In entries
+                    Me.RemoveEntry(entry)
+                Next
+            End If
+            Return
+        Catch ex As System.Exception
+            AppUtilities.LogException(ex, StringPool.ResolveString("", 61695), "")
+        Finally
+            Me._isBulkClosing = False
+        End Try
+
+    End Sub
+
+
+    ''' <summary>
+    ''' Closes and removes the view of a document
+    ''' </summary>
+    ''' <param name="entry"></param>
+    ''' <remarks></remarks>
+    Private Sub RemoveEntry(entry As PrintLayout)
+
+        Try
+            If entry Is Nothing Then Return
+            Me._currentPageUrl = entry.FilePath
+
+            Dim found As Boolean = False
+            Dim selectedIndex As Integer = 0
+
+            For i As Integer = 0 To Me.cfd.TabPages.Count - 1
+                Dim page As TabPage = Me.cfd.TabPages(i)
+                If page.Tag = entry.FilePath Then
+                    If Me.cfd.SelectedTab Is page Then
+                        selectedIndex = i
+                    Else
+                        selectedIndex = -1
+                    End If
+                    RemoveHandler page.Paint, AddressOf PaintTabPage
+                    RemoveHandler page.Scroll, AddressOf OnTabScrolled
+                    RemoveHandler page.MouseMove, AddressOf UpdateTooltip
+                    RemoveHandler page.MouseWheel, AddressOf OnMouseWheel
+                    Me.cfd.TabPages.Remove(page)
+                    found = True
+                    Exit For
+                End If
+            Next
+
+            If Not found Then Return
+
+            RemoveHandler entry.ZoomChanged, AddressOf OnTabSelected
+            Me._documents.Remove(entry.FilePath)
+            AppUtilities.DisposeAndNull(entry)
+            Me._currentPageUrl = String.Empty
+
+            If Me.cfd.TabPages.Count <> 0 Then
+                If selectedIndex = 0 Then
+                    Me.cfd.SelectTab(Me.cfd.TabPages(0))
+                ElseIf selectedIndex > 0 Then
+                    Me.cfd.SelectTab(Me.cfd.TabPages(selectedIndex - 1))
+                End If
+            Else
+                Me.LoadAboutContent()
+                Me.cfd.Visible = False
+                Me.UpdateStatusPanes()
+                Me.UpdatePageControls()
+                Me.UpdatePrinterTooltip()
+            End If
+
+            Me.UpdateRibbonControls()
+        Catch ex As System.Exception
+            AppUtilities.LogException(ex, StringPool.ResolveString("", 57401), "")
+        End Try
+
+    End Sub
+
+
+    ''' <summary>
+    ''' Blocks tab selection while a document is under the mouse
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub CancelTabSelection(sender As Object, e As TabControlCancelEventArgs)
+
+        Try
+
+            e.Cancel = (Me._currentPageUrl <> String.Empty)
+
+        Catch ex As System.Exception
+            AppUtilities.LogException(ex, StringPool.ResolveString("", 60424), "")
+        End Try
+
+    End Sub
+
+#End Region
+
+#Region "Display rendering"
+
+
+    Private Sub RebuildTabs(sender As Object, e As EventArgs)
+
+        Try
+            Me.UpdateStatusPanes()
+            Me.UpdatePrinterTooltip()
+            Dim activeEntry As PrintLayout = Me.ActiveDocument
+            If activeEntry IsNot Nothing Then
+                Me.SyncZoomControls(activeEntry)
+            End If
+            Me.UpdatePageControls()
+            Me.UpdatePreview()
+        Catch ex As System.Exception
+            AppUtilities.LogException(ex, StringPool.ResolveString("", 61394), "")
+        End Try
+    End Sub
+
+
+    ''' <summary>
+    ''' Shows the tooltip of the page area under the mouse
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub UpdateTooltip(sender As Object, e As MouseEventArgs)
+
+        Try
+
+            Dim page As TabPage = TryCast(sender, TabPage)
+            If page Is Nothing Then Return
+
+            Dim documents As Dictionary(Of String, PrintLayout) = Me._documents
+            If Not documents.ContainsKey(CStr(page.Tag)) Then Return
+
+            Dim entry As PrintLayout = documents.Item(CStr(page.Tag))
+            If entry Is Nothing Then Return
+            Dim layout As PrintLayout = entry
+            If layout Is Nothing Then Return
+
+            Dim tipText As String = String.Empty
+            For Each area As PrintLayout.PageArea In entry._pageAreas
+                If area.Area.Contains(e.Location) Then
+                    tipText = StringCodec.Format(StringPool.ResolveString("", 60415), New String() {CStr(area.Order)})
+                    Exit For
+                End If
+            Next
+
+            Dim currentTip As String = Me.cfi.GetToolTip(page)
+            If tipText <> currentTip Then
+                If Me.cfi.Active Then Me.cfi.Hide(page)
+                Me.cfi.Show(tipText, page)
+            End If
+
+        Catch ex As System.Exception
+            AppUtilities.LogException(ex, StringPool.ResolveString("", 61426), "")
+        End Try
+
+
+    End Sub
+
+#End Region
+
+    ''' <summary>
+    ''' Re-render when the scroll bar scrolls
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub OnTabScrolled(sender As Object, e As ScrollEventArgs)
+
+        Try
+
+            Me.InvalidatePaint()
+
+        Catch ex As System.Exception
+            AppUtilities.LogException(ex, StringPool.ResolveString("", 59122), "")
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Scroll in scaled 64 px increments.
+    ''' </summary>
+    ''' <param name="direction">-1 = up, 1 = down</param>
+    ''' <param name="page">The tab</param>
+    ''' <remarks></remarks>
+    Private Sub ScrollTabPage(direction As Integer, page As TabPage)
+
+        Try
+            Dim currentValue As Integer = page.VerticalScroll.Value
+
+            Dim startValue As Integer = currentValue
+
+            If startValue = 0 Then
+                If direction < 0 Then Return
+            End If
+
+            If currentValue + page.ClientRectangle.Height >= page.AutoScrollMinSize.Height Then
+                If direction > 0 Then Return
+            End If
+
+            Dim stepSize As Integer = ImageHelpers.ScaleAndRound(64) * direction
+            Dim targetValue As Integer = currentValue + stepSize
+
+            If targetValue > page.AutoScrollMinSize.Height Then targetValue = page.AutoScrollMinSize.Height
+            If targetValue < page.VerticalScroll.Minimum Then targetValue = page.VerticalScroll.Minimum
+
+            Me.InvalidatePaint()
+
+            page.VerticalScroll.Value = targetValue
+            page.PerformLayout()
+
+        Catch ex As System.Exception
+            AppUtilities.LogException(ex, StringPool.ResolveString("", 58906), "")
+        End Try
+
+    End Sub
+
+
+#Region "Paint refresh"
+
+
+    ''' <summary>
+    ''' Triggers a refresh in current window
+    ''' </summary>
+    Private Sub InvalidatePaint()
+        Try
+
+            Dim refreshTimer As Timer = Me.PaintRefreshTimer
+
+            refreshTimer.Stop()
+
+            For Each pair In Me._documents
+                pair.Value._pageBounds.Clear()
+                pair.Value.FullResolution = False
+            Next
+
+            If Me.cfd.SelectedTab Is Nothing Then Return
+            If Me.ActiveDocument Is Nothing Then Return
+
+            Me.cfd.SelectedTab.Refresh()
+
+            Me.PaintRefreshTimer.Start()
+        Catch ex As Exception
+            AppUtilities.LogException(ex, StringPool.ResolveString("", 62465), "")
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Requests an immediate full-resolution repaint of the selected tab
+    ''' </summary>
+    Private Sub MarkAllDirty()
+
+        Try
+
+            For Each pair In Me._documents
+                pair.Value._pageBounds.Clear()
+                pair.Value.FullResolution = True
+            Next
+
+            If Me.cfd.SelectedTab IsNot Nothing Then Me.cfd.SelectedTab.Refresh()
+
+        Catch ex As Exception
+            AppUtilities.LogException(ex, StringPool.ResolveString("", 63453), "")
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Checks whether the cached layout still matches the document and the tab
+    ''' </summary>
+    Private Function IsLayoutCached(entry As PrintLayout, page As TabPage) As Boolean
+
+        Dim isCached As Boolean = False
+
+        Try
+
+            If entry Is Nothing Then Return Nothing
+            If page Is Nothing Then Return Nothing
+
+            Dim snapshot As LayoutSnapshot = Me._layoutCache
+
+            If snapshot.aum <> _dpi Then Return Nothing
+            If snapshot.aul Is Nothing Then Return Nothing
+            If snapshot.aug <> entry.FilePath Then Return Nothing
+
+            If Not entry.FullResolution Then Return Nothing
+
+            If entry.PendingZoom <> 0 Then
+                If snapshot.auh <> entry.PendingZoom Then Return Nothing
+            Else
+                If snapshot.auh <> entry.Zoom Then Return Nothing
+            End If
+
+            If Not snapshot.aui.Equals(page.AutoScrollMinSize) Then Return Nothing
+            If Not snapshot.auj.Equals(New Point(page.HorizontalScroll.Value, page.VerticalScroll.Value)) Then Return Nothing
+            If Not snapshot.auk.Equals(page.ClientRectangle.Size) Then Return Nothing
+
+            isCached = True
+
+        Catch ex As System.Exception
+            AppUtilities.LogException(ex, StringPool.ResolveString("", 61463), "")
+        End Try
+
+        Return isCached
+
+    End Function
+
+#End Region
+
+
+End Class

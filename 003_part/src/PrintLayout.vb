@@ -1,0 +1,1149 @@
+Imports System.ComponentModel
+Imports System.Drawing.Imaging
+Imports System.Drawing.Printing
+Imports System.IO
+Imports System.Text
+Imports System.Xml
+
+''' <summary>
+''' bimc数据块文件读取。
+''' </summary>
+''' <remarks>
+''' <para>1、打开指定文件，读取并解析文件各项内容；</para>
+''' <para>2、可将图片内容打印到指定打印机；</para>
+''' </remarks>
+Friend Class PrintLayout
+    Implements IDisposable
+
+#Region "公共事件"
+    ''' <summary>
+    ''' 缩放比例改变时发生。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Event ZoomChanged As ZoomChangedHandler
+#End Region
+
+#Region "显示相关"
+    ''' <summary>
+    ''' 获取或设置缩放因子，1表示不缩放。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Property Zoom() As Single
+        Get
+            Return Me.m_sngChZoom
+        End Get
+        Set(ByVal value As Single)
+            If value < 0.25 OrElse value > 16 Then
+                Return
+            End If
+            If value = Me.m_sngChZoom Then
+                Return
+            End If
+            Me.m_sngChZoom = value
+            RaiseEvent ZoomChanged(Me, EventArgs.Empty)
+        End Set
+    End Property
+    Private m_sngChZoom As Single = 1
+
+    ''' <summary>
+    ''' 获取或设置等待生效的缩放因子，0表示没有。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Property PendingZoom As Single = 0
+
+    ''' <summary>
+    ''' 使等待生效的缩放因子生效。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Sub ApplyPendingZoom()
+        Try
+            If Me.PendingZoom < 0.25 OrElse Me.PendingZoom > 16 Then
+                Return
+            End If
+            Me.m_sngChZoom = Me.PendingZoom
+            Me.PendingZoom = 0
+            RaiseEvent ZoomChanged(Me, EventArgs.Empty)
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "", "")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' 每项打印的份数。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Property Copies As Integer = 1
+
+    Public Property FirstRow As Integer = 0
+
+    Public Property FirstPage As Integer = 0
+
+    ''' <summary>
+    ''' 获取文件图片总数量。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public ReadOnly Property PageCount() As Integer
+        Get
+            Return Me.m_olstChip.Count
+        End Get
+    End Property
+    Private m_olstChip As New List(Of PageEntry)
+
+    ''' <summary>
+    ''' 获取或设置最后一个查询过的句柄。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Property Handle As IntPtr = IntPtr.Zero
+
+    ''' <summary>
+    ''' 获取文件头，文件结构和Key定义。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public ReadOnly Property Info() As RecordHelpers.ScanRecord
+        Get
+            Return Me.m_mapHeader
+        End Get
+    End Property
+#End Region
+
+#Region "私有变量"
+    ''' <summary>
+    ''' 文件头，文件结构和Key定义。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private m_mapHeader As RecordHelpers.ScanRecord
+
+    ''' <summary>
+    ''' 文件数据流。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private m_oStream As FileStream
+
+    ''' <summary>
+    ''' 打开文件名，带完整路径和扩展名。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private m_strFilePath As String = String.Empty
+    ''' <summary>
+    ''' 文件名，不含扩展名和路径。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private m_strFileName As String = String.Empty
+    ''' <summary>
+    ''' 文件所在目录，不含路径结尾的目录分隔符。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private m_strDirName As String = String.Empty
+    ''' <summary>
+    ''' 文件上次修改时间。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private m_tmLastWrite As DateTime = DateTime.MinValue
+
+    ''' <summary>
+    ''' 文件末尾的附加数据。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public ReadOnly _extraData As Byte()
+
+    ' 最后一次使用的设置文件。
+    Private m_blnHasSettingFile As Boolean = False
+
+    ' 加载信息。
+    Private WithEvents m_oBgwMain As New BackgroundWorker() With {.WorkerReportsProgress = True, .WorkerSupportsCancellation = True}
+#End Region
+
+#Region "公共属性"
+    ''' <summary>
+    ''' 获取用于加载文件的文件名，带完整路径和扩展名。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public ReadOnly Property FilePath() As String
+        Get
+            Return Me.m_strFilePath
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' 获取文件名，不含扩展名和路径。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public ReadOnly Property FileName() As String
+        Get
+            Return Me.m_strFileName
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' 获取文件所在目录，不含路径结尾的目录分隔符。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public ReadOnly Property DirectoryPath() As String
+        Get
+            Return Me.m_strDirName
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' 获取文件上次修改时间。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public ReadOnly Property LastWriteTime() As DateTime
+        Get
+            Return Me.m_tmLastWrite
+        End Get
+    End Property
+#End Region
+
+#Region "公共代码"
+    ''' <summary>
+    ''' 打开指定的文件。
+    ''' </summary>
+    ''' <param name="strFile">文件路径和文件名。</param>
+    ''' <remarks>
+    ''' <para>打开文件失败或者图片数量不一致时，引发异常；</para>
+    ''' </remarks>
+    Public Sub New(strFile As String)
+        MyBase.New()
+
+        strFile = strFile.Trim
+
+        If strFile = String.Empty Then
+            Throw New Exception(StringCodec.Format("文件名不能为空！", New String() {}))
+        End If
+
+        If Not File.Exists(strFile) Then
+            Throw New Exception(StringCodec.Format("文件不存在！", New String() {}))
+        End If
+
+        Dim oFileInfo As New FileInfo(strFile)
+        If oFileInfo.Length < (2 + 2 + 4 + 2 + 4 + 8) Then
+            Throw New Exception(StringCodec.Format("文件大小不符！", New String() {}))
+        End If
+
+        Me.m_oStream = New FileStream(strFile, FileMode.Open, FileAccess.Read, FileShare.Read)
+
+        ' 读取并校验标识。
+        Dim strFlag As String
+        Dim binBuffer(13) As Byte
+        Me.m_oStream.Read(binBuffer, 0, 14)
+        strFlag = Encoding.ASCII.GetString(binBuffer)
+        If strFlag <> "Lanneza.bimc" Then
+            Throw New Exception(StringCodec.Format("文件标识不符！", New String() {}))
+        End If
+
+        ' 读取并校验签名长度。
+        binBuffer = New Byte(3) {}
+        Me.m_oStream.Read(binBuffer, 0, 4)
+        Dim intSignBytesLen As UInteger = CUInt(BitConverter.ToInt32(binBuffer, 0))
+        If intSignBytesLen < 100 Then
+            Throw New Exception(StringCodec.Format("签名类型信息不符！", New String() {}))
+        End If
+        If intSignBytesLen > 20000 Then
+            Throw New Exception(StringCodec.Format("签名类型信息不符！", New String() {}))
+        End If
+
+        ' 读取签名。
+        Dim binSignBytes(CInt(intSignBytesLen - 1)) As Byte
+        Me.m_oStream.Read(binSignBytes, 0, CInt(intSignBytesLen))
+
+        ' 解密。
+        RecordHelpers.ApplyXorKey(binSignBytes)
+        Dim map As RecordHelpers.ScanRecord = Me.Info
+        Dim blnIsValid As Boolean = RecordHelpers.TryReadHeader(binSignBytes, map)
+        Me.m_mapHeader = map
+        If Not blnIsValid Then
+            Throw New Exception(StringCodec.Format("文件结构不符！", New String() {}))
+        End If
+
+        If Not RecordHelpers.ValidateHeader(Me.Info, CUInt(oFileInfo.Length), CUInt(intSignBytesLen + 14 + 4)) Then
+            Throw New Exception(StringCodec.Format("图片数量和大小不符！", New String() {}))
+        End If
+
+        ' 至此成功读取文件结构信息
+
+        ' 开始读取内容信息
+        For intChIndex As Integer = 0 To CInt(Me.Info.SegmentCount - 1)
+            binBuffer = New Byte(7) {}
+            Me.m_oStream.Read(binBuffer, 0, 8)
+            Dim lngChLen As Long = ToChunkLength(BitConverter.ToDouble(binBuffer, 0), oFileInfo.Length - Me.m_oStream.Position)
+            Me.m_olstChip.Add(New PageEntry(Me.m_oStream.Position, lngChLen, Me.m_oStream))
+            ' 偏移。
+            Me.m_oStream.Position += lngChLen
+        Next
+
+        If Me.Info.IsPrinted AndAlso Me.m_oStream.Position < oFileInfo.Length Then
+            binBuffer = New Byte(7) {}
+            Me.m_oStream.Read(binBuffer, 0, 8)
+            Dim lngChLen As Long = ToChunkLength(BitConverter.ToDouble(binBuffer, 0), oFileInfo.Length - Me.m_oStream.Position)
+
+            Me._extraData = New Byte(CInt(lngChLen - 1)) {}
+            Me.m_oStream.Read(Me._extraData, 0, CInt(lngChLen))
+        End If
+
+        Me.m_strFilePath = strFile
+        Me.m_strFileName = oFileInfo.Name.Substring(0, oFileInfo.Name.Length - oFileInfo.Extension.Length)
+        Me.m_strDirName = oFileInfo.DirectoryName
+        Me.m_tmLastWrite = oFileInfo.LastWriteTime
+
+        Me.m_oPrintSetting = New PrinterSettings
+        Me.LastColumn = Me.PageCount - 1
+        Me.LastPage = Me.PageCount - 1
+
+        ' 尝试加载设置文件。
+        Me.m_blnHasSettingFile = Me.LoadSettings
+
+        ' 确保 PrintSetting.PrinterName 可用后执行。
+        Me.m_oPrintSetting.DefaultPageSettings.PrinterSettings = Me.m_oPrintSetting
+
+        Me.m_oBgwMain.RunWorkerAsync()
+    End Sub
+
+    ''' <summary>
+    ''' 将文件中记录的数据块长度转换为字节数，长度须在剩余文件范围内。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private Shared Function ToChunkLength(ByVal dblLen As Double, ByVal lngRemaining As Long) As Long
+        If Double.IsNaN(dblLen) OrElse dblLen < 0 OrElse dblLen > lngRemaining OrElse dblLen > Integer.MaxValue Then
+            Throw New Exception(StringCodec.Format("文件结构不符！", New String() {}))
+        End If
+        Return CLng(dblLen)
+    End Function
+
+    ''' <summary>
+    ''' 是否已从设置文件中加载配置信息。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public ReadOnly Property IsLoaded() As Boolean
+        Get
+            Return Me.m_blnHasSettingFile
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' 由用户设置缩放因子。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public WriteOnly Property UserZoom() As Single
+        Set(ByVal value As Single)
+            If value < 0.25 OrElse value > 16 Then
+                Return
+            End If
+            If value <> Me.m_sngChZoom Then
+                Me.m_sngChZoom = value
+                Me.m_blnHasSettingFile = True
+            End If
+        End Set
+    End Property
+#End Region
+
+#Region "辅助加载"
+    Private Sub BgwMain_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs) Handles m_oBgwMain.DoWork
+        Try
+            For Each c As PageEntry In Me.m_olstChip
+                If Me.m_blnIsDisposed Then
+                    Return
+                End If
+                ' 要求加载
+                c.DrawFull(Nothing, Rectangle.Empty)
+            Next
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "", "")
+        End Try
+    End Sub
+
+    Public Property Bounds As Rectangle = Rectangle.Empty
+
+    Public ReadOnly _pageBounds As New List(Of Rectangle)
+
+    Public ReadOnly _pageAreas As New List(Of PageArea)
+
+    ''' <summary>
+    ''' 获取或设置是否以原始分辨率绘制所有图片。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Property FullResolution() As Boolean
+        Get
+            Return Me.m_blnFullResolution
+        End Get
+        Set(ByVal value As Boolean)
+            If value = Me.m_blnFullResolution Then
+                Return
+            End If
+
+            For Each v As PageEntry In Me.m_olstChip
+                v.IsFullResolution = value
+            Next
+
+            Me.m_blnFullResolution = value
+        End Set
+    End Property
+    Private m_blnFullResolution As Boolean = True
+
+    Private Sub RenderChip(ByVal iGraph As Graphics, ByVal rect As Rectangle, ByVal page As Integer)
+        Try
+            If page < 0 OrElse page > Me.m_olstChip.Count - 1 Then
+                Return
+            End If
+
+            Me.m_olstChip(page).DrawImage(iGraph, rect)
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "", "")
+        End Try
+    End Sub
+
+    Public Sub DrawPage(ByVal iGraph As Graphics, ByVal rect As Rectangle, ByVal page As Integer)
+        Try
+            If page < 0 OrElse page > Me.m_olstChip.Count - 1 Then
+                Return
+            End If
+
+            Me.m_olstChip(page).DrawPreview(iGraph, rect)
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "", "")
+        End Try
+    End Sub
+
+    Public Property HorizontalOffset As Integer = 0
+
+    Public Property LastPage As Integer = 0
+
+    ''' <summary>
+    ''' 将指定页的图片保存为文件。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Function SavePage(ByVal strFile As String, ByVal tier As RecordHelpers.Tier, ByVal page As Integer, ByVal dpi As Single) As Boolean
+        Dim isOk As Boolean = False
+        Try
+            If page < 0 OrElse page > Me.m_olstChip.Count - 1 Then
+                Return isOk
+            End If
+
+            isOk = Me.m_olstChip(page).SaveAs(strFile, tier, dpi, New SizeF(Me.Info.Width, Me.Info.Height))
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "", "")
+        End Try
+        Return isOk
+    End Function
+#End Region
+
+#Region "打印相关"
+    ' 打印的第一项。
+    Public Property FirstColumn As Integer = 0
+
+    ' 打印的最后一项。
+    Public Property LastColumn As Integer = 0
+
+    ' 每项包含的页数。
+    Public Property RowCount As Integer = 1
+
+    ' 是否按行优先排列打印顺序。
+    Public Property RowMajor As Boolean = True
+
+    ' 从几个线程访问打印机可能比较危险
+    ' 这里不做同步，只用来存储用户选择设置。
+    Private m_oPrintSetting As PrinterSettings = Nothing
+
+    ''' <summary>
+    ''' 打印设置。
+    ''' </summary>
+    ''' <remarks>
+    ''' </remarks>
+    Public Property Printer() As PrinterSettings
+        Get
+            Return Me.m_oPrintSetting
+        End Get
+        Set(ByVal value As PrinterSettings)
+            If value IsNot Nothing Then
+                Me.m_oPrintSetting = value
+            End If
+        End Set
+    End Property
+
+    ' 默认打印文件。
+    Private WithEvents m_oPrinterDoc As PrintDocument = Nothing
+
+    ''' <summary>
+    ''' 打印开始时发生。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Event PrintStarted As PrintStartedHandler
+
+    ''' <summary>
+    ''' 打印结束。
+    ''' </summary>
+    ''' <remarks>
+    ''' <para>处理完成时发生一次，用户可以在这里恢复对编辑的禁止。</para>
+    ''' </remarks>
+    Public Event PrintEnded As PrintEndedHandler
+
+    ''' <summary>
+    ''' 打印当前页面图片之前发生，允许用户取消该页的打印。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Event PagePrinting As PagePrintingHandler
+
+    ' 本次任务需要打印的页面总数量。
+    Private m_intPrintPageTotal As Integer = 0
+    ' 已打印的页面数量，0基。
+    Private m_intPrintChIndex As Integer = 0
+    ' 每行的图片数量。
+    Private m_intPrintItemCount As Integer = 0
+
+    Private m_arrPrintSlots As PageSlot()
+
+    Private Sub oPrinterDoc_QChPrintStarted(sender As Object, e As PrintEventArgs) Handles m_oPrinterDoc.BeginPrint
+        Try
+            RaiseEvent PrintStarted(Me, EventArgs.Empty)
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "", "")
+        End Try
+    End Sub
+
+    Private Sub oPrinterDoc_QChPrintDone(sender As Object, e As PrintEventArgs) Handles m_oPrinterDoc.EndPrint
+        Try
+            RaiseEvent PrintEnded(Me, EventArgs.Empty)
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "", "")
+        End Try
+    End Sub
+
+    Private Sub oPrinterDoc_CtxPrintPage(sender As Object, e As PrintPageEventArgs) Handles m_oPrinterDoc.PrintPage
+        Try
+            Dim sInfo As PageSlot = Me.m_arrPrintSlots(Me.m_intPrintChIndex)
+            Dim args As New PagePrintEventArgs(Me.m_intPrintItemCount, sInfo.PageNumber, Me.RowCount, sInfo.Row, CSng((Me.m_intPrintChIndex + 1) / Me.m_intPrintPageTotal))
+            RaiseEvent PagePrinting(Me, args)
+            If args.Cancel Then
+                Return
+            End If
+
+            If Me.Info.ProcessStage = RecordHelpers.Stage.Custom Then
+                '*****************************************
+                ' 自定义情况下，可能有边距，设置为0后，默认坐标系将从页面左上角开始，重新设置到可打印区域
+                ' 即将原xy的坐标系向上向左移动。
+                '*****************************************
+                Dim intOffsetX As Integer = CInt(e.PageSettings.HardMarginX)
+                Dim intOffsetY As Integer = CInt(e.PageSettings.HardMarginY)
+                e.Graphics.TranslateTransform(0 - intOffsetX, 0 - intOffsetY)
+            End If
+
+            ' 计算真正打印范围。
+            Dim sizImageSize As New Size(CInt(Me.Info.Width / 0.254), CInt(Me.Info.Height / 0.254))
+            RenderChip(e.Graphics, New Rectangle(Point.Empty, sizImageSize), sInfo.ImageIndex)
+
+            Me.m_intPrintChIndex += 1
+            e.HasMorePages = Me.m_intPrintChIndex < Me.m_intPrintPageTotal
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "", "")
+        End Try
+    End Sub
+
+    Private Sub oPrinterDoc_CtxPrintPageQuery(sender As Object, e As QueryPageSettingsEventArgs) Handles m_oPrinterDoc.QueryPageSettings
+        Try
+            If Me.Info.ProcessStage <> RecordHelpers.Stage.Custom Then
+                Return
+            End If
+            e.PageSettings.Margins = New Margins(0, 0, 0, 0)
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "", "")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' 使用当前设置开始打印。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Function TryPrint(ByRef e As String) As Boolean
+        ' 默认失败。
+        Dim bl As Boolean = False
+
+        Try
+            ' 必须提供打印设置。
+            If Me.m_oPrintSetting Is Nothing Then
+                Throw New Exception(StringCodec.Format("没有指定打印机！", New String() {}))
+            End If
+
+            ' 创建打印任务。
+            Me.m_oPrinterDoc = New PrintDocument() With {.DocumentName = Me.FileName, .PrinterSettings = Me.m_oPrintSetting, .PrintController = New StandardPrintController()}
+
+            Me.m_intPrintItemCount = Me.LastColumn - Me.FirstColumn + 1
+            Me.m_intPrintPageTotal = Me.m_intPrintItemCount * Me.RowCount
+            If Me.m_intPrintPageTotal <= 0 Then
+                Throw New Exception(StringCodec.Format("没有选择打印页面范围！", New String() {}))
+            End If
+            Me.m_intPrintChIndex = 0
+            Me.m_arrPrintSlots = Nothing
+            Me.m_arrPrintSlots = New PageSlot(Me.m_intPrintPageTotal - 1) {}
+            Dim t As Integer = 0
+            Dim s As Integer = 1
+            If Me.RowMajor Then
+                For p As Integer = 1 To Me.RowCount
+                    For I As Integer = Me.FirstColumn To Me.LastColumn
+                        With Me.m_arrPrintSlots(t)
+                            .Row = p
+                            .ImageIndex = I
+                            .PageNumber = s
+                        End With
+                        t += 1
+                        s += 1
+                    Next
+                    s = 1
+                Next
+            Else
+                For I As Integer = Me.FirstColumn To Me.LastColumn
+                    For P As Integer = 1 To Me.RowCount
+                        With Me.m_arrPrintSlots(t)
+                            .Row = P
+                            .ImageIndex = I
+                            .PageNumber = s
+                        End With
+                        t += 1
+                    Next
+                    s += 1
+                Next
+            End If
+
+            Me.m_oPrinterDoc.Print()
+
+            ' 打印成功。
+            If Me.m_intPrintChIndex = Me.m_intPrintPageTotal Then
+                bl = True
+            Else
+                e = StringCodec.Format("打印中止", New String() {})
+            End If
+            AppUtilities.LogCode(AppUtilities.ErrorCode.ConPrintLogModule, "打印完成，共完成 " & Me.m_intPrintChIndex & " 页，打印机 " & Me.m_oPrintSetting.PrinterName)
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "", "")
+            e = ex.Message
+        End Try
+
+        Return bl
+    End Function
+
+#End Region
+
+#Region "保存和加载最后一次使用的设置。"
+    ''' <summary>
+    ''' 加载文件中上次修改的信息。
+    ''' </summary>
+    Private Function LoadSettings() As Boolean
+        Dim intChRet As Boolean = False
+
+        Try
+            ' 如果用户希望始终使用原始状态打开
+            If AppHost.FileService.Keyboard.CtrlKeyDown Then
+                Return False
+            End If
+
+            Dim strSettingFile As String = Path.Combine(AppUtilities.AppDataFolder, Me.Info.Summary & ConPathGlobal.ConSettingsFileExtension)
+            ' 没有设置文件。
+            If Not File.Exists(strSettingFile) Then
+                Return False
+            End If
+
+            Using oSet As New DataSet
+                Dim oXmlSettings As New XmlReaderSettings() With {.DtdProcessing = DtdProcessing.Prohibit, .XmlResolver = Nothing}
+                Using oReader As XmlReader = XmlReader.Create(strSettingFile, oXmlSettings)
+                    oSet.ReadXml(oReader)
+                End Using
+
+                Dim oRowInfo As DataRow
+                oRowInfo = oSet.Tables(0).Rows(0)
+
+                Me.m_sngChZoom = CSng(oRowInfo(ConFieldNameGlobal.ConPicZoom))
+                Me.Copies = CInt(oRowInfo(ConFieldNameGlobal.ConCh2PageNum))
+
+                If oRowInfo.Table.Columns.Contains(ConFieldNameGlobal.ConPrinterName) Then
+                    Try
+                        Dim tmpPrinterSetting As New PrinterSettings
+                        tmpPrinterSetting.PrinterName = CStr(oRowInfo(ConFieldNameGlobal.ConPrinterName))
+                        ' 打印机还在。
+                        If tmpPrinterSetting.IsValid Then
+                            Dim bSettings As Byte() = AppUtilities.ReadDevModeBytes(tmpPrinterSetting)
+
+                            Dim bLast() As Byte = CType(oRowInfo(ConFieldNameGlobal.ConPrinterSettings), Byte())
+
+                            ' 新旧设置具有相同大小才重复设置。
+                            If bSettings.Length = bLast.Length Then
+                                AppUtilities.ApplyDevModeBytes(tmpPrinterSetting, bLast)
+                            End If
+
+                            bLast = Nothing
+                            Me.m_oPrintSetting = tmpPrinterSetting
+                        End If
+                    Catch
+                        ' 读取或设置打印设置时存在问题，忽略继续。
+                    End Try
+                End If
+            End Using
+
+            intChRet = True
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "", "")
+        End Try
+
+        Return intChRet
+    End Function
+
+    ''' <summary>
+    ''' 保存当前信息。
+    ''' </summary>
+    Private Sub SaveSettings()
+        Try
+            ' 只有在释放时再执行，以免每次反复累积。
+            ' 1 根据参数生成输出文件名
+            Dim strSettingFile As String = Path.Combine(AppUtilities.AppDataFolder, Me.Info.Summary & ConPathGlobal.ConSettingsFileExtension)
+
+            If Me.Info.Summary = String.Empty Then
+                Return
+            End If
+
+            ' 2 创建新内存文本并写入文件
+            Using oSet As New DataSet(Me.Info.Summary)
+                Using oTabl As New DataTable(Me.Info.Summary)
+                    oTabl.Columns.Add(ConFieldNameGlobal.ConPicZoom, GetType(Single))
+                    oTabl.Columns.Add(ConFieldNameGlobal.ConCh2PageNum, GetType(Integer))
+                    oTabl.Columns.Add(ConFieldNameGlobal.ConPrinterName, GetType(String))
+                    oTabl.Columns.Add(ConFieldNameGlobal.ConPrinterSettings, GetType(Byte()))
+
+                    Dim oRowInfo As DataRow = oTabl.NewRow
+                    oRowInfo(ConFieldNameGlobal.ConPicZoom) = Me.Zoom
+                    oRowInfo(ConFieldNameGlobal.ConCh2PageNum) = Me.Copies
+
+                    If Me.m_oPrintSetting IsNot Nothing Then
+                        oRowInfo(ConFieldNameGlobal.ConPrinterName) = Me.m_oPrintSetting.PrinterName
+                        oRowInfo(ConFieldNameGlobal.ConPrinterSettings) = AppUtilities.ReadDevModeBytes(Me.m_oPrintSetting)
+                    End If
+
+                    oTabl.Rows.Add(oRowInfo)
+                    oSet.Tables.Add(oTabl)
+
+                    ' 写入一个带架构的完整Xml文件。
+                    oSet.WriteXml(strSettingFile, XmlWriteMode.WriteSchema)
+                End Using
+            End Using
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "", "")
+        End Try
+    End Sub
+
+#End Region
+
+#Region "IDisposable"
+    ' 检测冗余的调用
+    Private m_blnIsDisposed As Boolean = False
+
+    ' IDisposable
+    Protected Overridable Sub Dispose(disposing As Boolean)
+        If Not Me.m_blnIsDisposed Then
+            If disposing Then
+                Me.SaveSettings()
+
+                For Each v As PageEntry In Me.m_olstChip
+                    AppUtilities.DisposeAndNull(v)
+                Next
+                AppUtilities.DisposeAndNull(Me.m_oStream)
+                GC.Collect()
+            End If
+
+            Me.m_blnIsDisposed = True
+        End If
+    End Sub
+
+    ' Visual Basic 添加此代码是为了正确实现可处置模式。
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ' 请勿更改此代码。请将清理代码放入上面的 Dispose(ByVal disposing As Boolean)中。
+        Dispose(True)
+        GC.SuppressFinalize(Me)
+    End Sub
+#End Region
+
+    ''' <summary>
+    ''' 表示文件中包含的一张图片。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private Class PageEntry
+        Implements IDisposable
+
+#Region "私有变量"
+        ' 在原数据流中的位置。
+        Private ReadOnly m_lngChipPosition As Long
+        ' 所占数据长度。
+        Private ReadOnly m_lngChipLength As Long
+        Private m_oStream As FileStream
+        Private m_binMetafileBuffer As Byte() = Nothing
+        Private m_binNarmalBuffer As Byte() = Nothing
+        Private m_binMiniatureBuffer As Byte() = Nothing
+#End Region
+
+        ''' <summary>
+        ''' 获取或设置是否以原始分辨率绘制。
+        ''' </summary>
+        ''' <remarks></remarks>
+        Public Property IsFullResolution As Boolean = True
+
+        Private m_oLock As Object = New Object
+
+        Private m_blnHasDisposed As Boolean
+
+        Private m_oMetafileCallback As Object = New Graphics.EnumerateMetafileProc(AddressOf MetafileRecordCallback)
+
+#Region "公共代码"
+        ''' <summary>
+        ''' 创建PageEntry对象。
+        ''' </summary>
+        ''' <remarks></remarks>
+        Public Sub New(p As Long, l As Long, o As FileStream)
+            MyBase.New()
+            Me.m_lngChipPosition = p
+            Me.m_lngChipLength = l
+            Me.m_oStream = o
+        End Sub
+#End Region
+
+#Region "公共属性"
+        ''' <summary>
+        ''' 获取原始图片对象。
+        ''' </summary>
+        ''' <remarks>
+        ''' <para>这是一个耗时过程，数据将被缓存，为了优化加载顺序，不要轻易访问。</para>
+        ''' </remarks>
+        Private ReadOnly Property UMetafile() As Image
+            Get
+                Dim oPic As Image = Nothing
+
+                Try
+                    If (Me.m_binMetafileBuffer Is Nothing) OrElse (Me.m_binMetafileBuffer.Length = 0) Then
+                        If Me.m_oStream Is Nothing Then
+                            Return oPic
+                        End If
+                        SyncLock Me.m_oStream
+                            Me.m_oStream.Position = Me.m_lngChipPosition
+                            Me.m_binMetafileBuffer = New Byte(CInt(Me.m_lngChipLength - 1)) {}
+                            Me.m_oStream.Read(Me.m_binMetafileBuffer, 0, CInt(Me.m_lngChipLength))
+                        End SyncLock
+                        RecordHelpers.ApplyXorKey(Me.m_binMetafileBuffer)
+                    End If
+
+                    If (Me.m_binMetafileBuffer Is Nothing) OrElse (Me.m_binMetafileBuffer.Length = 0) Then
+                        Return oPic
+                    End If
+
+                    Using oMs As New MemoryStream(Me.m_binMetafileBuffer)
+                        oPic = Image.FromStream(oMs)
+                    End Using
+                Catch ex As Exception
+                    AppUtilities.LogException(ex, "", "")
+                End Try
+
+                Return oPic
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' 绘制原始图片，并生成中等大小和缩略图的缓存。
+        ''' </summary>
+        ''' <remarks></remarks>
+        Public Sub DrawFull(ByVal iGraph As Graphics, ByVal rect As Rectangle)
+            Try
+                SyncLock Me.m_oLock
+                    ' 已经无效。
+                    If Me.m_blnHasDisposed Then
+                        Return
+                    End If
+
+                    Using oPic As Image = Me.UMetafile
+                        If oPic IsNot Nothing Then
+                            If iGraph IsNot Nothing Then
+                                iGraph.DrawImage(oPic, rect, New Rectangle(Point.Empty, oPic.Size), GraphicsUnit.Pixel)
+                            End If
+                            If (Me.m_binNarmalBuffer Is Nothing) OrElse (Me.m_binNarmalBuffer.Length = 0) Then
+                                Me.m_binNarmalBuffer = doZoomImageMem(oPic, 600)
+                            End If
+                            If (Me.m_binMiniatureBuffer Is Nothing) OrElse (Me.m_binMiniatureBuffer.Length = 0) Then
+                                Me.m_binMiniatureBuffer = doZoomImageMem(oPic, 200)
+                            End If
+                        End If
+                    End Using
+                End SyncLock
+            Catch ex As Exception
+                AppUtilities.LogException(ex, "", "")
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' 保存图片，保存分辨率和指定分辨率一致，不考虑原数据。
+        ''' </summary>
+        ''' <remarks></remarks>
+        Public Function SaveAs(ByVal filename As String, ByVal pbfm As RecordHelpers.Tier, ByVal dpi As Single, ByVal sz As SizeF) As Boolean
+            Dim isOk As Boolean = False
+
+            Try
+                Dim fmt As ImageFormat = Nothing
+                Select Case pbfm
+                    Case RecordHelpers.Tier.Bmp
+                        fmt = ImageFormat.Bmp
+                    Case RecordHelpers.Tier.Jpeg
+                        fmt = ImageFormat.Jpeg
+                    Case RecordHelpers.Tier.Gif
+                        fmt = ImageFormat.Gif
+                    Case RecordHelpers.Tier.Tiff
+                        fmt = ImageFormat.Tiff
+                    Case RecordHelpers.Tier.Png
+                        fmt = ImageFormat.Png
+                End Select
+
+                If fmt Is Nothing Then
+                    Return isOk
+                End If
+
+                Using oPic As Image = Me.UMetafile
+                    Dim orgSz As New Size(CInt(AppUtilities.ConvertMillimetersToPixels(oPic.HorizontalResolution, sz.Width) / oPic.HorizontalResolution * dpi), CInt(AppUtilities.ConvertMillimetersToPixels(oPic.VerticalResolution, sz.Height) / oPic.VerticalResolution * dpi))
+
+                    Using oBmp As New Bitmap(orgSz.Width, orgSz.Height)
+                        oBmp.SetResolution(dpi, dpi)
+
+                        Using oGraphic As Graphics = Graphics.FromImage(oBmp)
+                            oGraphic.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
+                            If pbfm <> RecordHelpers.Tier.Png Then
+                                oGraphic.Clear(Color.White)
+                            End If
+                            oGraphic.DrawImage(oPic, New Rectangle(Point.Empty, oBmp.Size), New Rectangle(Point.Empty, oPic.Size), GraphicsUnit.Pixel)
+                        End Using
+
+                        oBmp.Save(filename, fmt)
+                    End Using
+                End Using
+
+                isOk = True
+            Catch ex As Exception
+                AppUtilities.LogException(ex, "", "")
+            End Try
+            Return isOk
+        End Function
+
+        ''' <summary>
+        ''' 渲染原始图片到指定的rect区域。
+        ''' </summary>
+        ''' <remarks></remarks>
+        Public Sub DrawImage(ByVal iGraph As Graphics, ByVal rect As Rectangle)
+            Try
+                If iGraph Is Nothing Then
+                    Return
+                End If
+
+                Using oPic As Image = Me.UMetafile
+                    iGraph.DrawImage(oPic, rect, New Rectangle(Point.Empty, oPic.Size), GraphicsUnit.Pixel)
+                End Using
+            Catch ex As Exception
+                AppUtilities.LogException(ex, "", "")
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' 渲染预览图片，按区域大小选择中等大小图片或缩略图。
+        ''' </summary>
+        ''' <remarks></remarks>
+        Public Sub DrawPreview(ByVal iGraph As Graphics, ByVal rect As Rectangle)
+            Try
+                If Me.IsFullResolution Then
+                    Me.DrawFull(iGraph, rect)
+                Else
+                    If iGraph Is Nothing Then
+                        Return
+                    End If
+
+                    Dim intMaxSide As Integer = Math.Max(rect.Width, rect.Height)
+                    If intMaxSide >= 600 Then
+                        If Me.m_binNarmalBuffer IsNot Nothing AndAlso Me.m_binNarmalBuffer.Length > 0 Then
+                            Using oPic As Image = ImageHelpers.ImageFromBytes(Me.m_binNarmalBuffer)
+                                If oPic IsNot Nothing Then
+                                    iGraph.DrawImage(oPic, rect, New Rectangle(Point.Empty, oPic.Size), GraphicsUnit.Pixel)
+                                End If
+                            End Using
+                        End If
+                    Else
+                        If Me.m_binMiniatureBuffer IsNot Nothing AndAlso Me.m_binMiniatureBuffer.Length > 0 Then
+                            Using oPic As Image = ImageHelpers.ImageFromBytes(Me.m_binMiniatureBuffer)
+                                If oPic IsNot Nothing Then
+                                    iGraph.DrawImage(oPic, rect, New Rectangle(Point.Empty, oPic.Size), GraphicsUnit.Pixel)
+                                End If
+                            End Using
+                        End If
+                    End If
+                End If
+            Catch ex As Exception
+                AppUtilities.LogException(ex, "", "")
+            End Try
+        End Sub
+#End Region
+
+#Region "重新生成中等大小和缩略图"
+        Private Function doZoomImageMem(ByVal pic As Image, ByVal maxWidthHeight As Integer) As Byte()
+            Dim bits As Byte() = Nothing
+            Try
+                If pic Is Nothing Then
+                    Return bits
+                End If
+                Dim maxSz As Size = pic.Size
+                If pic.Width > maxWidthHeight OrElse pic.Height > maxWidthHeight Then
+                    If maxSz.Width > maxSz.Height Then
+                        maxSz.Height = CInt(maxSz.Height * maxWidthHeight / maxSz.Width)
+                        maxSz.Width = maxWidthHeight
+                    Else
+                        maxSz.Width = CInt(maxSz.Width * maxWidthHeight / maxSz.Height)
+                        maxSz.Height = maxWidthHeight
+                    End If
+                End If
+                Using bmp As New Bitmap(maxSz.Width, maxSz.Height)
+                    Using iGraph As Graphics = Graphics.FromImage(bmp)
+                        iGraph.DrawImage(pic, New Rectangle(Point.Empty, maxSz), New Rectangle(Point.Empty, pic.Size), GraphicsUnit.Pixel)
+                    End Using
+                    bits = ImageHelpers.ToPngBytes(bmp)
+                End Using
+            Catch ex As Exception
+                AppUtilities.LogException(ex, "", "")
+            End Try
+            Return bits
+        End Function
+#End Region
+
+#Region "IDisposable"
+        ' IDisposable
+        Protected Overridable Sub Dispose(disposing As Boolean)
+            If Me.m_blnHasDisposed Then
+                Return
+            End If
+
+            If disposing Then
+                If Me.m_binMetafileBuffer IsNot Nothing Then
+                    Me.m_binMetafileBuffer = Nothing
+                End If
+                If Me.m_binNarmalBuffer IsNot Nothing Then
+                    Me.m_binNarmalBuffer = Nothing
+                End If
+                If Me.m_binMiniatureBuffer IsNot Nothing Then
+                    Me.m_binMiniatureBuffer = Nothing
+                End If
+                Me.m_oStream.Close()
+                Me.m_oStream = Nothing
+            End If
+
+            Me.m_blnHasDisposed = True
+        End Sub
+
+        ' Visual Basic 添加此代码是为了正确实现可处置模式。
+        Public Sub Dispose() Implements IDisposable.Dispose
+            ' 请勿更改此代码。请将清理代码放入上面的 Dispose(ByVal disposing As Boolean)中。
+            Dispose(True)
+            GC.SuppressFinalize(Me)
+        End Sub
+#End Region
+
+#Region "播放EMF,WMF"
+        Public Sub PlayMetafile(ByVal iGraph As Graphics)
+            Using bfs As Metafile = CType(Me.UMetafile, Metafile)
+                iGraph.EnumerateMetafile(bfs, Point.Empty, Me.m_oMetafileCallback)
+            End Using
+        End Sub
+
+        ' 记录播放的路径绘制记录。
+        Private Function MetafileRecordCallback(ByVal recordType As EmfPlusRecordType, ByVal flags As Integer, ByVal dataSize As Integer, ByVal data As IntPtr, ByVal callbackData As PlayRecordCallback) As Boolean
+            Select Case recordType
+                Case EmfPlusRecordType.DrawPath
+                    AppUtilities.WriteLines(New String() {recordType.ToString, CStr(flags), CStr(dataSize), CStr(CInt(data))})
+            End Select
+
+            Return True
+        End Function
+#End Region
+
+    End Class
+
+    ''' <summary>
+    ''' 页面所在区域和排序。
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Structure PageArea
+        Public Area As Rectangle
+        Public Order As Integer
+
+        Public Sub New(ByVal rect As Rectangle, ByVal index As Integer)
+            Me.Area = rect
+            Me.Order = index
+        End Sub
+    End Structure
+
+    Public Class PagePrintEventArgs
+        Inherits EventArgs
+
+#Region "公共属性"
+        ' 是否取消该页的打印。
+        Public Property Cancel As Boolean = False
+
+        ' 每行的图片数量。
+        Public ReadOnly Property ColumnCount As Integer
+            Get
+                Return Me.m_intChColumnCount
+            End Get
+        End Property
+        Private m_intChColumnCount As Integer = 0
+
+        ' 当前页的序号，从1开始。
+        Public ReadOnly Property PageNumber As Integer
+            Get
+                Return Me.m_intChPageNumber
+            End Get
+        End Property
+        Private m_intChPageNumber As Integer = 0
+
+        ' 每项包含的页数。
+        Public ReadOnly Property RowCount As Integer
+            Get
+                Return Me.m_intChRowCount
+            End Get
+        End Property
+        Private m_intChRowCount As Integer = 0
+
+        ' 当前页在项中的排号，从1开始。
+        Public ReadOnly Property RowNumber As Integer
+            Get
+                Return Me.m_intChRowNumber
+            End Get
+        End Property
+        Private m_intChRowNumber As Integer = 0
+
+        ' 打印进度。
+        Public ReadOnly Property Progress As Single
+            Get
+                Return Me.m_sngChProgress
+            End Get
+        End Property
+        Private m_sngChProgress As Single = 0
+#End Region
+
+#Region "公共代码"
+        Public Sub New(ByVal intColumns As Integer, ByVal intPage As Integer, ByVal intRows As Integer, ByVal intRow As Integer, ByVal sngPercent As Single)
+            MyBase.New()
+            Me.m_intChColumnCount = intColumns
+            Me.m_intChPageNumber = intPage
+            Me.m_intChRowCount = intRows
+            Me.m_intChRowNumber = intRow
+            Me.m_sngChProgress = sngPercent
+        End Sub
+#End Region
+
+    End Class
+
+    Public Delegate Sub ZoomChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Public Delegate Sub PrintStartedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Public Delegate Sub PrintEndedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Public Delegate Sub PagePrintingHandler(ByVal sender As Object, ByVal e As PagePrintEventArgs)
+
+    Private Structure PageSlot
+        Public ImageIndex As Integer
+        Public Row As Integer
+        Public PageNumber As Integer
+    End Structure
+
+End Class
