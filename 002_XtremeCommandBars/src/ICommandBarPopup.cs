@@ -41,5 +41,21 @@ namespace XtremeCommandBars
 		[DispId(37)]
 		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
 		void SetIconSize([In] int cx, [In] int cy);
+
+		[DispId(2)]
+		string Caption
+		{
+			[DispId(2), MethodImpl(MethodImplOptions.InternalCall)]
+			get;
+			[DispId(2), MethodImpl(MethodImplOptions.InternalCall)]
+			set;
+		}
+
+		[DispId(3)]
+		CommandBar CommandBar
+		{
+			[DispId(3), MethodImpl(MethodImplOptions.InternalCall)]
+			get;
+		}
 	}
 }

@@ -12,5 +12,12 @@ namespace XtremeCommandBars
 		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
 		[return: MarshalAs(UnmanagedType.Interface)]
 		PropExchange CreatePropExchange();
+
+		[DispId(108)]
+		ResourceImages ResourceImages
+		{
+			[DispId(108), MethodImpl(MethodImplOptions.InternalCall)]
+			get;
+		}
 	}
 }

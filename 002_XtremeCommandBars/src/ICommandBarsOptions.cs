@@ -47,5 +47,39 @@ namespace XtremeCommandBars
 		[DispId(40)]
 		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
 		bool IsDPIScallingEnabled();
+
+		[DispId(50)]
+		XTPKeyboardCuesShow KeyboardCuesShow
+		{
+			[DispId(50), MethodImpl(MethodImplOptions.InternalCall)]
+			get;
+			[DispId(50), MethodImpl(MethodImplOptions.InternalCall)]
+			set;
+		}
+
+		[DispId(51)]
+		XTPKeyboardCuesUse KeyboardCuesUse
+		{
+			[DispId(51), MethodImpl(MethodImplOptions.InternalCall)]
+			get;
+			[DispId(51), MethodImpl(MethodImplOptions.InternalCall)]
+			set;
+		}
+
+		[DispId(52)]
+		bool ShowExpandButtonAlways
+		{
+			[DispId(52), MethodImpl(MethodImplOptions.InternalCall)]
+			get;
+			[DispId(52), MethodImpl(MethodImplOptions.InternalCall)]
+			set;
+		}
+
+		[DispId(53)]
+		stdole.StdFont Font
+		{
+			[DispId(53), MethodImpl(MethodImplOptions.InternalCall)]
+			get;
+		}
 	}
 }

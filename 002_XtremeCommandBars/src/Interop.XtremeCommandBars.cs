@@ -15,6 +15,12 @@ namespace XtremeCommandBars
         [DispId(20)]
         [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
         public virtual extern void SetIconSize(int cx, int cy);
+        [DispId(1)]
+        public virtual extern bool ClearTypeTextQuality { [MethodImpl(MethodImplOptions.InternalCall), DispId(1)] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(1)] set; }
+        [DispId(2)]
+        public virtual extern XTPTabAppearanceStyle Appearance { [MethodImpl(MethodImplOptions.InternalCall), DispId(2)] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(2)] set; }
+        [DispId(3)]
+        public virtual extern stdole.StdFont Font { [MethodImpl(MethodImplOptions.InternalCall), DispId(3)] get; }
     }
 
     [ComImport, ClassInterface(ClassInterfaceType.None), Guid("e245c475-92f4-4af7-9231-f158d1a035c3")]

@@ -8,9 +8,9 @@ Partial Class AboutForm
         InfoLabel.ForeColor = Color.White
         InfoLabel.Text = StringCodec.Format("当前版本号：", New String() {AppUtilities.GetAppVersion()}) & ""
         If Now.Year > 2021 Then
-            InfoLabel.Text &= "" & AppHost.ApplicationInfo.Info.CompanyName & ""
+            InfoLabel.Text &= "" & My.Application.Info.CompanyName & ""
         Else
-            InfoLabel.Text &= "" & CStr(Now.Year) & "" & AppHost.ApplicationInfo.Info.CompanyName & ""
+            InfoLabel.Text &= "" & CStr(Now.Year) & "" & My.Application.Info.CompanyName & ""
         End If
         InfoLabel.Text &= ""
 

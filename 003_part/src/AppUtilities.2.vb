@@ -6,6 +6,7 @@ Imports Svg
 Partial Friend Module AppUtilities
 
     Private ReadOnly _defaultLabel As String
+    Private Const SvgPathId As String = "path"
 
     '===SVG image
 
@@ -232,6 +233,21 @@ Partial Friend Module AppUtilities
 
         Catch ex As Exception
             LogException(ex, StringPool.ResolveString("", 57548), "")
+        End Try
+    End Sub
+
+    Public Sub AdjustSvgStrokeWidth(element As SvgElement, strokeWidth As Single)
+        Try
+            element.StrokeWidth = New SvgUnit(strokeWidth)
+
+            If element.Children.Count > 0 Then
+                For Each child As SvgElement In element.Children
+                    AdjustSvgStrokeWidth(child, strokeWidth)
+                Next
+            End If
+
+        Catch ex As Exception
+            LogException(ex, "AdjustSvgStrokeWidth", "")
         End Try
     End Sub
 

@@ -104,6 +104,16 @@ Partial Module AppUtilities
     Public Sub ScaleForm(ByVal frm As Form, ByRef fontScale As Single) '#426
         ScaleFormToScreen(frm, fontScale, False) '#557
     End Sub
+    Private Sub ApplyControlFonts(ByVal frm As Form, ByVal controls As Control.ControlCollection)
+        For Each ctrl As Control In controls
+            If Not ctrl.Font.Equals(frm.Font) Then
+                Using uiFont As Font = CreateUiFont(ctrl.Font.Size, ctrl.Font.Style)
+                    ctrl.Font = New Font(uiFont.Name, ctrl.Font.Size, ctrl.Font.Style)
+                End Using
+            End If
+            ApplyControlFonts(frm, ctrl.Controls)
+        Next
+    End Sub
     Public Function CreateUiFont(size As Single, Optional style As FontStyle = FontStyle.Regular) As Font
         Dim scale As Single = 1 'size 基準がメイリオ 9pt である。#396
         If _baseDpi <> 0 Then scale = _baseDpi
@@ -363,5 +373,11 @@ Partial Module AppUtilities
             LogException(ex, "", "")
             EncryptString = Nothing
         End Try
+    End Function
+    Public Function ComputeMd5Hex(ByVal str As String) As String
+        Using md5 As System.Security.Cryptography.MD5 = System.Security.Cryptography.MD5.Create()
+            Dim hash() As Byte = md5.ComputeHash(System.Text.Encoding.UTF8.GetBytes(str))
+            Return BitConverter.ToString(hash).Replace("-", String.Empty).ToLower
+        End Using
     End Function
 End Module

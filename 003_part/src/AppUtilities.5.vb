@@ -15,6 +15,40 @@ Partial Module AppUtilities
     Private _enabledFlag As Boolean
 #End Region
 
+#Region "Types"
+    ''' <summary>
+    ''' TOKEN_INFORMATION_CLASS
+    ''' </summary>
+    Public Enum TokenInfoClass As Integer
+        TokenElevationType = 18
+    End Enum
+
+    ''' <summary>
+    ''' TOKEN_ELEVATION_TYPE
+    ''' </summary>
+    Public Enum ElevationType As Integer
+        TokenElevationTypeDefault = 1
+        TokenElevationTypeFull = 2
+        TokenElevationTypeLimited = 3
+    End Enum
+
+    ''' <summary>
+    ''' MONITOR_DPI_TYPE
+    ''' </summary>
+    Public Enum DpiType As Integer
+        Effective = 0
+    End Enum
+
+    ''' <summary>
+    ''' POINT
+    ''' </summary>
+    <StructLayout(LayoutKind.Sequential)>
+    Public Structure NativePoint
+        Public X As Integer
+        Public Y As Integer
+    End Structure
+#End Region
+
 #Region "Functions - ToolTip"
     ''' <summary>
     ''' Returns whether a text is a number or not.

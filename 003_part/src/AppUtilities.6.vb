@@ -128,6 +128,15 @@ Partial Module AppUtilities
         End Get
     End Property
 
+    Public Function GetOrCreateInstallId() As String
+        Dim installId As String = CStr(ReadRegistryValue("InstallId", String.Empty))
+        If installId = String.Empty Then
+            installId = System.Guid.NewGuid().ToString("N")
+            WriteRegistryValue("InstallId", installId)
+        End If
+        Return installId
+    End Function
+
     Public ReadOnly Property LicenseText() As String
         Get
             Return StringPool.ResolveString("", 63596) & LocalizationStore.GetCode(LocalizationStore.CurrentLanguage)
@@ -157,6 +166,17 @@ Partial Module AppUtilities
 #Region "Print Processing"
 
 #Region "Get/SetHdevmode Function"
+
+    ' The leading fields of DEVMODE (the system fills it with the wide characters).
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Unicode)>
+    Public Structure DeviceModeHeader
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=32)>
+        Public Slot01 As String ' dmDeviceName
+        Public Slot02 As Short ' dmSpecVersion
+        Public Slot03 As Short ' dmDriverVersion
+        Public Slot04 As Short ' dmSize
+        Public Slot05 As Short ' dmDriverExtra
+    End Structure
 
     Public Function ReadDevModeBytes(ByVal settings As PrinterSettings) As Byte()
 
@@ -400,6 +420,43 @@ Partial Module AppUtilities
         Private Declare Function GetProp Lib "user32.dll" Alias "GetPropA" (ByVal p0 As IntPtr, ByVal p1 As String) As Integer
 
         Public Event HoverRequested As HoverEventHandler
+        Public Event MessageReceived(sender As Object, e As WindowMessageEventArgs)
+
+        Public Delegate Sub HoverEventHandler(sender As Object, e As EventArgs)
+
+        Public Class WindowMessageEventArgs
+            Inherits EventArgs
+            Public ReadOnly Msg As Integer
+            Public ReadOnly LParam As IntPtr
+            Public Sub New(m As Message)
+                Msg = m.Msg
+                LParam = m.LParam
+            End Sub
+        End Class
+
+        Private Structure TrackMouseEventData
+            Public cbSize As Integer
+            Public dwFlags As Integer
+            Public hwndTrack As IntPtr
+            Public dwHoverTime As Integer
+        End Structure
+
+        Public Sub New(handle As IntPtr, messageIds As Integer())
+            _trackedIds = New List(Of Integer)(messageIds)
+            AssignHandle(handle)
+        End Sub
+
+        Protected Overrides Sub WndProc(ByRef m As Message)
+            If _trackedIds.Contains(m.Msg) Then
+                If m.Msg = WmMouseMove Then
+                    Dim tme As New TrackMouseEventData With {.dwFlags = TmeLeave, .hwndTrack = m.HWnd}
+                    tme.cbSize = Marshal.SizeOf(tme)
+                    TrackMouseEvent(tme)
+                End If
+                RaiseEvent MessageReceived(Me, New WindowMessageEventArgs(m))
+            End If
+            MyBase.WndProc(m)
+        End Sub
 
         Public Function TryAddTrackedId(ByVal id As Integer) As Boolean
 

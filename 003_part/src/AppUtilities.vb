@@ -3,12 +3,62 @@ Imports System.IO
 
 Partial Module AppUtilities
 #Region "Variables"
-    Private ReadOnly _companyProductName As String
+    Private ReadOnly _companyProductName As String = "Software\" & My.Application.Info.CompanyName & "\" & My.Application.Info.ProductName
 #Region "DPI scaling"
     Private _cachedDpiScale As Single
     Private _baseDpi As Single
     Private _activeDpiContext As DpiContext
 #End Region
+#Region "Log"
+    Private ReadOnly _logLock As New Object
+    ' Set to True to record texts that have no translation yet.
+    Public TraceSuppressed As Boolean = False
+#End Region
+#End Region
+#Region "Types"
+    <Flags()>
+    Public Enum DialogButtons
+        inf = 0
+        infOk = 1
+        OkCancel = 1
+        inf_YNC = 3
+        inf_YN = 4
+        YesNo = 4
+        Critical = &H10
+        [Error] = &H10
+        Question = &H20
+        Exclamation = &H30
+        Information = &H40
+    End Enum
+
+    ' The values of the printer status that the system's printer list reports.
+    Public Enum PrinterStatus
+        Other = 1
+        Unknown = 2
+        Idle = 3
+        Printing = 4
+        Warmup = 5
+        Stopped = 6
+        Offline = 7
+    End Enum
+
+    Public Structure OptionItem
+        Public Kind As PrinterStatus
+        Public Key As String
+        Public Value As String
+    End Structure
+
+    Public Structure FileIconInfo
+        Public Name As String
+        Public Path As String
+        Public Icon As Image
+        Public Description As String
+    End Structure
+
+    Public Enum ErrorCode
+        None = 0
+        ConPrintLogModule = 1
+    End Enum
 #End Region
 #Region "Functions"
 #Region "Registry functions"
@@ -130,6 +180,38 @@ Partial Module AppUtilities
 
         Catch ex As Exception
             LogException(ex, StringPool.ResolveString("", 61981), "")
+        End Try
+    End Sub
+#End Region
+#Region "Log functions"
+    Public Sub WriteLogEntry(eventType As TraceEventType, message As String)
+        Try
+            SyncLock _logLock
+                File.AppendAllText(Path.Combine(UserDataFolder, My.Application.Info.AssemblyName & ".log"), Now.ToString("yyyy-MM-dd HH:mm:ss") & vbTab & eventType.ToString & vbTab & message & Environment.NewLine)
+            End SyncLock
+        Catch
+        End Try
+    End Sub
+    Public Sub LogException(ex As Exception, text As String, detail As String)
+        WriteLogEntry(TraceEventType.Error, Trim(text & " " & detail) & Environment.NewLine & ex.ToString)
+    End Sub
+    Public Sub LogCode(code As ErrorCode, text As String)
+        WriteLogEntry(TraceEventType.Information, code.ToString & " " & text)
+    End Sub
+    Public Sub WriteLines(lines As String())
+        WriteLogEntry(TraceEventType.Verbose, String.Join(Environment.NewLine, lines))
+    End Sub
+    Public Sub Echo(text As String)
+        Console.WriteLine(text)
+    End Sub
+    Public Sub ClearDataSet(ByRef data As DataSet)
+        Try
+            If data Is Nothing Then Exit Sub
+            data.Clear()
+            data.Dispose()
+            data = Nothing
+        Catch ex As Exception
+            LogException(ex, "ClearDataSet", "")
         End Try
     End Sub
 #End Region
@@ -302,7 +384,7 @@ Partial Module AppUtilities
         Dim versionText As String = String.Empty
 
         Try
-            Dim appVersion As Version = AppHost.ApplicationInfo.Info.Version
+            Dim appVersion As Version = My.Application.Info.Version
             versionText = appVersion.Major.ToString(StringPool.ResolveString("", 63700)) + StringPool.ResolveString("", 60747) + appVersion.Minor.ToString(StringPool.ResolveString("", 60988)) + StringPool.ResolveString("", 60747) + appVersion.Build.ToString(StringPool.ResolveString("", 60988)) + StringPool.ResolveString("", 60710) + StringPool.ResolveString("", 58028).ToString + StringPool.ResolveString("", 60710) + appVersion.Revision.ToString(StringPool.ResolveString("", 62971))
             appVersion = Nothing
         Catch ex As Exception
@@ -352,5 +434,31 @@ Partial Module AppUtilities
             Return scale
         End Get
     End Property
+#End Region
+#Region "Native functions"
+    Private Declare Function AssocQueryString Lib "shlwapi.dll" Alias "AssocQueryStringA" (ByVal flags As Integer, ByVal str As Integer, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal pszAssoc As String, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal pszExtra As String, ByVal pszOut As System.Text.StringBuilder, ByRef pcchOut As UInteger) As Integer
+    Private Declare Function ExtractIconEx Lib "shell32.dll" Alias "ExtractIconExA" (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpszFile As String, ByVal nIconIndex As Integer, ByVal phiconLarge As IntPtr(), ByVal phiconSmall As IntPtr(), ByVal nIcons As Integer) As Integer
+    Private Declare Function memcmp Lib "msvcrt.dll" (ByVal b1 As Byte(), ByVal b2 As Byte(), ByVal count As IntPtr) As Integer
+    Private Declare Function GetTickCount64 Lib "Kernel32.dll" () As ULong
+    Private Declare Function GlobalLock Lib "Kernel32.dll" (ByVal hMem As IntPtr) As IntPtr
+    Private Declare Function GlobalUnlock Lib "Kernel32.dll" (ByVal hMem As IntPtr) As Integer
+    Private Declare Function GlobalFree Lib "Kernel32.dll" (ByVal hMem As IntPtr) As IntPtr
+    Private Declare Function GetTokenInformation Lib "advapi32.dll" (ByVal TokenHandle As IntPtr, ByVal TokenInformationClass As Integer, ByVal TokenInformation As IntPtr, ByVal TokenInformationLength As Integer, ByRef ReturnLength As Integer) As Boolean
+    Private Declare Function WindowFromPoint Lib "user32.dll" (ByVal point As Point) As IntPtr
+    Private Declare Function GetWindowLong Lib "user32.dll" Alias "GetWindowLongW" (ByVal hWnd As IntPtr, ByVal nIndex As Integer) As Integer
+    Private Declare Function GetWindow Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal uCmd As Integer) As IntPtr
+    Private Declare Function GetClassName Lib "user32.dll" Alias "GetClassNameA" (ByVal hWnd As IntPtr, ByVal lpClassName As System.Text.StringBuilder, ByVal nMaxCount As Integer) As Integer
+    Private Declare Function MonitorFromPoint Lib "user32.dll" (ByVal pt As NativePoint, ByVal dwFlags As Integer) As IntPtr
+    Private Declare Function GetDpiForMonitor Lib "shcore.dll" (ByVal hmonitor As IntPtr, ByVal dpiType As Integer, ByRef dpiX As UInteger, ByRef dpiY As UInteger) As Integer
+    Private Declare Function GetWindowDC Lib "user32.dll" (ByVal hWnd As IntPtr) As IntPtr
+    Private Declare Function GetWindowRect Lib "user32.dll" (ByVal hWnd As IntPtr, ByRef lpRect As NativeRect) As Integer
+    Private Declare Function ReleaseDC Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal hDC As IntPtr) As Integer
+    Private Declare Function CreateCompatibleDC Lib "gdi32.dll" (ByVal hdc As IntPtr) As IntPtr
+    Private Declare Function CreateCompatibleBitmap Lib "gdi32.dll" (ByVal hdc As IntPtr, ByVal nWidth As Integer, ByVal nHeight As Integer) As IntPtr
+    Private Declare Function SelectObject Lib "gdi32.dll" (ByVal hdc As IntPtr, ByVal hgdiobj As IntPtr) As IntPtr
+    Private Declare Function BitBlt Lib "gdi32.dll" (ByVal hdc As IntPtr, ByVal nXDest As Integer, ByVal nYDest As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal hdcSrc As IntPtr, ByVal nXSrc As Integer, ByVal nYSrc As Integer, ByVal dwRop As Integer) As Boolean
+    Private Declare Function DeleteDC Lib "gdi32.dll" (ByVal hdc As IntPtr) As Boolean
+    Private Declare Function DeleteObject Lib "gdi32.dll" (ByVal hObject As IntPtr) As Boolean
+    Private Declare Function DeviceCapabilitiesA Lib "winspool.drv" (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal pDevice As String, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal pPort As String, ByVal fwCapability As Short, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal pOutput As String, ByVal pDevMode As IntPtr) As Integer
 #End Region
 End Module

@@ -687,6 +687,11 @@ Module LocalizationStore
         Language24 = 24
         Language25 = 25
         Language26 = 26
+        JAJP = Language02
+        ZHCN = Language03
+        ZHHK = Language15
+        ZHTW = Language04
+        KOKR = Language05
     End Enum
 
     Public Structure LanguageInfo

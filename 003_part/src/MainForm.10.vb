@@ -189,19 +189,19 @@ Partial Friend Class MainForm
             Me._tlpWelcome.Location = New Point(CInt((Me._pnlClient.ClientSize.Width - Me._tlpWelcome.Width) / 2), CInt((Me._pnlClient.Height - Me._tlpWelcome.Height) / 2))
             Me._tlpWelcome.Visible = Me._documents.Count = 0
 
-            Me._emptyHint.Location = New Point(CInt((Me.ClientSize.Width - Me._emptyHint.Width) / 2), CInt((Me._pnlClient.Height - Me._emptyHint.Height) / 2))
+            Me._tlpMessage.Location = New Point(CInt((Me.ClientSize.Width - Me._tlpMessage.Width) / 2), CInt((Me._pnlClient.Height - Me._tlpMessage.Height) / 2))
         Catch ex As Exception
             AppUtilities.LogException(ex, "显示空素材内容出错！", "")
         End Try
 
     End Sub
 
-    Private Sub OnDocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs)
+    Private Sub OnDocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles _wbWelcome.DocumentCompleted
 
         _browserReady = True
     End Sub
 
-    Private Sub OnWebBrowserNavigating(sender As Object, e As WebBrowserNavigatingEventArgs)
+    Private Sub OnWebBrowserNavigating(sender As Object, e As WebBrowserNavigatingEventArgs) Handles _wbWelcome.Navigating
 
         Try
 
@@ -253,7 +253,7 @@ Partial Friend Class MainForm
 
     End Sub
 
-    Private Sub OnLinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub OnLinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles _lnkWelcomeBottom.LinkClicked
 
         Process.Start(AppUtilities.HelpLinkText)
     End Sub

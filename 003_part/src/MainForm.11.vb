@@ -20,7 +20,7 @@ Partial Friend Class MainForm
 #End Region
 
 #Region "Update"
-    Private Sub OnVersionCheckCompleted(ByVal sender As Object, ByVal e As DownloadStringCompletedEventArgs) Handles VersionWebClient.DownloadStringCompleted
+    Private Sub OnVersionCheckCompleted(ByVal sender As Object, ByVal e As DownloadStringCompletedEventArgs) Handles UpdateWebClient.DownloadStringCompleted
         Try
             While Me.Enabled = False
                 Application.DoEvents()
@@ -66,12 +66,12 @@ Partial Friend Class MainForm
             End If
 
             Dim remoteVersion As String = lines(1).Replace(StringPool.ResolveString("VERSION=", 60329), String.Empty)
-            Dim currentMajor As String = FormatVersion(AppHost.ApplicationInfo.Info.Version.ToString, False)
+            Dim currentMajor As String = FormatVersion(My.Application.Info.Version.ToString, False)
             Dim remoteMajor As String = FormatVersion(remoteVersion, False)
             Dim currentFull As String = String.Empty
             Dim remoteFull As String = String.Empty
             If _isSilent = False Then
-                currentFull = FormatVersion(AppHost.ApplicationInfo.Info.Version.ToString, True)
+                currentFull = FormatVersion(My.Application.Info.Version.ToString, True)
                 remoteFull = FormatVersion(remoteVersion, True)
             End If
 
@@ -214,15 +214,15 @@ Partial Friend Class MainForm
                 Return
             End If
 
-            If Me.DocumentTabs.TabCount = 0 Then
+            If Me._tabDocuments.TabCount = 0 Then
                 Return
             End If
 
-            If Me.DocumentTabs.SelectedTab Is Nothing Then
+            If Me._tabDocuments.SelectedTab Is Nothing Then
                 Return
             End If
 
-            If Me.DocumentTabs.SelectedTab.Tag <> document.FilePath Then
+            If Me._tabDocuments.SelectedTab.Tag <> document.FilePath Then
                 Return
             End If
 
@@ -245,7 +245,7 @@ Partial Friend Class MainForm
             End If
 
             document.ApplyPendingZoom()
-            Me.DocumentTabs.SelectedTab.Refresh()
+            Me._tabDocuments.SelectedTab.Refresh()
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("ProgressTab", 58701), "")
         End Try
@@ -299,7 +299,7 @@ Partial Friend Class MainForm
 
     Private Sub NavigatePage(ByVal action As NavigationAction, Optional ByVal pageNumber As Integer = 0)
         Try
-            If Me.DocumentTabs.SelectedTab Is Nothing Then
+            If Me._tabDocuments.SelectedTab Is Nothing Then
                 Return
             End If
 
@@ -354,20 +354,20 @@ Partial Friend Class MainForm
             Me.UpdatePageControls()
 
             If Not ((targetPage >= document.FirstRow) AndAlso (targetPage <= document.FirstPage)) Then
-                Me.DocumentTabs.SelectedTab.VerticalScroll.Value = document._pageBounds((targetPage - 1)).Top - Me._delayMilliseconds
-                Me.DocumentTabs.SelectedTab.PerformLayout()
+                Me._tabDocuments.SelectedTab.VerticalScroll.Value = document._pageBounds((targetPage - 1)).Top - Me._delayMilliseconds
+                Me._tabDocuments.SelectedTab.PerformLayout()
             End If
-            Me.DocumentTabs.SelectedTab.Refresh()
+            Me._tabDocuments.SelectedTab.Refresh()
 
             If action > NavigationAction.Number Then
-                Me.DocumentTabs.SelectedTab.Focus()
+                Me._tabDocuments.SelectedTab.Focus()
             End If
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("GoToWhatSort", 60336), "")
         End Try
     End Sub
 
-    Private Sub OnPageNumberChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _txtPage.ValueChanged
+    Private Sub OnPageNumberChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _txtPage.DelayedTextChanged
         Try
             Dim pageNumber As Integer = CInt(Val(Me._txtPage.Text))
 
@@ -421,8 +421,8 @@ Partial Friend Class MainForm
                 Return
             End If
 
-            Me.StatusLabel.Text = message
-            Me.StatusLabel.Refresh()
+            Me._lblMessage.Text = message
+            Me._lblMessage.Refresh()
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("ShowLoadingText", 61661), "")
         End Try

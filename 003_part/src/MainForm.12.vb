@@ -7,25 +7,25 @@ Partial Friend Class MainForm
     Private Sub ShowLoadingOverlay(imageData As Byte(), title As String)
         Try
             'Block input of labels and disable navigation
-            laybLoading.BackColor = RecordHelpers.BrushPalette.PaintTools.OverlayColor
+            _tlpMessage.BackColor = RecordHelpers.BrushPalette.PaintTools.OverlayColor
 
             'Set label image
-            phlPicture.Image = AppUtilities.LoadImage(imageData, RotateFlipType.RotateNoneFlipNone, New Size(ImageHelpers.ScaleAndRound(64), ImageHelpers.ScaleAndRound(64)), Nothing, True, 0.0F)
+            _picMessage.Image = AppUtilities.LoadImage(imageData, RotateFlipType.RotateNoneFlipNone, New Size(ImageHelpers.ScaleAndRound(64), ImageHelpers.ScaleAndRound(64)), Nothing, True, 0.0F)
 
             'Set title text
-            lblTitle.Text = title
-            lblTitle.ForeColor = Color.White
+            _lblMessage.Text = title
+            _lblMessage.ForeColor = Color.White
 
             'Disable label form controls
             _tlpWelcome.Enabled = False
-            laybLabel.Enabled = False
+            _tabDocuments.Enabled = False
             DirectCast(_cmbRibbon, AxHost).Enabled = False
 
             'Enable and bring to the front
-            laybLoading.Visible = True
-            laybLoading.BringToFront()
-            laybLoading.Refresh()
-            AppHost.ApplicationInfo.DoEvents()
+            _tlpMessage.Visible = True
+            _tlpMessage.BringToFront()
+            _tlpMessage.Refresh()
+            My.Application.DoEvents()
 
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("Method=pLockTables", 63414), "")
@@ -43,12 +43,12 @@ Partial Friend Class MainForm
 
             'Reenable the label form controls
             _tlpWelcome.Enabled = True
-            laybLabel.Enabled = True
+            _tabDocuments.Enabled = True
 
             'Reenable the navigation area, and send overlay to back
             DirectCast(_cmbRibbon, AxHost).Enabled = True
-            laybLoading.SendToBack()
-            laybLoading.Visible = True
+            _tlpMessage.SendToBack()
+            _tlpMessage.Visible = True
 
             'Indicate that lock has been turned off
             _isStatusVisible = False
@@ -80,7 +80,7 @@ Partial Friend Class MainForm
             html = html.Replace(StringPool.ResolveString("Method=[Module], Tag=15", 63185), My.Resources.StringResource1)
 
             'Add web page to the browser
-            ctr_docPrintPreview.DocumentText = html
+            _wbSidebar.DocumentText = html
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("Method=pHelpReadMissing", 60687), "")
         End Try
@@ -187,7 +187,7 @@ Partial Friend Class MainForm
 
             'Activate the element that was stored for this stage
             If elementId <> String.Empty Then
-                Dim element As HtmlElement = ctr_docPrintPreview.Document.GetElementById(elementId)
+                Dim element As HtmlElement = _wbSidebar.Document.GetElementById(elementId)
                 If Not element Is Nothing Then
                     element.InvokeMember(StringPool.ResolveString("", 57509))
                 End If
@@ -201,7 +201,7 @@ Partial Friend Class MainForm
     Private Sub BuildDetailsHtml(document As PrintLayout)
         Try
             'Select the html field that is to receive the data
-            Dim dataElement As HtmlElement = ctr_docPrintPreview.Document.GetElementById(StringPool.ResolveString("Tag=DATA", 61520))
+            Dim dataElement As HtmlElement = _wbSidebar.Document.GetElementById(StringPool.ResolveString("Tag=DATA", 61520))
             If dataElement Is Nothing Then Exit Sub
 
             'Exit if no document is specified
@@ -339,6 +339,80 @@ Partial Friend Class MainForm
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("Method=pGenerateFields2", 61482), "")
         End Try
+    End Sub
+
+    Private Enum RowStyle
+        Normal
+        Header
+        Middle
+        Last
+    End Enum
+
+    ''' <summary>
+    ''' Sets the text and the tooltip of an element of the side panel
+    ''' </summary>
+    Private Sub SetElementTexts(elementId As String, text As String, tip As String)
+        Try
+            Dim element As HtmlElement = _wbSidebar.Document.GetElementById(elementId)
+            If element Is Nothing Then Exit Sub
+
+            If text <> String.Empty Then element.InnerText = text
+            If tip <> String.Empty Then element.SetAttribute("title", tip)
+        Catch ex As Exception
+            AppUtilities.LogException(ex, "SetElementTexts", "")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Shows the header values that every stage has
+    ''' </summary>
+    Private Sub UpdateSystemFields(document As PrintLayout)
+        With document.Info
+            SetElementTexts(StringPool.ResolveString("Key=ID", 60230), .Guid, String.Empty)
+            SetElementTexts(StringPool.ResolveString("Key=No", 62520), CStr(.ReferenceNumber), String.Empty)
+            SetElementTexts(StringPool.ResolveString("Key=Date_Act", 60826), .RecordDate.ToString(_culture), String.Empty)
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Shows the fields of a landscape form
+    ''' </summary>
+    Private Sub ShowLandscapeFields(document As PrintLayout)
+        With document.Info
+            SetElementTexts(StringPool.ResolveString("Key=Workplace", 60825), .Caption, String.Empty)
+            SetElementTexts(StringPool.ResolveString("Key=Table", 61604), .Label, String.Empty)
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Shows the fields of a form
+    ''' </summary>
+    Private Sub ShowFormFields(document As PrintLayout)
+        With document.Info
+            SetElementTexts(StringPool.ResolveString("Tag=label1", 62334), .DisplayTitle, String.Empty)
+            SetElementTexts(StringPool.ResolveString("Tag=label2", 63301), .Comment, String.Empty)
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Appends a row of a caption and its value to the html of the side panel
+    ''' </summary>
+    Private Sub AppendRow(html As StringBuilder, caption As String, value As String, style As RowStyle)
+        html.Append("<tr class=""" & style.ToString().ToLowerInvariant() & """><td>")
+        html.Append(Net.WebUtility.HtmlEncode(caption))
+        html.Append("</td><td>")
+        html.Append(Net.WebUtility.HtmlEncode(value))
+        html.Append("</td></tr>")
+    End Sub
+
+    ''' <summary>
+    ''' Appends the rows that every element has: its class and its sign
+    ''' </summary>
+    Private Sub AppendCommonRows(document As PrintLayout, html As StringBuilder, isLast As Boolean)
+        With document.Info
+            AppendRow(html, StringCodec.Format("Class"), RecordHelpers.FormatClassification(.ItemClass), RowStyle.Middle)
+            AppendRow(html, StringCodec.Format("Sign"), RecordHelpers.FormatSign(.SignState), If(isLast, RowStyle.Last, RowStyle.Middle))
+        End With
     End Sub
 
 End Class

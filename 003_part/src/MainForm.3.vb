@@ -121,7 +121,7 @@ Partial Friend Class MainForm
             layout._pageBounds.Clear()
             layout.Zoom = zoom
 
-            DocumentTabs.SelectedTab.Refresh()
+            _tabDocuments.SelectedTab.Refresh()
 
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 61069), "")
@@ -141,7 +141,7 @@ Partial Friend Class MainForm
             If layout Is Nothing Then Return zoom
             If mode < RecordHelpers.Unit.FitLabel OrElse mode > RecordHelpers.Unit.FitWidth Then Return zoom
 
-            Dim tab As TabPage = DocumentTabs.SelectedTab
+            Dim tab As TabPage = _tabDocuments.SelectedTab
             If tab Is Nothing Then Return zoom
 
             Dim contentSize As Size = Size.Empty

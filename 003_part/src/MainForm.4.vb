@@ -20,6 +20,59 @@ Partial Class MainForm
         Return newGroup
     End Function
 
+    ''' <summary>
+    ''' Builds the tab, the groups and the controls of the ribbon
+    ''' </summary>
+    Private Sub BuildRibbon()
+        Dim groups As Integer()() = {
+            New Integer() {31000, 31100, 31200, 31400},
+            New Integer() {32000, 32200, 32201, 32202, 32203},
+            New Integer() {33000, 33100, 33101, 33102, 33103, 33104, 33105},
+            New Integer() {34000, 34100, 34200, 34300, 34400, 34500, 34600},
+            New Integer() {35000, 35100}}
+        Dim tab As RibbonTab = CreateTab(30000, 0)
+
+        For groupIndex As Integer = 0 To groups.Length - 1
+            Dim group As RibbonGroup = CreateGroup(tab, groupIndex)
+            group.Id = groups(groupIndex)(0)
+
+            For index As Integer = 1 To groups(groupIndex).Length - 1
+                Dim id As Integer = groups(groupIndex)(index)
+                Dim type As XTPControlType = XTPControlType.xtpControlButton
+                Select Case id
+                    Case 31200, 34200
+                        type = XTPControlType.xtpControlPopup
+                    Case 33104
+                        type = XTPControlType.xtpControlLabel
+                    Case 33105
+                        type = XTPControlType.xtpControlCustom
+                End Select
+
+                Dim control As CommandBarControl = group.Controls.Add(type, id, String.Empty)
+                Select Case id
+                    Case 31100, 31200, 31400, 32200, 34100, 34200, 34300, 35100
+                        control.Style = XTPButtonStyle.xtpButtonIconAndCaptionBelow
+                    Case 33100 To 33103
+                        control.Style = XTPButtonStyle.xtpButtonIcon
+                    Case Else
+                        control.Style = XTPButtonStyle.xtpButtonIconAndCaption
+                End Select
+
+                If type = XTPControlType.xtpControlPopup Then
+                    Dim popupBar As CommandBar = CType(control, CommandBarPopup).CommandBar
+                    popupBar.BarID = id + 1
+                    If id = 34200 Then
+                        For Each language As KeyValuePair(Of String, LocalizationStore.LanguageInfo) In LocalizationStore.Languages
+                            If language.Value.Id >= LocalizationStore.LanguageId.English Then
+                                popupBar.Controls.Add(XTPControlType.xtpControlButton, 34202 + CInt(language.Value.Id), language.Value.Key)
+                            End If
+                        Next
+                    End If
+                End If
+            Next
+        Next
+    End Sub
+
     Private Sub LoadIcons(icons As ImageManagerIcons)
         Try
             With icons
@@ -177,8 +230,8 @@ Partial Class MainForm
                 End If
 
 
-                If tabControl.TabPages.Count Then
-                    Dim selTab = Me.tabControl.SelectedTab
+                If _tabDocuments.TabPages.Count Then
+                    Dim selTab = Me._tabDocuments.SelectedTab
 
                     If selTab IsNot Nothing Then
                         Dim disp = StringPool.ResolveString("[", 61355) & AppUtilities.EllipsizeText(CStr(selTab.Tag), fontSize400, print_font, False) & StringPool.ResolveString("]", 61355)
@@ -188,7 +241,7 @@ Partial Class MainForm
                         oCcom.TooltipText = String.Empty
                         oCcom.BeginGroup = True
                     End If
-                    If tabControl.TabPages.Count > 1 Then
+                    If _tabDocuments.TabPages.Count > 1 Then
                         oCcom = cbar.Controls.Add(XTPControlType.xtpControlButton, 31301,
                                                   StringCodec.Format(StringPool.ResolveString("menu_export_images", 60221)))
                         oCcom.Style = XTPButtonStyle.xtpButtonIconAndCaption

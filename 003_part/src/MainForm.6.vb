@@ -315,9 +315,9 @@ Partial Friend Class MainForm
     Private Function AddDocumentTab(ByVal index As String) As TabPage
         AddDocumentTab = Nothing
         Try
-            tabControlDocument.TabPages.Add(BuildTabTitle(index))
+            _tabDocuments.TabPages.Add(BuildTabTitle(index))
 
-            AddDocumentTab = tabControlDocument.TabPages.Item(tabControlDocument.TabCount - 1)
+            AddDocumentTab = _tabDocuments.TabPages.Item(_tabDocuments.TabCount - 1)
             AddDocumentTab.Tag = index
             AddDocumentTab.BackColor = System.Drawing.SystemColors.Window
             AddDocumentTab.ToolTipText = index
@@ -358,7 +358,7 @@ Partial Friend Class MainForm
                         ApplyDocumentMode(rDoc)
                         PromoteRecentFile(filepath)
 
-                        tabControlDocument.Visible = True
+                        _tabDocuments.Visible = True
 
                         My.Application.DoEvents()
 
@@ -392,7 +392,7 @@ Partial Friend Class MainForm
                 UpdatePageControls()
                 _isBulkClosing = False
                 UpdatePreview()
-                tabControlDocument.SelectedTab.Refresh()
+                _tabDocuments.SelectedTab.Refresh()
             End If
         Catch ex As Exception
             AppUtilities.ShowMessage(Me, ex.Message, AppUtilities.DialogButtons.Error)

@@ -31,9 +31,9 @@ Partial Friend Class MainForm
             End If
             Dim info As New FileInfo(path)
             Dim baseName As String = info.Name.Substring(0, info.Name.Length - info.Extension.Length)
-            Dim shortName As String = AppUtilities.EllipsizeText(baseName, ImageHelpers.ScaleAndRound(200), DocumentTabs.Font, True)
+            Dim shortName As String = AppUtilities.EllipsizeText(baseName, ImageHelpers.ScaleAndRound(200), _tabDocuments.Font, True)
             If shortName = baseName Then
-                While TextRenderer.MeasureText(shortName, DocumentTabs.Font, New Size(ImageHelpers.ScaleAndRound(200), 0), TextFormatFlags.SingleLine).Width < 100
+                While TextRenderer.MeasureText(shortName, _tabDocuments.Font, New Size(ImageHelpers.ScaleAndRound(200), 0), TextFormatFlags.SingleLine).Width < 100
                     shortName = shortName & StringPool.ResolveString("", 60710)
                 End While
             End If
@@ -64,10 +64,10 @@ Partial Friend Class MainForm
             PromoteRecentFile(path)
             UpdateRibbonControls()
             UpdatePageControls()
-            If DocumentTabs.TabCount = 1 Then
+            If _tabDocuments.TabCount = 1 Then
                 UpdatePreview()
             End If
-            DocumentTabs.SelectedTab.Refresh()
+            _tabDocuments.SelectedTab.Refresh()
         Catch ex As Exception
             AppUtilities.ShowMessage(Me, ex.Message, AppUtilities.DialogButtons.Critical)
             AppUtilities.LogException(ex, StringPool.ResolveString("", 59321), "")
@@ -85,7 +85,7 @@ Partial Friend Class MainForm
                 AppUtilities.WriteRegistryValue(key, value)
             Next
             UpdateRibbonControls()
-            AppHost.ApplicationInfo.DoEvents()
+            My.Application.DoEvents()
             LoadAboutContent()
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 63322), "")
@@ -186,7 +186,7 @@ Partial Friend Class MainForm
                 End If
             Next
             If Not hasItems Then
-                If DocumentTabs.TabPages.Count <> 0 Then
+                If _tabDocuments.TabPages.Count <> 0 Then
                     hasItems = True
                 End If
             End If
@@ -246,8 +246,8 @@ Partial Friend Class MainForm
         Get
             Dim layout As PrintLayout = Nothing
             Try
-                If DocumentTabs.TabCount > 0 AndAlso DocumentTabs.SelectedTab IsNot Nothing AndAlso _documents IsNot Nothing AndAlso _documents.ContainsKey(CStr(DocumentTabs.SelectedTab.Tag)) Then
-                    layout = _documents(CStr(DocumentTabs.SelectedTab.Tag))
+                If _tabDocuments.TabCount > 0 AndAlso _tabDocuments.SelectedTab IsNot Nothing AndAlso _documents IsNot Nothing AndAlso _documents.ContainsKey(CStr(_tabDocuments.SelectedTab.Tag)) Then
+                    layout = _documents(CStr(_tabDocuments.SelectedTab.Tag))
                 End If
             Catch ex As Exception
                 AppUtilities.LogException(ex, StringPool.ResolveString("", 60230), "")
@@ -260,26 +260,26 @@ Partial Friend Class MainForm
         Try
             Dim found As Boolean = False
             If tag <> String.Empty Then
-                For Each page As TabPage In DocumentTabs.TabPages
+                For Each page As TabPage In _tabDocuments.TabPages
                     If page.Tag = tag Then
                         found = True
                         page.Select()
-                        DocumentTabs.SelectTab(page)
+                        _tabDocuments.SelectTab(page)
                         Exit For
                     End If
                 Next
             End If
-            DocumentTabs.Visible = found
+            _tabDocuments.Visible = found
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 61566), "")
         End Try
     End Sub
 
-    Private Sub SyncHeaderVisibility(sender As Object, e As EventArgs)
-        DocumentTabsHeader.Visible = DocumentTabs.Visible
+    Private Sub SyncHeaderVisibility(sender As Object, e As EventArgs) Handles _tabDocuments.VisibleChanged
+        _wbSidebar.Visible = _tabDocuments.Visible
     End Sub
 
-    Private Sub DrawTabItem(sender As Object, e As DrawItemEventArgs)
+    Private Sub DrawTabItem(sender As Object, e As DrawItemEventArgs) Handles _tabDocuments.DrawItem
         Try
             If _highlightIcon Is Nothing Then
                 Return
@@ -291,14 +291,14 @@ Partial Friend Class MainForm
             Else
                 e.Graphics.FillRectangle(SystemBrushes.ButtonFace, tabBounds)
             End If
-            Dim leftGap As New Rectangle(0, e.Bounds.Bottom + ImageHelpers.ScaleAndRound(2), ImageHelpers.ScaleAndRound(4), DocumentTabs.Height)
-            Dim rightGap As New Rectangle(DocumentTabs.Width - ImageHelpers.ScaleAndRound(4), e.Bounds.Bottom + ImageHelpers.ScaleAndRound(2), ImageHelpers.ScaleAndRound(4), DocumentTabs.Height)
+            Dim leftGap As New Rectangle(0, e.Bounds.Bottom + ImageHelpers.ScaleAndRound(2), ImageHelpers.ScaleAndRound(4), _tabDocuments.Height)
+            Dim rightGap As New Rectangle(_tabDocuments.Width - ImageHelpers.ScaleAndRound(4), e.Bounds.Bottom + ImageHelpers.ScaleAndRound(2), ImageHelpers.ScaleAndRound(4), _tabDocuments.Height)
             Dim topBand As Rectangle = Rectangle.Empty
-            Dim bottomBand As New Rectangle(0, DocumentTabs.Height - ImageHelpers.ScaleAndRound(4), DocumentTabs.Width, ImageHelpers.ScaleAndRound(4))
-            If DocumentTabs.TabPages.Count = 1 Then
-                topBand = New Rectangle(0, e.Bounds.Bottom - ImageHelpers.ScaleAndRound(2), DocumentTabs.Width, ImageHelpers.ScaleAndRound(20))
+            Dim bottomBand As New Rectangle(0, _tabDocuments.Height - ImageHelpers.ScaleAndRound(4), _tabDocuments.Width, ImageHelpers.ScaleAndRound(4))
+            If _tabDocuments.TabPages.Count = 1 Then
+                topBand = New Rectangle(0, e.Bounds.Bottom - ImageHelpers.ScaleAndRound(2), _tabDocuments.Width, ImageHelpers.ScaleAndRound(20))
             Else
-                topBand = New Rectangle(0, e.Bounds.Bottom + ImageHelpers.ScaleAndRound(2), DocumentTabs.Width, ImageHelpers.ScaleAndRound(20))
+                topBand = New Rectangle(0, e.Bounds.Bottom + ImageHelpers.ScaleAndRound(2), _tabDocuments.Width, ImageHelpers.ScaleAndRound(20))
             End If
             e.Graphics.FillRectangle(SystemBrushes.Window, leftGap)
             e.Graphics.FillRectangle(SystemBrushes.Window, rightGap)
@@ -310,7 +310,7 @@ Partial Friend Class MainForm
                 format.Alignment = StringAlignment.Near
                 textBounds = e.Bounds
                 textBounds.Offset(ImageHelpers.ScaleAndRound(4), 0)
-                e.Graphics.DrawString(DocumentTabs.TabPages(e.Index).Text, e.Font, RecordHelpers.BrushPalette.Slate.Brush, textBounds, format)
+                e.Graphics.DrawString(_tabDocuments.TabPages(e.Index).Text, e.Font, RecordHelpers.BrushPalette.Slate.Brush, textBounds, format)
             End Using
             Dim icon As Image = Nothing
             If (e.State And DrawItemState.Selected) <> 0 Then
@@ -318,19 +318,19 @@ Partial Friend Class MainForm
             Else
                 icon = _iconHover
             End If
-            If DocumentTabs.TabPages(e.Index).Tag = _appliedHoverKey Then
+            If _tabDocuments.TabPages(e.Index).Tag = _appliedHoverKey Then
                 icon = _highlightIcon
             End If
             Dim iconLocation As New Point(e.Bounds.Right - icon.Width - ImageHelpers.ScaleAndRound(4), CInt(e.Bounds.Top + (e.Bounds.Height - icon.Height) / 2))
             e.Graphics.DrawImageUnscaled(icon, iconLocation)
             Dim iconBounds As New Rectangle(iconLocation, icon.Size)
-            Dim key As String = CStr(DocumentTabs.TabPages(e.Index).Tag)
+            Dim key As String = CStr(_tabDocuments.TabPages(e.Index).Tag)
             If Not _documents.ContainsKey(key) Then
                 Return
             End If
             _documents(key).Bounds = iconBounds
             If (e.State And DrawItemState.Selected) <> 0 Then
-                Dim pageBounds As Rectangle = DocumentTabs.TabPages(e.Index).Bounds
+                Dim pageBounds As Rectangle = _tabDocuments.TabPages(e.Index).Bounds
                 pageBounds.Inflate(1, 1)
                 e.Graphics.DrawRectangle(RecordHelpers.BrushPalette.Linen.Pen, pageBounds)
             End If

@@ -14,7 +14,7 @@ Partial Friend Class MainForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub UpdateHoverCursor(sender As Object, e As MouseEventArgs)
+    Private Sub UpdateHoverCursor(sender As Object, e As MouseEventArgs) Handles _tabDocuments.MouseMove
 
         Try
 
@@ -31,11 +31,11 @@ Partial Friend Class MainForm
             End If
             If Me._appliedHoverKey <> _currentPageUrl Then
                 Me._appliedHoverKey = Me._currentPageUrl
-                Me.cfd.Refresh()
+                Me._tabDocuments.Refresh()
             End If
 
-            If Not Me.cfd.Cursor.Equals(newCursor) Then
-                Me.cfd.Cursor = newCursor
+            If Not Me._tabDocuments.Cursor.Equals(newCursor) Then
+                Me._tabDocuments.Cursor = newCursor
             End If
 
         Catch ex As System.Exception
@@ -49,14 +49,14 @@ Partial Friend Class MainForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub ResetHoverCursor(sender As Object, e As EventArgs)
+    Private Sub ResetHoverCursor(sender As Object, e As EventArgs) Handles _tabDocuments.MouseLeave
 
         Try
             Dim defaultCursor As Cursor = Cursors.Default
-            Me.cfd.Cursor = defaultCursor
+            Me._tabDocuments.Cursor = defaultCursor
             If Me._appliedHoverKey <> String.Empty Then
                 Me._appliedHoverKey = String.Empty
-                Me.cfd.Refresh()
+                Me._tabDocuments.Refresh()
             End If
         Catch ex As System.Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 62855), "")
@@ -106,7 +106,7 @@ Partial Friend Class MainForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub CloseEntryOnClick(sender As Object, e As MouseEventArgs)
+    Private Sub CloseEntryOnClick(sender As Object, e As MouseEventArgs) Handles _tabDocuments.MouseClick
         Dim clickedEntry As PrintLayout
         Try
             clickedEntry = Me.FindEntryAt(e.Location)
@@ -130,7 +130,7 @@ Partial Friend Class MainForm
             Dim documents As Dictionary(Of String, PrintLayout) = Me._documents
             If documents.Count = 0 Then Return
             If onlySelected Then
-                Dim selectedPage As TabPage = Me.cfd.SelectedTab
+                Dim selectedPage As TabPage = Me._tabDocuments.SelectedTab
                 If selectedPage Is Nothing Then Return
                 Dim key As String = CStr(selectedPage.Tag)
                 If key = String.Empty Then Return
@@ -171,10 +171,10 @@ Partial Friend Class MainForm
             Dim found As Boolean = False
             Dim selectedIndex As Integer = 0
 
-            For i As Integer = 0 To Me.cfd.TabPages.Count - 1
-                Dim page As TabPage = Me.cfd.TabPages(i)
+            For i As Integer = 0 To Me._tabDocuments.TabPages.Count - 1
+                Dim page As TabPage = Me._tabDocuments.TabPages(i)
                 If page.Tag = entry.FilePath Then
-                    If Me.cfd.SelectedTab Is page Then
+                    If Me._tabDocuments.SelectedTab Is page Then
                         selectedIndex = i
                     Else
                         selectedIndex = -1
@@ -183,7 +183,7 @@ Partial Friend Class MainForm
                     RemoveHandler page.Scroll, AddressOf OnTabScrolled
                     RemoveHandler page.MouseMove, AddressOf UpdateTooltip
                     RemoveHandler page.MouseWheel, AddressOf OnMouseWheel
-                    Me.cfd.TabPages.Remove(page)
+                    Me._tabDocuments.TabPages.Remove(page)
                     found = True
                     Exit For
                 End If
@@ -196,15 +196,15 @@ Partial Friend Class MainForm
             AppUtilities.DisposeAndNull(entry)
             Me._currentPageUrl = String.Empty
 
-            If Me.cfd.TabPages.Count <> 0 Then
+            If Me._tabDocuments.TabPages.Count <> 0 Then
                 If selectedIndex = 0 Then
-                    Me.cfd.SelectTab(Me.cfd.TabPages(0))
+                    Me._tabDocuments.SelectTab(Me._tabDocuments.TabPages(0))
                 ElseIf selectedIndex > 0 Then
-                    Me.cfd.SelectTab(Me.cfd.TabPages(selectedIndex - 1))
+                    Me._tabDocuments.SelectTab(Me._tabDocuments.TabPages(selectedIndex - 1))
                 End If
             Else
                 Me.LoadAboutContent()
-                Me.cfd.Visible = False
+                Me._tabDocuments.Visible = False
                 Me.UpdateStatusPanes()
                 Me.UpdatePageControls()
                 Me.UpdatePrinterTooltip()
@@ -224,7 +224,7 @@ Partial Friend Class MainForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub CancelTabSelection(sender As Object, e As TabControlCancelEventArgs)
+    Private Sub CancelTabSelection(sender As Object, e As TabControlCancelEventArgs) Handles _tabDocuments.Selecting
 
         Try
 
@@ -241,7 +241,7 @@ Partial Friend Class MainForm
 #Region "Display rendering"
 
 
-    Private Sub RebuildTabs(sender As Object, e As EventArgs)
+    Private Sub RebuildTabs(sender As Object, e As EventArgs) Handles _tabDocuments.SelectedIndexChanged
 
         Try
             Me.UpdateStatusPanes()
@@ -287,10 +287,10 @@ Partial Friend Class MainForm
                 End If
             Next
 
-            Dim currentTip As String = Me.cfi.GetToolTip(page)
+            Dim currentTip As String = Me._ttMain.GetToolTip(page)
             If tipText <> currentTip Then
-                If Me.cfi.Active Then Me.cfi.Hide(page)
-                Me.cfi.Show(tipText, page)
+                If Me._ttMain.Active Then Me._ttMain.Hide(page)
+                Me._ttMain.Show(tipText, page)
             End If
 
         Catch ex As System.Exception
@@ -377,10 +377,10 @@ Partial Friend Class MainForm
                 pair.Value.FullResolution = False
             Next
 
-            If Me.cfd.SelectedTab Is Nothing Then Return
+            If Me._tabDocuments.SelectedTab Is Nothing Then Return
             If Me.ActiveDocument Is Nothing Then Return
 
-            Me.cfd.SelectedTab.Refresh()
+            Me._tabDocuments.SelectedTab.Refresh()
 
             Me.PaintRefreshTimer.Start()
         Catch ex As Exception
@@ -401,7 +401,7 @@ Partial Friend Class MainForm
                 pair.Value.FullResolution = True
             Next
 
-            If Me.cfd.SelectedTab IsNot Nothing Then Me.cfd.SelectedTab.Refresh()
+            If Me._tabDocuments.SelectedTab IsNot Nothing Then Me._tabDocuments.SelectedTab.Refresh()
 
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 63453), "")
@@ -423,21 +423,21 @@ Partial Friend Class MainForm
 
             Dim snapshot As LayoutSnapshot = Me._layoutCache
 
-            If snapshot.aum <> _dpi Then Return Nothing
-            If snapshot.aul Is Nothing Then Return Nothing
-            If snapshot.aug <> entry.FilePath Then Return Nothing
+            If snapshot.Dpi <> _dpi Then Return Nothing
+            If snapshot.Image Is Nothing Then Return Nothing
+            If snapshot.FilePath <> entry.FilePath Then Return Nothing
 
             If Not entry.FullResolution Then Return Nothing
 
             If entry.PendingZoom <> 0 Then
-                If snapshot.auh <> entry.PendingZoom Then Return Nothing
+                If snapshot.Zoom <> entry.PendingZoom Then Return Nothing
             Else
-                If snapshot.auh <> entry.Zoom Then Return Nothing
+                If snapshot.Zoom <> entry.Zoom Then Return Nothing
             End If
 
-            If Not snapshot.aui.Equals(page.AutoScrollMinSize) Then Return Nothing
-            If Not snapshot.auj.Equals(New Point(page.HorizontalScroll.Value, page.VerticalScroll.Value)) Then Return Nothing
-            If Not snapshot.auk.Equals(page.ClientRectangle.Size) Then Return Nothing
+            If Not snapshot.ScrollMinSize.Equals(page.AutoScrollMinSize) Then Return Nothing
+            If Not snapshot.ScrollPosition.Equals(New Point(page.HorizontalScroll.Value, page.VerticalScroll.Value)) Then Return Nothing
+            If Not snapshot.ClientSize.Equals(page.ClientRectangle.Size) Then Return Nothing
 
             isCached = True
 

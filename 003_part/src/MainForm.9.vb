@@ -206,19 +206,19 @@ Partial Friend Class MainForm
             If _isLoaded = True Then
                 _lblWelcomeBottomDesc.Text = StringCodec.Format(StringPool.ResolveString("ОперацияVsЕщёОперация", 60499))
                 _lnkWelcomeBottom.Text = StringCodec.Format(StringPool.ResolveString("BВРаботеVО программе...", 58647))
-                _lblWelcomeCopyright.Text = StringCodec.Format(StringPool.ResolveString("ОперацияVПrfПраваVПerfПо программе...", 60464), AppUtilities.GetAppVersion) &
-                    StringPool.ResolveString("VS,V", 62131) & AppHost.ApplicationInfo.Info.Copyright & StringPool.ResolveString(", ", 59433) & AppHost.ApplicationInfo.Info.CompanyName &
+                _lblWelcomeBottomInfo.Text = StringCodec.Format(StringPool.ResolveString("ОперацияVПrfПраваVПerfПо программе...", 60464), AppUtilities.GetAppVersion) &
+                    StringPool.ResolveString("VS,V", 62131) & My.Application.Info.Copyright & StringPool.ResolveString(", ", 59433) & My.Application.Info.CompanyName &
                     StringPool.ResolveString("VS,V", 62131) & StringCodec.Format(StringPool.ResolveString("ОперацияVМstrСтраницаVMstrПодключения", 61095))
                 _picWelcomeTop.Image = AppUtilities.LoadImage(My.Resources.Resources.BinaryResource47, RotateFlipType.RotateNoneFlipNone, New Size(ImageHelpers.ScaleAndRound(760), ImageHelpers.ScaleAndRound(92)), Color.Empty, True, 0)
                 _tlpWelcomeBottom.BackColor = RecordHelpers.BrushPalette.Slate.Color
                 _lblWelcomeBottomDesc.ForeColor = Color.White
-                _lblWelcomeCopyright.ForeColor = RecordHelpers.BrushPalette.Mist.Color
+                _lblWelcomeBottomInfo.ForeColor = RecordHelpers.BrushPalette.Mist.Color
                 _lnkWelcomeBottom.ForeColor = Color.White
                 _lnkWelcomeBottom.LinkColor = Color.White
                 _lnkWelcomeBottom.ActiveLinkColor = RecordHelpers.BrushPalette.Mist.Color
                 _lnkWelcomeBottom.Font = New Font(_lnkWelcomeBottom.Font.FontFamily, ImageHelpers.ScaleAndRound(9), FontStyle.Italic)
                 _lblWelcomeBottomDesc.Font = New Font(_lnkWelcomeBottom.Font.FontFamily, ImageHelpers.ScaleAndRound(9))
-                _lblWelcomeCopyright.Font = New Font(_lnkWelcomeBottom.Font.FontFamily, ImageHelpers.ScaleAndRound(9))
+                _lblWelcomeBottomInfo.Font = New Font(_lnkWelcomeBottom.Font.FontFamily, ImageHelpers.ScaleAndRound(9))
                 Dim files As New List(Of String)
                 For i As Integer = 0 To 15
                     Dim filePath As String = AppUtilities.ReadRegistryValue(StringPool.ResolveString("ОперацияVPеrf_FileV", 58996) & i - 1, String.Empty)
@@ -263,7 +263,7 @@ Partial Friend Class MainForm
                     donateText = StringCodec.Format(StringPool.ResolveString("ОперацияVПrfПраваVПerfПо програмn...", 61615))
                 End If
                 html = html.Replace(StringPool.ResolveString("~DONATE_TEXT~", 59239), donateText)
-                _webWelcome.DocumentText = html
+                _wbWelcome.DocumentText = html
                 _tlpWelcome.Visible = _documents.Count = 0
             End If
         Catch ex As Exception

@@ -12,6 +12,15 @@ Partial Friend Class MainForm
     Friend WithEvents _picWelcomeTop As System.Windows.Forms.PictureBox
     Friend WithEvents _tlpWelcomeBottom As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents _lblWelcomeBottomDesc As System.Windows.Forms.Label
+    Friend WithEvents _lblWelcomeBottomInfo As System.Windows.Forms.Label
+    Friend WithEvents _lnkWelcomeBottom As System.Windows.Forms.LinkLabel
+    Friend WithEvents _wbWelcome As System.Windows.Forms.WebBrowser
+    Friend WithEvents _wbSidebar As System.Windows.Forms.WebBrowser
+    Friend WithEvents _tlpMessage As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents _picMessage As System.Windows.Forms.PictureBox
+    Friend WithEvents _lblMessage As System.Windows.Forms.Label
+    Friend WithEvents _ttMain As System.Windows.Forms.ToolTip
+    Friend WithEvents _tabDocuments As CompositedTabControl
 
     Private Sub UpdateElementAttribute(Element As String, enabled As Boolean)
         Try
@@ -38,11 +47,11 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub OnDocumentCompleted2(sender As Object, e As WebBrowserDocumentCompletedEventArgs)
+    Private Sub OnDocumentCompleted2(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles _wbSidebar.DocumentCompleted
         _documentLoaded = True
     End Sub
 
-    Private Sub OnNavigating(sender As Object, e As WebBrowserNavigatingEventArgs)
+    Private Sub OnNavigating(sender As Object, e As WebBrowserNavigatingEventArgs) Handles _wbSidebar.Navigating
         Dim eUrl As Boolean = True
 
         Try

@@ -101,14 +101,12 @@ Partial Friend Class MainForm
     Private Const IdOptions As Integer = 34600
     Private Const IdTabExtra As Integer = 35000
     Private Const IdGroupExtra As Integer = 35100
-    Friend WithEvents _ribbonStatusBar As XtremeCommandBars.StatusBar
     Private _zoomLevel As Double
     Private _zoomMinimum As Double
     Private _zoomMaximum As Double
     Private Const ZoomMinimumPercent As Double = 25.0
     Private Const ZoomDefaultPercent As Double = 100.0
     Private Const ZoomMaximumPercent As Double = 1600.0
-    Friend WithEvents _ribbonStatusBarSubclass As AppUtilities.MouseHoverTracker
     Private Const WelcomeImageWidth As Integer = 512
     Private Const WelcomeImageHeight As Integer = 675
     Private _pageIndex As Integer = 0
@@ -171,6 +169,65 @@ Partial Friend Class MainForm
     Friend WithEvents _metadataWebBrowser As WebBrowser
     Friend WithEvents _mainToolTip As ToolTip
 
+    Private Enum ViewMode
+        None = 0
+        Collapsed = 1
+        Normal = 1
+        Table = 1
+        Expanded = 2
+        Extended = 2
+        Thumbnails = 2
+        Cards = 2
+    End Enum
+
+    Private Enum NavigationAction
+        Number = 0
+        First = 1
+        FirstPage = 1
+        Back = 2
+        Previous = 2
+        PreviousPage = 2
+        Forward = 3
+        [Next] = 3
+        NextPage = 3
+        Last = 4
+        LastPage = 4
+    End Enum
+
+    ' The painted view of a tab page, kept to redraw it unchanged.
+    Private Structure LayoutSnapshot
+        Public Image As Image
+        Public ClientSize As Size
+        Public FilePath As String
+        Public ScrollPosition As Point
+        Public ScrollMinSize As Size
+        Public Zoom As Single
+        Public Dpi As Single
+    End Structure
+
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)>
+    Private Class PrintDialogData
+        Public lStructSize As Integer
+        Public hwndOwner As IntPtr
+        Public DevMode As IntPtr
+        Public DevNames As IntPtr
+        Public hDC As IntPtr
+        Public Flags As Integer
+        Public nFromPage As Short
+        Public nToPage As Short
+        Public nMinPage As Short
+        Public nMaxPage As Short
+        Public nCopies As Short
+        Public hInstance As IntPtr
+        Public lCustData As IntPtr
+        Public lpfnPrintHook As IntPtr
+        Public lpfnSetupHook As IntPtr
+        Public lpPrintTemplateName As IntPtr
+        Public lpSetupTemplateName As IntPtr
+        Public hPrintTemplate As IntPtr
+        Public hSetupTemplate As IntPtr
+    End Class
+
 #Region "DllImports"
     <DllImport("user32.dll", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> Private Shared Function LockWindowUpdate(ByVal p0 As IntPtr) As Integer
     End Function
@@ -211,8 +268,8 @@ Partial Friend Class MainForm
         AppUtilities.ScaleFormToScreen(Me, _dpi, False)
         AppUtilities.CurrentDpiContext = New AppUtilities.DpiContext(Me)
         If Not AppUtilities.StartupFileExists Then
-            _welcomeWebBrowser.ScriptErrorsSuppressed = True
-            _metadataWebBrowser.ScriptErrorsSuppressed = True
+            _wbWelcome.ScriptErrorsSuppressed = True
+            _wbSidebar.ScriptErrorsSuppressed = True
         End If
 
         Dim timeout As ULong = CULng(AppUtilities.GetUptimeMilliseconds() + 2000L)
@@ -223,8 +280,8 @@ Partial Friend Class MainForm
             End If
         Loop
 
-        _welcomeWebBrowser.ObjectForScripting = _scriptingBridge
-        _metadataWebBrowser.ObjectForScripting = _secondaryScriptingBridge
+        _wbWelcome.ObjectForScripting = _scriptingBridge
+        _wbSidebar.ObjectForScripting = _secondaryScriptingBridge
         _isCheckPending = True
 
         If CBool(AppUtilities.ReadRegistryValue(StringPool.ResolveString("", 58221), False)) Then

@@ -65,7 +65,7 @@ Partial Friend Class MessageDialog
         AddHandler CancelButton.Click, AddressOf CancelButton_Click
         AddHandler AbortButton.Click, AddressOf AbortButton_Click
 
-        Me.Text = AppHost.ApplicationInfo.Info.Title
+        Me.Text = My.Application.Info.Title
 
         MessageLabel.Text = Me.messageText
 

@@ -624,6 +624,23 @@ Friend Class PrintLayout
 
 #Region "保存和加载最后一次使用的设置。"
     ''' <summary>
+    ''' 设置文件的扩展名（旧的设置文件由主窗体按此扩展名清理）。
+    ''' </summary>
+    Private NotInheritable Class ConPathGlobal
+        Public Const ConSettingsFileExtension As String = ".lbrcf"
+    End Class
+
+    ''' <summary>
+    ''' 设置文件中的字段名。
+    ''' </summary>
+    Private NotInheritable Class ConFieldNameGlobal
+        Public Const ConPicZoom As String = "PicZoom"
+        Public Const ConCh2PageNum As String = "Ch2PageNum"
+        Public Const ConPrinterName As String = "PrinterName"
+        Public Const ConPrinterSettings As String = "PrinterSettings"
+    End Class
+
+    ''' <summary>
     ''' 加载文件中上次修改的信息。
     ''' </summary>
     Private Function LoadSettings() As Boolean
@@ -631,7 +648,7 @@ Friend Class PrintLayout
 
         Try
             ' 如果用户希望始终使用原始状态打开
-            If AppHost.FileService.Keyboard.CtrlKeyDown Then
+            If My.Computer.Keyboard.CtrlKeyDown Then
                 Return False
             End If
 

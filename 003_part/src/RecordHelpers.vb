@@ -928,6 +928,24 @@ Module RecordHelpers
             End Get
         End Property
 
+        Public ReadOnly Property Stage As Stage
+            Get
+                Return ProcessStage
+            End Get
+        End Property
+
+        Public ReadOnly Property SVGDataLoaded As Boolean
+            Get
+                Return IsPrinted
+            End Get
+        End Property
+
+        Public ReadOnly Property SwitchMode As Switch
+            Get
+                Return SwitchState
+            End Get
+        End Property
+
         Private Function ReadText(ByVal data As Byte()) As String
             Dim value As String
             If data Is Nothing Then
@@ -1065,6 +1083,26 @@ Module RecordHelpers
             End Get
         End Property
 
+        Friend NotInheritable Class PaintTools
+            Public Shared ReadOnly Property OverlayColor As Drawing.Color
+                Get
+                    Return Slate.Color
+                End Get
+            End Property
+
+            Public Shared ReadOnly Property ShadowPen As Pen
+                Get
+                    Return Grey.Pen
+                End Get
+            End Property
+
+            Public Shared ReadOnly Property FillBrush As SolidBrush
+                Get
+                    Return Sand.Brush
+                End Get
+            End Property
+        End Class
+
         Public Shared Sub DisposeAll()
             Slate.Dispose()
             Mist.Dispose()
@@ -1104,6 +1142,12 @@ Module RecordHelpers
             End Sub
 
             Public ReadOnly Property Color As Drawing.Color
+                Get
+                    Return colorValue
+                End Get
+            End Property
+
+            Public ReadOnly Property TextColor As Drawing.Color
                 Get
                     Return colorValue
                 End Get
@@ -1221,6 +1265,7 @@ Module RecordHelpers
     Friend Enum Direction
         Forward = 1
         Reverse = 2
+        Inches = Reverse
     End Enum
 
     Friend Enum Level
@@ -1236,6 +1281,14 @@ Module RecordHelpers
         Value9 = 9
         Value10 = 10
         Value11 = 11
+        Roll = Value9
+        Continuous = Value9
+        Sheet = Value10
+        Cells = Value10
+        Custom = Value11
+        xx_Form_D_Landscape = Value9
+        xx_Form_D = Value10
+        cg_Gruppenkarte = Value11
     End Enum
 
     Friend Enum Unit
@@ -1243,6 +1296,11 @@ Module RecordHelpers
         Value1 = 1
         Value2 = 2
         Value3 = 3
+        FitLabel = Value1
+        FitPage = Value2
+        FitWidth = Value3
+        Page = FitPage
+        Width = FitWidth
     End Enum
 
     Friend Enum Band
@@ -1448,6 +1506,30 @@ Module RecordHelpers
         Value21 = 21
         Value22 = 22
         Value23 = 23
+        none = Value0
+        rectangle = Value1
+        line = Value2
+        plotter_frames_digit = Value19
+        plotter_frames_letter = Value3
+        rotationAreaCode = Value4
+        rotationTime = Value5
+        datamatrix_Columns = Value16
+        qr_Pattern = Value18
+        text_Formats_DigitZero = Value6
+        text_Formats_TimeString = Value7
+        text_Card_locate = Value14
+        text_Card_number = Value15
+        text_Cards_nr_anz = Value8
+        text_accept_date = Value13
+        label_cross_NotLabeled = Value9
+        label_cross_Labeled = Value12
+        text_password_pattern_lower_unicode = Value17
+        text_labelcount = Value10
+        text_UniqueLabelCount = Value21
+        text_objectID = Value11
+        text_term = Value20
+        data_workplacing = Value22
+        text_UniqueLabel = Value23
     End Enum
 
     Friend Enum Sign
@@ -1491,6 +1573,7 @@ Module RecordHelpers
     Friend Enum Layout
         [Single] = 1
         [Double] = 2
+        Custom = 0
     End Enum
 
     Friend Enum Tier
@@ -1499,6 +1582,11 @@ Module RecordHelpers
         Value3 = 3
         Value4 = 4
         Value5 = 5
+        Bmp = Value1
+        Jpeg = Value2
+        Gif = Value3
+        Tiff = Value4
+        Png = Value5
     End Enum
 
 End Module

@@ -280,4 +280,21 @@ Friend Module StringCodec
 		GC.Collect()
 	End Sub
 
+	' DataSetXml: DataSet aus Xml-Text lesen und als Xml-Bytearray schreiben
+	Private NotInheritable Class DataSetXml
+		Public Shared Function FromXmlText(ByVal ds As DataSet, ByVal xmlText As String) As DataSet
+			Using reader As New StringReader(xmlText)
+				ds.ReadXml(reader)
+			End Using
+			Return ds
+		End Function
+
+		Public Shared Function ToXmlBytes(ByVal ds As DataSet) As Byte()
+			Using ms As New MemoryStream()
+				ds.WriteXml(ms, XmlWriteMode.WriteSchema)
+				Return ms.ToArray()
+			End Using
+		End Function
+	End Class
+
 End Module

@@ -40,6 +40,12 @@ Friend NotInheritable Class OperatingSystemInfo
         WindowsServer2012R2 = 21
         Windows10 = 22
         WindowsServer2016 = 23
+        msie7 = WindowsVista
+        msie8 = Windows7
+        msie9 = WindowsServer2008R2
+        msie10 = Windows8
+        msie11 = Windows81
+        msie12 = Windows10
     End Enum
 
     Private Structure OsVersionInfoEx
@@ -350,7 +356,7 @@ Friend NotInheritable Class OperatingSystemInfo
 
             Try
                 Dim dir As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.System)
-                dir = AppHost.FileService.FileSystem.CombinePath(dir, "kernel32.dll")
+                dir = My.Computer.FileSystem.CombinePath(dir, "kernel32.dll")
                 Dim inf As System.Diagnostics.FileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(dir)
                 Dim versionString As String = inf.FileVersion
                 Dim number As String = versionString.Split("."c)(0)
@@ -373,7 +379,7 @@ Friend NotInheritable Class OperatingSystemInfo
 
                 Try
                     Dim dir As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.System)
-                    Dim inf As System.Diagnostics.FileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(AppHost.FileService.FileSystem.CombinePath(dir, "kernel32.dll"))
+                    Dim inf As System.Diagnostics.FileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(My.Computer.FileSystem.CombinePath(dir, "kernel32.dll"))
                     Dim versionString As String = inf.FileVersion
                     Dim numbers As String() = versionString.Split("."c)
                     _winPatchName = numbers(0)

@@ -94,7 +94,7 @@ Friend Module WindowNative
 		End Get
 	End Property
 
-	Private Structure NativeRect
+	Friend Structure NativeRect
 		Public Left As Integer
 		Public Top As Integer
 		Public Right As Integer
