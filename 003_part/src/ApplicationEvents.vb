@@ -19,11 +19,11 @@ Namespace My
             Me.MainForm = New Global.MainForm()
         End Sub
 
-        Private Sub OnStartup(sender As Object, e As ApplicationServices.StartupEventArgs) Handles Me.Startup
+        Private Sub HandleStartup(sender As Object, e As ApplicationServices.StartupEventArgs) Handles Me.Startup
             PendingFiles.AddRange(e.CommandLine)
         End Sub
 
-        Private Sub OnStartupNextInstance(sender As Object, e As ApplicationServices.StartupNextInstanceEventArgs) Handles Me.StartupNextInstance
+        Private Sub HandleStartupNextInstance(sender As Object, e As ApplicationServices.StartupNextInstanceEventArgs) Handles Me.StartupNextInstance
             If IsReady Then
                 Dim form As Global.MainForm = CType(Me.MainForm, Global.MainForm)
                 form.OpenDocuments(e.CommandLine.ToArray())
