@@ -12,7 +12,7 @@ Partial Module AppUtilities
             Dim folderPath As String = String.Empty
             With My.Computer.FileSystem
                 Dim appDataPath As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)
-                folderPath = .CombinePath(appDataPath, My.Application.Info.CompanyName.Replace("", ""))
+                folderPath = .CombinePath(appDataPath, My.Application.Info.CompanyName.Replace(".", String.Empty))
                 If Not .DirectoryExists(folderPath) Then .CreateDirectory(folderPath)
                 folderPath = .CombinePath(folderPath, My.Application.Info.ProductName)
                 If Not .DirectoryExists(folderPath) Then .CreateDirectory(folderPath)
@@ -28,7 +28,7 @@ Partial Module AppUtilities
             Dim folderPath As String = String.Empty
             With My.Computer.FileSystem
                 Dim appDataPath As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)
-                folderPath = .CombinePath(appDataPath, My.Application.Info.CompanyName.Replace("", ""))
+                folderPath = .CombinePath(appDataPath, My.Application.Info.CompanyName.Replace(".", String.Empty))
                 If Not .DirectoryExists(folderPath) Then .CreateDirectory(folderPath)
                 folderPath = .CombinePath(folderPath, My.Application.Info.ProductName)
                 If Not .DirectoryExists(folderPath) Then .CreateDirectory(folderPath)

@@ -227,7 +227,7 @@ Friend Class PrintLayout
         Dim strFlag As String
         Dim binBuffer(13) As Byte
         Me.m_oStream.Read(binBuffer, 0, 14)
-        strFlag = Encoding.ASCII.GetString(binBuffer)
+        strFlag = Encoding.ASCII.GetString(binBuffer).TrimEnd(ChrW(0))
         If strFlag <> "Lanneza.bimc" Then
             Throw New Exception(StringCodec.Format("文件标识不符！", New String() {}))
         End If
@@ -729,7 +729,11 @@ Friend Class PrintLayout
 
                     If Me.m_oPrintSetting IsNot Nothing Then
                         oRowInfo(ConFieldNameGlobal.ConPrinterName) = Me.m_oPrintSetting.PrinterName
-                        oRowInfo(ConFieldNameGlobal.ConPrinterSettings) = AppUtilities.ReadDevModeBytes(Me.m_oPrintSetting)
+                        Try
+                            oRowInfo(ConFieldNameGlobal.ConPrinterSettings) = AppUtilities.ReadDevModeBytes(Me.m_oPrintSetting)
+                        Catch
+                            ' 读取打印设置时存在问题（平台不提供 DEVMODE），其余设置照常保存。
+                        End Try
                     End If
 
                     oTabl.Rows.Add(oRowInfo)

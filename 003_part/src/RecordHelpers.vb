@@ -646,14 +646,16 @@ Module RecordHelpers
         Return True
     End Function
 
-    <StructLayout(LayoutKind.Explicit, Pack:=1)>
+    ' Sequential with Pack 1: the fields follow each other without gaps, so each lies at its FieldOffset when
+    ' marshalled, while the byte arrays may sit where a 64-bit runtime needs them.
+    <StructLayout(LayoutKind.Sequential, Pack:=1)>
     Friend Structure ScanRecord
         <FieldOffset(0), MarshalAs(UnmanagedType.I4)>
         Public ReadOnly RecordId As UInteger
         <FieldOffset(4), MarshalAs(UnmanagedType.ByValArray, SizeConst:=72)>
         Private guidBytes As Byte()
-        <FieldOffset(76), MarshalAs(UnmanagedType.Struct)>
-        Public ReadOnly RecordDate As Date
+        <FieldOffset(76), MarshalAs(UnmanagedType.R8)>
+        Private recordDateValue As Double
         <FieldOffset(84), MarshalAs(UnmanagedType.R8)>
         Private totalValue As Double
         <FieldOffset(92), MarshalAs(UnmanagedType.I4)>
@@ -871,6 +873,13 @@ Module RecordHelpers
         Public ReadOnly Property Remark As String
             Get
                 Return ReadText(remarkBytes)
+            End Get
+        End Property
+
+        ' The record's date, kept as an OLE Automation date.
+        Public ReadOnly Property RecordDate As Date
+            Get
+                Return Date.FromOADate(recordDateValue)
             End Get
         End Property
 
