@@ -7,7 +7,7 @@ runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tool
 # the tests keep their settings (Mono's registry) and files in a HOME of their own
 export HOME="$(mktemp -d)"
 set +e
-mono "$runner" tests/App.Tests/bin/Debug/net48/App.Tests.dll -parallel none | tee "$HOME/result.txt"
+mono "$runner" tests/App.Tests/bin/Debug/net48/App.Tests.dll -parallel none -noshadow | tee "$HOME/result.txt"
 code=${PIPESTATUS[0]}
 set -e
 line=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' "$HOME/result.txt" | tail -1)

@@ -11,16 +11,16 @@ namespace AxXtremeCommandBars
     [System.ComponentModel.DefaultProperty("Item")]
     [System.Windows.Forms.AxHost.ClsidAttribute("{9a8b1301-1c4d-4de8-bc4a-5240617d4930}")]
     [System.ComponentModel.DefaultEvent("Execute")]
-    public class AxCommandBars : System.Windows.Forms.AxHost, System.Collections.IEnumerable
+    public class AxCommandBars : CommandBarsStandIn.ActiveXHost, System.Collections.IEnumerable
     {
         private XtremeCommandBars._DCommandBars ocx;
         private AxCommandBarsEventMulticaster eventMulticaster;
-        private System.Windows.Forms.AxHost.ConnectionPointCookie cookie;
+        private CommandBarsStandIn.ActiveXHost.ConnectionPointCookie cookie;
 
 
         public AxCommandBars() : base("9a8b1301-1c4d-4de8-bc4a-5240617d4930")
         {
-			SetAboutBoxDelegate(new System.Windows.Forms.AxHost.AboutBoxDelegate(AboutBox));
+			SetAboutBoxDelegate(new AboutBoxDelegate(AboutBox));
         }
 
         #region Properties
@@ -1735,7 +1735,7 @@ namespace AxXtremeCommandBars
 
             
             uint __color = (uint)ocx.GetSpecialColor(index);
-            System.Drawing.Color ret = System.Windows.Forms.AxHost.GetColorFromOleColor(__color);
+            System.Drawing.Color ret = GetColorFromOleColor(__color);
 
             return ret;
         }
@@ -1752,7 +1752,7 @@ namespace AxXtremeCommandBars
 			{
 				// Create an instance of the event sink class and start tracking events.
 				eventMulticaster = new AxCommandBarsEventMulticaster(this);
-				cookie = new System.Windows.Forms.AxHost.ConnectionPointCookie(ocx,  eventMulticaster, typeof(XtremeCommandBars._DCommandBarsEvents));
+				cookie = new CommandBarsStandIn.ActiveXHost.ConnectionPointCookie(ocx,  eventMulticaster, typeof(XtremeCommandBars._DCommandBarsEvents));
 			}
 			catch (System.Exception)
 			{

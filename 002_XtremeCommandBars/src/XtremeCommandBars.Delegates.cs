@@ -18,4 +18,17 @@ namespace XtremeCommandBars {
         void add_ReCreated(_DPrintPreviewEvents_ReCreatedEventHandler handler);
         void remove_ReCreated(_DPrintPreviewEvents_ReCreatedEventHandler handler);
     }
+
+    [System.Runtime.InteropServices.ComVisibleAttribute(false)]
+    public delegate void _DStatusBarEvents_PaneClickEventHandler(StatusBarPane Pane);
+
+    [System.Runtime.InteropServices.ComVisibleAttribute(false)]
+    public delegate void _DStatusBarEvents_SliderCommandEventHandler(StatusBarSliderPane Pane, XTPSliderCommand Command, int Position);
+
+    // The events of _DStatusBarEvents, raised by the status bar itself (StatusBar derives from this interface).
+    [System.Runtime.InteropServices.ComVisibleAttribute(false)]
+    public interface _DStatusBarEvents_Event {
+        event _DStatusBarEvents_PaneClickEventHandler PaneClick;
+        event _DStatusBarEvents_SliderCommandEventHandler SliderCommand;
+    }
 }

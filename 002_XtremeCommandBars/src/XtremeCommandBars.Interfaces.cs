@@ -1611,8 +1611,20 @@ namespace XtremeCommandBars
 		}
 	}
 
+	[ComImport, Guid("AF83D327-B6BA-4728-B520-4C7C6ABEA87A"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType(TypeLibTypeFlags.FDispatchable)]
+	public interface _DStatusBarEvents
+	{
+		[DispId(1)]
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
+		void PaneClick([MarshalAs(UnmanagedType.Interface)] StatusBarPane Pane);
+
+		[DispId(2)]
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
+		void SliderCommand([MarshalAs(UnmanagedType.Interface)] StatusBarSliderPane Pane, XTPSliderCommand Command, int Position);
+	}
+
 	[ComImport, Guid("526C9904-4ADF-4A3E-8D7D-D71094F2622B"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType(TypeLibTypeFlags.FDispatchable)]
-	public interface StatusBar
+	public interface StatusBar : _DStatusBarEvents_Event
 	{
 		[DispId(1)]
 		bool Visible

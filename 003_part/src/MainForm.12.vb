@@ -19,7 +19,7 @@ Partial Friend Class MainForm
             'Disable label form controls
             _tlpWelcome.Enabled = False
             _tabDocuments.Enabled = False
-            DirectCast(_cmbRibbon, AxHost).Enabled = False
+            DirectCast(_cmbRibbon, Control).Enabled = False
 
             'Enable and bring to the front
             _tlpMessage.Visible = True
@@ -46,7 +46,7 @@ Partial Friend Class MainForm
             _tabDocuments.Enabled = True
 
             'Reenable the navigation area, and send overlay to back
-            DirectCast(_cmbRibbon, AxHost).Enabled = True
+            DirectCast(_cmbRibbon, Control).Enabled = True
             _tlpMessage.SendToBack()
             _tlpMessage.Visible = True
 

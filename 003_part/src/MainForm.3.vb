@@ -100,7 +100,7 @@ Partial Friend Class MainForm
     ''' </summary>
     ''' <param name="pane"></param>
     ''' <remarks></remarks>
-    Private Sub ApplyPaneZoomMode(pane As StatusBarPane)
+    Private Sub ApplyPaneZoomMode(pane As StatusBarPane) Handles RibbonStatusBar.PaneClick
         Try
             Dim layout As PrintLayout = ActiveDocument
             If layout Is Nothing Then Return
@@ -184,7 +184,7 @@ Partial Friend Class MainForm
     ''' <param name="command"></param>
     ''' <param name="position"></param>
     ''' <remarks></remarks>
-    Private Sub HandleSliderCommand(pane As StatusBarSliderPane, command As XTPSliderCommand, position As Integer)
+    Private Sub HandleSliderCommand(pane As StatusBarSliderPane, command As XTPSliderCommand, position As Integer) Handles RibbonStatusBar.SliderCommand
         Try
             Dim layout As PrintLayout = ActiveDocument
             If layout Is Nothing Then Return

@@ -7,6 +7,8 @@ Friend Module StringPool
     ' 58091: OpenFileDialog.Filter rejects a filter without "|" (InitializeComponent of MainForm).
     ' 58455: New CultureInfo(...) rejects an unknown culture name (StringCodec's culture).
     Private ReadOnly EmptyIds As Integer() = {58091, 58455}
+    ' Hidden resources (Resources.resx) hold their id's digits the same way; empty are those that
+    ' LocalizationStore.GetAbbreviation returns, since New CultureInfo(...) rejects them (MainForm.ApplyLocalizedText).
 
     Public Function ResolveString(text As String, id As Integer) As String
         If text <> String.Empty Then Return text
