@@ -32,7 +32,7 @@ Partial Module AppUtilities
                 If Not .DirectoryExists(folderPath) Then .CreateDirectory(folderPath)
                 folderPath = .CombinePath(folderPath, My.Application.Info.ProductName)
                 If Not .DirectoryExists(folderPath) Then .CreateDirectory(folderPath)
-                folderPath = .CombinePath(folderPath, "")
+                folderPath = .CombinePath(folderPath, "Temp")
                 If Not .DirectoryExists(folderPath) Then .CreateDirectory(folderPath)
                 Dim workFolder As New IO.DirectoryInfo(folderPath)
                 workFolder.Attributes = FileAttributes.Hidden Or FileAttributes.Directory

@@ -183,6 +183,8 @@ Partial Friend Class MainForm
                     RemoveHandler page.Scroll, AddressOf OnTabScrolled
                     RemoveHandler page.MouseMove, AddressOf UpdateTooltip
                     RemoveHandler page.MouseWheel, AddressOf OnMouseWheel
+                    ' the focus leaves the page first: Mono's TabControl keeps its selection on a removed page that holds it
+                    If page.ContainsFocus Then Me._tabDocuments.Focus()
                     Me._tabDocuments.TabPages.Remove(page)
                     found = True
                     Exit For

@@ -1,0 +1,86 @@
+Imports System.Reflection
+
+Public Class ViewTests
+
+    Private Shared Function Call_(form As MainForm, name As String, ParamArray args As Object()) As Object
+        Return GetType(MainForm).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(form, args)
+    End Function
+
+    Private Shared Function OpenForm(ParamArray paths As String()) As MainForm
+        My.Application.PendingFiles.AddRange(paths)
+        Dim form As New MainForm()
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+
+    <Fact>
+    Public Sub DocumentsFromTheCommandLineOpenInTabsAndClosingTheLastBringsBackTheWelcome()
+        Dim folder As String = TestDocuments.NewFolder()
+        Dim first As String = TestDocuments.Make(folder, "first.bimc")
+        Dim second As String = TestDocuments.Make(folder, "second.bimc", New TestDocuments.Header With {.Pages = 3})
+        Using form As MainForm = OpenForm(first, second)
+            Assert.Equal(2, form._tabDocuments.TabCount)
+            Assert.Equal(second, form._tabDocuments.SelectedTab.Tag)
+            Assert.False(form._tlpWelcome.Visible)
+
+            Call_(form, "NavigatePage", MainFormNavigation("Next"), 0)
+            Call_(form, "CloseTabs", True)
+            Application.DoEvents()
+            Assert.Equal(0, form._tabDocuments.SelectedIndex)
+            Assert.Equal(first, form._tabDocuments.SelectedTab.Tag)
+            Call_(form, "CloseTabs", False)
+            Application.DoEvents()
+            Assert.Equal(0, form._tabDocuments.TabCount)
+            Assert.True(form._tlpWelcome.Visible)
+            form.Close()
+        End Using
+    End Sub
+
+    Private Shared Function Active(form As MainForm) As PrintLayout
+        Return CType(GetType(MainForm).GetProperty("ActiveDocument", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form), PrintLayout)
+    End Function
+
+    <Fact>
+    Public Sub ZoomStepsStayWithinTheirBoundsAndFitFollowsTheTab()
+        Using form As MainForm = OpenForm(TestDocuments.Make(TestDocuments.NewFolder(), "zoom.bimc"))
+            Dim document As PrintLayout = Active(form)
+            Dim start As Single = document.Zoom
+            Assert.Equal(start + 0.25F, CSng(Call_(form, "StepZoom", True, CByte(25))), 3)
+            Assert.Equal(start + 0.25F, document.PendingZoom, 3)
+            document.PendingZoom = 15.9F
+            Call_(form, "StepZoom", True, CByte(25))
+            Assert.Equal(15.9F, document.PendingZoom, 3)
+
+            Dim fitWidth As Single = CSng(Call_(form, "CalculateFitZoom", document, RecordHelpers.Unit.FitWidth))
+            Dim fitPage As Single = CSng(Call_(form, "CalculateFitZoom", document, RecordHelpers.Unit.FitPage))
+            Assert.True(fitWidth > 0.25F AndAlso fitPage <= fitWidth)
+            Assert.Equal(1.0F, CSng(Call_(form, "CalculateFitZoom", document, CType(0, RecordHelpers.Unit))))
+            form.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PageNavigationStopsAtTheFirstAndLastPage()
+        Using form As MainForm = OpenForm(TestDocuments.Make(TestDocuments.NewFolder(), "pages.bimc", New TestDocuments.Header With {.Pages = 3}))
+            Dim document As PrintLayout = Active(form)
+            Call_(form, "NavigatePage", MainFormNavigation("Last"), 0)
+            Assert.Equal(3, document.Copies)
+            Call_(form, "NavigatePage", MainFormNavigation("Next"), 0)
+            Assert.Equal(3, document.Copies)
+            Call_(form, "NavigatePage", MainFormNavigation("Number"), 2)
+            Assert.Equal(2, document.Copies)
+            Call_(form, "NavigatePage", MainFormNavigation("Number"), 4)
+            Assert.Equal(2, document.Copies)
+            Call_(form, "NavigatePage", MainFormNavigation("First"), 0)
+            Call_(form, "NavigatePage", MainFormNavigation("Previous"), 0)
+            Assert.Equal(1, document.Copies)
+            form.Close()
+        End Using
+    End Sub
+
+    Private Shared Function MainFormNavigation(name As String) As Object
+        Return [Enum].Parse(GetType(MainForm).GetNestedType("NavigationAction", BindingFlags.NonPublic), name)
+    End Function
+
+End Class
