@@ -301,7 +301,7 @@ Partial Friend Class MainForm
             Dim savedState As FormWindowState = CType(AppUtilities.ReadRegistryValue(StringPool.ResolveString("", 57850), FormWindowState.Maximized), FormWindowState)
             Dim savedBounds As String = CStr(AppUtilities.ReadRegistryValue(StringPool.ResolveString("", 62835), String.Empty))
             If savedBounds.Length <> 0 Then
-                Dim parts As String() = savedBounds.Split("|"c)
+                Dim parts As String() = savedBounds.Split(New String() {StringPool.ResolveString("", 58725)}, StringSplitOptions.None)
                 If parts.Length = 4 Then
                     If AppUtilities.ReadRegistryValue(StringPool.ResolveString("", 63043), 0) = Screen.AllScreens.Length Then
                         Location = New Point(CInt(Val(parts(0))), CInt(Val(parts(1))))

@@ -6,7 +6,8 @@ Friend Module StringPool
 
     ' 58091: OpenFileDialog.Filter rejects a filter without "|" (InitializeComponent of MainForm).
     ' 58455: New CultureInfo(...) rejects an unknown culture name (StringCodec's culture).
-    Private ReadOnly EmptyIds As Integer() = {58091, 58455}
+    ' 57708: String.EndsWith with it is the document filter of drag-and-drop (MainForm.HandleDragDrop): a placeholder refuses every file.
+    Private ReadOnly EmptyIds As Integer() = {58091, 58455, 57708}
     ' Hidden resources (Resources.resx) hold their id's digits the same way; empty are those that
     ' LocalizationStore.GetAbbreviation returns, since New CultureInfo(...) rejects them (MainForm.ApplyLocalizedText).
 

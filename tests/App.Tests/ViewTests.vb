@@ -83,4 +83,48 @@ Public Class ViewTests
         Return [Enum].Parse(GetType(MainForm).GetNestedType("NavigationAction", BindingFlags.NonPublic), name)
     End Function
 
+    <Fact>
+    Public Sub DroppedDocumentsOpenOnceAndOpeningOneAgainSelectsItsTab()
+        Dim folder As String = TestDocuments.NewFolder()
+        Dim first As String = TestDocuments.Make(folder, "drop1.bimc")
+        Dim second As String = TestDocuments.Make(folder, "drop2.bimc")
+        Using form As MainForm = OpenForm()
+            Dim data As New DataObject(DataFormats.FileDrop, New String() {first, second})
+            Call_(form, "HandleDragDrop", form, New DragEventArgs(data, 0, 10, 10, DragDropEffects.All, DragDropEffects.None))
+            Assert.Equal(2, form._tabDocuments.TabCount)
+
+            form.OpenDocuments({first})
+            Assert.Equal(2, form._tabDocuments.TabCount)
+            Assert.Equal(first, form._tabDocuments.SelectedTab.Tag)
+            form.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AFileWithoutTheDocumentMarkIsRefusedWithTheProgramsMessage()
+        Dim bad As String = IO.Path.Combine(TestDocuments.NewFolder(), "bad.bimc")
+        File.WriteAllBytes(bad, New Byte(99) {})
+        Using form As MainForm = OpenForm()
+            Assert.NotNull(StartTests.CloseDialogDuring(Of MessageDialog)(Sub() form.OpenDocuments({bad})))
+            Assert.Equal(0, form._tabDocuments.TabCount)
+            form.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheWindowPlacementComesBackAtTheNextStart()
+        Dim placed As New Rectangle(40, 30, 900, 640)
+        Using form As MainForm = OpenForm()
+            form.WindowState = FormWindowState.Normal
+            form.Bounds = placed
+            Application.DoEvents()
+            form.Close()
+        End Using
+        Using form As MainForm = OpenForm()
+            Assert.Equal(FormWindowState.Normal, form.WindowState)
+            Assert.Equal(placed.Size, form.Size)
+            form.Close()
+        End Using
+    End Sub
+
 End Class
