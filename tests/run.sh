@@ -6,6 +6,8 @@ dotnet build App.slnx -nologo -v q
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"
 # the tests keep their settings (Mono's registry) and files in a HOME of their own
 export HOME="$(mktemp -d)"
+# and so do the machine-wide settings (Mono's LocalMachine registry, where tests register the companion stand-in)
+export MONO_REGISTRY_PATH="$HOME/registry"
 set +e
 mono "$runner" tests/App.Tests/bin/Debug/net48/App.Tests.dll -parallel none -noshadow | tee "$HOME/result.txt"
 code=${PIPESTATUS[0]}

@@ -200,15 +200,11 @@ Partial Friend Class MainForm
 
     Private Sub BuildDetailsHtml(document As PrintLayout)
         Try
-            'Select the html field that is to receive the data
-            Dim dataElement As HtmlElement = _wbSidebar.Document.GetElementById(StringPool.ResolveString("Tag=DATA", 61520))
-            If dataElement Is Nothing Then Exit Sub
-
             'Exit if no document is specified
             If document Is Nothing Then
 
                 'Clear the inner-html of the data field
-                dataElement.InnerHtml = String.Empty
+                DetailsHtml = String.Empty
                 Exit Sub
             End If
 
@@ -333,13 +329,31 @@ Partial Friend Class MainForm
             html.Append(StringPool.ResolveString("ParameterData=Div_", 62131))
 
             'Insert html answer into webpage
-            dataElement.InnerHtml = html.ToString()
+            DetailsHtml = html.ToString()
 
 
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("Method=pGenerateFields2", 61482), "")
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The html of the side panel's data field: kept, and written into the page's field that is to receive it
+    ''' </summary>
+    Friend Property DetailsHtml As String
+        Get
+            Return _detailsHtml
+        End Get
+        Set(value As String)
+            _detailsHtml = value
+
+            'Select the html field that is to receive the data
+            Dim dataElement As HtmlElement = _wbSidebar.Document.GetElementById(StringPool.ResolveString("Tag=DATA", 61520))
+            If dataElement Is Nothing Then Exit Property
+            dataElement.InnerHtml = value
+        End Set
+    End Property
+    Private _detailsHtml As String = String.Empty
 
     Private Enum RowStyle
         Normal

@@ -15,6 +15,7 @@ Friend Module TestDocuments
         Public Primary As String = "Front label"
         Public Summary As String = Guid.NewGuid().ToString("N")
         Public Extra As Byte() = Nothing
+        Public Comment As String = Nothing
     End Class
 
     Friend Function Make(folder As String, name As String, Optional header As Header = Nothing) As String
@@ -53,6 +54,7 @@ Friend Module TestDocuments
         Int(record, "IsPrinted", If(header.Extra Is Nothing, 0, 1))
         Text(record, "primaryBytes", header.Primary & StringPool.ResolveString("", 63234))
         Text(record, "summaryBytes", header.Summary & StringPool.ResolveString("", 63234))
+        If header.Comment IsNot Nothing Then Text(record, "commentBytes", header.Comment & StringPool.ResolveString("", 63234))
         RecordHelpers.ApplyXorKey(record)
 
         Dim path As String = IO.Path.Combine(folder, name)
