@@ -72,6 +72,7 @@ Partial Friend Class MainForm
                 Dim item As String = template.Replace("%%time%%", FormatTimestamp(info.LastWriteTime))
                 item = item.Replace("%%name%%", name)
                 item = item.Replace("%%key%%", "im://key=" & index)
+                AppUtilities.WriteRegistryValue("im://key=" & index, fileName)
 
                 result &= ("<p class=""notice-body widget-nowrap"">" & item)
 

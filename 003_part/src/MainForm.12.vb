@@ -378,34 +378,24 @@ Partial Friend Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Shows the header values that every stage has
+    ''' Shows the header value that every stage has: the document's id
     ''' </summary>
     Private Sub UpdateSystemFields(document As PrintLayout)
-        With document.Info
-            SetElementTexts(StringPool.ResolveString("Key=ID", 60230), .Guid, String.Empty)
-            SetElementTexts(StringPool.ResolveString("Key=No", 62520), CStr(.ReferenceNumber), String.Empty)
-            SetElementTexts(StringPool.ResolveString("Key=Date_Act", 60826), .RecordDate.ToString(_culture), String.Empty)
-        End With
+        SetElementTexts(StringPool.ResolveString("Key=ID", 60230), document.Info.Guid, String.Empty)
     End Sub
 
     ''' <summary>
-    ''' Shows the fields of a landscape form
+    ''' Shows the field that only a landscape form has: its number
     ''' </summary>
     Private Sub ShowLandscapeFields(document As PrintLayout)
-        With document.Info
-            SetElementTexts(StringPool.ResolveString("Key=Workplace", 60825), .Caption, String.Empty)
-            SetElementTexts(StringPool.ResolveString("Key=Table", 61604), .Label, String.Empty)
-        End With
+        SetElementTexts(StringPool.ResolveString("Key=No", 62520), CStr(document.Info.ReferenceNumber), String.Empty)
     End Sub
 
     ''' <summary>
-    ''' Shows the fields of a form
+    ''' Shows the field of a form: its workplace
     ''' </summary>
     Private Sub ShowFormFields(document As PrintLayout)
-        With document.Info
-            SetElementTexts(StringPool.ResolveString("Tag=label1", 62334), .DisplayTitle, String.Empty)
-            SetElementTexts(StringPool.ResolveString("Tag=label2", 63301), .Comment, String.Empty)
-        End With
+        SetElementTexts(StringPool.ResolveString("Key=Workplace", 60825), document.Info.Caption, String.Empty)
     End Sub
 
     ''' <summary>

@@ -187,7 +187,7 @@ Partial Class MainForm
                     Convert.ToSingle(_cmbRibbon.Options.Font.Size),
                     font_style)
                 For ix = 0 To 15
-                    Dim path As String = CStr(AppUtilities.ReadRegistryValue(StringPool.ResolveString("recentFile", 58996) & ix, String.Empty))
+                    Dim path As String = CStr(AppUtilities.ReadRegistryValue(StringPool.ResolveString("", 58996) & ix, String.Empty))
                     If File.Exists(path) AndAlso Not dict.Contains(path) Then
                         dict.Add(path)
                         Dim data As String = String.Empty

@@ -221,7 +221,7 @@ Partial Friend Class MainForm
                 _lblWelcomeBottomInfo.Font = New Font(_lnkWelcomeBottom.Font.FontFamily, ImageHelpers.ScaleAndRound(9))
                 Dim files As New List(Of String)
                 For i As Integer = 0 To 15
-                    Dim filePath As String = AppUtilities.ReadRegistryValue(StringPool.ResolveString("ОперацияVPеrf_FileV", 58996) & i - 1, String.Empty)
+                    Dim filePath As String = AppUtilities.ReadRegistryValue(StringPool.ResolveString("", 58996) & i, String.Empty)
                     If filePath <> String.Empty AndAlso IO.File.Exists(filePath) Then
                         If files.Contains(filePath) = False Then
                             files.Add(filePath)

@@ -1,0 +1,92 @@
+Imports System.Reflection
+
+Public Class RecentFilesTests
+
+    Private Shared Sub Promote(form As MainForm, path As String)
+        GetType(MainForm).GetMethod("PromoteRecentFile", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, {path})
+    End Sub
+
+    ' Fills the recent-files popup (31201) as the program does before it opens; returns the files it lists, in order.
+    Private Shared Function PopupFiles(form As MainForm, Optional items As List(Of Object) = Nothing) As List(Of String)
+        Dim bar As Object = CType(form._cmbRibbon.FindControl(Nothing, 31200, Nothing, Nothing), Object).CommandBar
+        GetType(MainForm).GetMethod("PopulateFileMenu", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, {bar})
+        Dim files As New List(Of String)
+        For Each control As Object In bar.Controls
+            If control.Id >= 31204 AndAlso control.Id <= 31219 Then
+                files.Add(CStr(control.Parameter))
+                If items IsNot Nothing Then items.Add(control)
+            End If
+        Next
+        Return files
+    End Function
+
+    ' Runs action while a timer gives the first MessageDialog that opens the answer.
+    Private Shared Sub AnswerDuring(answer As DialogResult, action As Action)
+        Using timer As New Timer With {.Interval = 200}
+            AddHandler timer.Tick, Sub()
+                                       For Each open As Form In Application.OpenForms
+                                           If TypeOf open Is MessageDialog Then open.DialogResult = answer
+                                       Next
+                                   End Sub
+            timer.Start()
+            action()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecentFilesSurviveARestartOpenFromThePopupAndAreCleared()
+        Dim folder As String = TestDocuments.NewFolder()
+        Dim paths As String() = {TestDocuments.Make(folder, "r1.bimc"), TestDocuments.Make(folder, "r2.bimc"), TestDocuments.Make(folder, "r3.bimc")}
+        Using form As New MainForm()
+            form.Show()
+            Application.DoEvents()
+            form.OpenDocuments(paths)
+            form.Close()
+        End Using
+        Using form As New MainForm()
+            form.Show()
+            Application.DoEvents()
+            Dim items As New List(Of Object)
+            Assert.Equal({paths(2), paths(1), paths(0)}, PopupFiles(form, items).ToArray())
+
+            items(1).GetType().GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(items(1), Nothing)
+            Assert.Equal(paths(1), form._tabDocuments.SelectedTab.Tag)
+
+            AnswerDuring(DialogResult.No, Sub() GetType(MainForm).GetMethod("ResetRecentList", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, Nothing))
+            Assert.Equal(3, PopupFiles(form).Count)
+            AnswerDuring(DialogResult.Yes, Sub() GetType(MainForm).GetMethod("ResetRecentList", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, Nothing))
+            Assert.Empty(PopupFiles(form))
+            form.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheListKeepsSixteenNewestFirstWithoutDuplicatesOrMissingFiles()
+        Dim folder As String = TestDocuments.NewFolder()
+        Using form As New MainForm()
+            form.Show()
+            Application.DoEvents()
+            Dim paths As New List(Of String)
+            For index As Integer = 1 To 17
+                paths.Add(IO.Path.Combine(folder, "f" & index & ".bimc"))
+                File.WriteAllText(paths.Last(), "x")
+                Promote(form, paths.Last())
+            Next
+            Promote(form, paths(10))
+            File.Delete(paths(15))
+
+            Dim listed As List(Of String) = PopupFiles(form)
+            Assert.Equal(15, listed.Count)
+            Assert.Equal(paths(10), listed(0))
+            Assert.Equal(paths(16), listed(1))
+            Assert.DoesNotContain(paths(0), listed)
+            Assert.DoesNotContain(paths(15), listed)
+            Assert.Equal(listed.Count, listed.Distinct().Count())
+
+            AnswerDuring(DialogResult.No, Sub() GetType(MainForm).GetMethod("ResetRecentList", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, Nothing))
+            Assert.Equal(listed, PopupFiles(form))
+            form.Close()
+        End Using
+    End Sub
+
+End Class
