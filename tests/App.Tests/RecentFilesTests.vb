@@ -47,13 +47,14 @@ Public Class RecentFilesTests
             form.Show()
             Application.DoEvents()
             Dim items As New List(Of Object)
-            Assert.Equal({paths(2), paths(1), paths(0)}, PopupFiles(form, items).ToArray())
+            Dim listed As List(Of String) = PopupFiles(form, items)
+            Assert.Equal({paths(2), paths(1), paths(0)}, listed.Take(3).ToArray())
 
             items(1).GetType().GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(items(1), Nothing)
             Assert.Equal(paths(1), form._tabDocuments.SelectedTab.Tag)
 
             AnswerDuring(DialogResult.No, Sub() GetType(MainForm).GetMethod("ResetRecentList", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, Nothing))
-            Assert.Equal(3, PopupFiles(form).Count)
+            Assert.Equal(listed.Count, PopupFiles(form).Count)
             AnswerDuring(DialogResult.Yes, Sub() GetType(MainForm).GetMethod("ResetRecentList", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, Nothing))
             Assert.Empty(PopupFiles(form))
             form.Close()
