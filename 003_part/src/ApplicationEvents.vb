@@ -19,8 +19,12 @@ Namespace My
             Me.MainForm = New Global.MainForm()
         End Sub
 
+        ' Keeps the document paths, and reads the translations and the saved language before MainForm applies its texts.
         Private Sub HandleStartup(sender As Object, e As ApplicationServices.StartupEventArgs) Handles Me.Startup
             PendingFiles.AddRange(e.CommandLine)
+            LocalizationStore.LoadDataSet()
+            Dim savedCode As Object = AppUtilities.ReadRegistryValue(StringPool.ResolveString("", 63592))
+            If savedCode IsNot Nothing Then LocalizationStore.CurrentLanguage = LocalizationStore.ParseCode(CStr(savedCode))
         End Sub
 
         Private Sub HandleStartupNextInstance(sender As Object, e As ApplicationServices.StartupNextInstanceEventArgs) Handles Me.StartupNextInstance

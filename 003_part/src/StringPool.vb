@@ -9,7 +9,8 @@ Friend Module StringPool
     ' 57708: String.EndsWith with it is the document filter of drag-and-drop (MainForm.HandleDragDrop): a placeholder refuses every file.
     Private ReadOnly EmptyIds As Integer() = {58091, 58455, 57708}
     ' Hidden resources (Resources.resx) hold their id's digits the same way; empty are those that
-    ' LocalizationStore.GetAbbreviation returns, since New CultureInfo(...) rejects them (MainForm.ApplyLocalizedText).
+    ' LocalizationStore.GetAbbreviation returns, since New CultureInfo(...) rejects them (MainForm.ApplyLocalizedText),
+    ' and String39 and String33, around the DataTable filter of LocalizationStore.FindText/GetText, which rejects them.
 
     Public Function ResolveString(text As String, id As Integer) As String
         If text <> String.Empty Then Return text
