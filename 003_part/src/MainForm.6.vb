@@ -193,8 +193,8 @@ Partial Friend Class MainForm
     End Function
 
     Private Sub PrintCurrentDocument(copiesSelect As Boolean)
+        Dim rDoc = ActiveDocument()
         Try
-            Dim rDoc = ActiveDocument()
             If rDoc Is Nothing Then Exit Sub
 
             rDoc.Printer.Copies = CType(rDoc.RowCount, Short)
@@ -212,12 +212,15 @@ Partial Friend Class MainForm
                 rDoc.RowMajor = rDoc.Printer.Collate
             End If
 
-            rDoc.Printer.Copies = 1
-            rDoc.Printer.Collate = False
-
         Catch ex As Exception
             AppUtilities.ShowMessage(Me, ex.Message, AppUtilities.DialogButtons.Error)
             AppUtilities.LogException(ex, "", "")
+        Finally
+            ' where the printer's DEVMODE can't be had the dialog throws: the printer still prints one copy
+            If rDoc IsNot Nothing Then
+                rDoc.Printer.Copies = 1
+                rDoc.Printer.Collate = False
+            End If
         End Try
     End Sub
 #End Region

@@ -124,6 +124,8 @@ Partial Friend Class PrintProgressForm
 
             AppUtilities.LogException(ex, "", "")
             m_strThreadError = ex.Message
+            ' a print that fails before its first page never ends (no PrintEnded): close here so that the error reaches the user
+            Me.Close()
 
         End Try
     End Sub
