@@ -20,17 +20,9 @@ Public Class RecentFilesTests
         Return files
     End Function
 
-    ' Runs action while a timer gives the first MessageDialog that opens the answer.
-    Private Shared Sub AnswerDuring(answer As DialogResult, action As Action)
-        Using timer As New Timer With {.Interval = 200}
-            AddHandler timer.Tick, Sub()
-                                       For Each open As Form In Application.OpenForms
-                                           If TypeOf open Is MessageDialog Then open.DialogResult = answer
-                                       Next
-                                   End Sub
-            timer.Start()
-            action()
-        End Using
+    ' Clears the list as 31203 does, answering its question.
+    Private Shared Sub ResetList(form As MainForm, answer As DialogResult)
+        StartTests.CloseDialogDuring(Of MessageDialog)(Sub() GetType(MainForm).GetMethod("ResetRecentList", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, Nothing), answer)
     End Sub
 
     <Fact>
@@ -53,9 +45,9 @@ Public Class RecentFilesTests
             items(1).GetType().GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(items(1), Nothing)
             Assert.Equal(paths(1), form._tabDocuments.SelectedTab.Tag)
 
-            AnswerDuring(DialogResult.No, Sub() GetType(MainForm).GetMethod("ResetRecentList", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, Nothing))
+            ResetList(form, DialogResult.No)
             Assert.Equal(listed.Count, PopupFiles(form).Count)
-            AnswerDuring(DialogResult.Yes, Sub() GetType(MainForm).GetMethod("ResetRecentList", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, Nothing))
+            ResetList(form, DialogResult.Yes)
             Assert.Empty(PopupFiles(form))
             form.Close()
         End Using
@@ -84,7 +76,7 @@ Public Class RecentFilesTests
             Assert.DoesNotContain(paths(15), listed)
             Assert.Equal(listed.Count, listed.Distinct().Count())
 
-            AnswerDuring(DialogResult.No, Sub() GetType(MainForm).GetMethod("ResetRecentList", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, Nothing))
+            ResetList(form, DialogResult.No)
             Assert.Equal(listed, PopupFiles(form))
             form.Close()
         End Using

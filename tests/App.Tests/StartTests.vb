@@ -20,15 +20,15 @@ Public Class StartTests
         Return Nothing
     End Function
 
-    ' Runs action while a timer closes the first dialog of type T that opens; returns that dialog.
-    Friend Shared Function CloseDialogDuring(Of T As Form)(action As Action) As T
+    ' Runs action while a timer closes the first dialog of type T that opens with the answer; returns that dialog.
+    Friend Shared Function CloseDialogDuring(Of T As Form)(action As Action, Optional answer As DialogResult = DialogResult.Cancel) As T
         Dim seen As T = Nothing
         Using timer As New Timer With {.Interval = 200}
             AddHandler timer.Tick, Sub()
                                        For Each open As Form In Application.OpenForms
                                            If TypeOf open Is T Then
                                                seen = CType(open, T)
-                                               open.Close()
+                                               open.DialogResult = answer
                                                Exit For
                                            End If
                                        Next
