@@ -183,8 +183,10 @@ Partial Friend Class MainForm
                     RemoveHandler page.Scroll, AddressOf OnTabScrolled
                     RemoveHandler page.MouseMove, AddressOf UpdateTooltip
                     RemoveHandler page.MouseWheel, AddressOf OnMouseWheel
-                    ' the focus leaves the page first: Mono's TabControl keeps its selection on a removed page that holds it
+                    ' the focus and the selection leave the page first: Mono's TabControl reads its selection while it removes
+                    ' a page (taking the focus back, painting) and keeps it on the next page without showing that page
                     If page.ContainsFocus Then Me._tabDocuments.Focus()
+                    If selectedIndex = i Then Me._tabDocuments.SelectedIndex = -1
                     Me._tabDocuments.TabPages.Remove(page)
                     found = True
                     Exit For
@@ -221,7 +223,7 @@ Partial Friend Class MainForm
 
 
     ''' <summary>
-    ''' Blocks tab selection while a document is under the mouse
+    ''' Blocks selecting the tab of the document under the mouse or being closed
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
@@ -230,7 +232,8 @@ Partial Friend Class MainForm
 
         Try
 
-            e.Cancel = (Me._currentPageUrl <> String.Empty)
+            ' only that tab: Mono's TabControl selects a remaining tab while a page is removed, and must be let do so
+            e.Cancel = (Me._currentPageUrl <> String.Empty AndAlso e.TabPage IsNot Nothing AndAlso CStr(e.TabPage.Tag) = Me._currentPageUrl)
 
         Catch ex As System.Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 60424), "")

@@ -29,10 +29,48 @@ Public Class ViewTests
             Application.DoEvents()
             Assert.Equal(0, form._tabDocuments.SelectedIndex)
             Assert.Equal(first, form._tabDocuments.SelectedTab.Tag)
-            Call_(form, "CloseTabs", False)
+            CloseAllBringsBackTheWelcome(form)
+            form.Close()
+        End Using
+    End Sub
+
+    Private Shared Sub CloseAllBringsBackTheWelcome(form As MainForm)
+        Call_(form, "CloseTabs", False)
+        Application.DoEvents()
+        Assert.Equal(0, form._tabDocuments.TabCount)
+        Assert.True(form._tlpWelcome.Visible)
+    End Sub
+
+    ' Checks that the selected tab is the one of path and that its page is the one shown.
+    Private Shared Sub AssertShown(form As MainForm, path As String)
+        Assert.Equal(path, form._tabDocuments.SelectedTab.Tag)
+        Assert.True(form._tabDocuments.SelectedTab.Visible)
+        Assert.Equal(path, Active(form).FilePath)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingATabLeavesTheChosenNeighbourSelectedAndShown()
+        Dim folder As String = TestDocuments.NewFolder()
+        Dim paths As String() = Array.ConvertAll({"a", "b", "c", "d"}, Function(name) TestDocuments.Make(folder, name & ".bimc"))
+        Using form As MainForm = OpenForm(paths(0), paths(1), paths(2))
+            form.OpenDocuments({paths(2)})
+            ' the close icon of the first tab, left of the selected one: the mouse moves onto it and clicks it
+            Dim documents As Dictionary(Of String, PrintLayout) = CType(GetType(MainForm).GetField("_documents", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form), Dictionary(Of String, PrintLayout))
+            Dim icon As Rectangle = documents(paths(0)).Bounds
+            Dim onIcon As New MouseEventArgs(MouseButtons.Left, 1, icon.X + icon.Width \ 2, icon.Y + icon.Height \ 2, 0)
+            Call_(form, "UpdateHoverCursor", form._tabDocuments, onIcon)
+            Call_(form, "CloseEntryOnClick", form._tabDocuments, onIcon)
             Application.DoEvents()
-            Assert.Equal(0, form._tabDocuments.TabCount)
-            Assert.True(form._tlpWelcome.Visible)
+            AssertShown(form, paths(2))
+
+            ' the selected first tab: the code chooses the new first tab
+            form.OpenDocuments({paths(3)})
+            form.OpenDocuments({paths(1)})
+            Call_(form, "CloseTabs", True)
+            Application.DoEvents()
+            AssertShown(form, paths(2))
+
+            CloseAllBringsBackTheWelcome(form)
             form.Close()
         End Using
     End Sub
