@@ -510,12 +510,13 @@ Friend Class PrintLayout
 
     Private Sub oPrinterDoc_CtxPrintPage(sender As Object, e As PrintPageEventArgs) Handles m_oPrinterDoc.PrintPage
         Try
-            Dim sInfo As PageSlot = Me.m_arrPrintSlots(Me.m_intPrintChIndex)
-            Dim args As New PagePrintEventArgs(Me.m_intPrintItemCount, sInfo.PageNumber, Me.RowCount, sInfo.Row, CSng((Me.m_intPrintChIndex + 1) / Me.m_intPrintPageTotal))
-            RaiseEvent PagePrinting(Me, args)
-            If args.Cancel Then
+            ' Mono ends and sends every page that it starts, a cancelled one too: so the first page is asked for here and
+            ' each further one before the page before it ends (below), and a cancel starts no further page
+            If Me.m_intPrintChIndex = 0 AndAlso Me.IsPageCancelled() Then
+                e.Cancel = True
                 Return
             End If
+            Dim sInfo As PageSlot = Me.m_arrPrintSlots(Me.m_intPrintChIndex)
 
             If Me.Info.ProcessStage = RecordHelpers.Stage.Custom Then
                 '*****************************************
@@ -532,11 +533,19 @@ Friend Class PrintLayout
             RenderChip(e.Graphics, New Rectangle(Point.Empty, sizImageSize), sInfo.ImageIndex)
 
             Me.m_intPrintChIndex += 1
-            e.HasMorePages = Me.m_intPrintChIndex < Me.m_intPrintPageTotal
+            e.HasMorePages = Me.m_intPrintChIndex < Me.m_intPrintPageTotal AndAlso Not Me.IsPageCancelled()
         Catch ex As Exception
             AppUtilities.LogException(ex, "", "")
         End Try
     End Sub
+
+    ' Raises PagePrinting for the page to print next; True where it is cancelled.
+    Private Function IsPageCancelled() As Boolean
+        Dim sInfo As PageSlot = Me.m_arrPrintSlots(Me.m_intPrintChIndex)
+        Dim args As New PagePrintEventArgs(Me.m_intPrintItemCount, sInfo.PageNumber, Me.RowCount, sInfo.Row, CSng((Me.m_intPrintChIndex + 1) / Me.m_intPrintPageTotal))
+        RaiseEvent PagePrinting(Me, args)
+        Return args.Cancel
+    End Function
 
     Private Sub oPrinterDoc_CtxPrintPageQuery(sender As Object, e As QueryPageSettingsEventArgs) Handles m_oPrinterDoc.QueryPageSettings
         Try
@@ -954,7 +963,8 @@ Friend Class PrintLayout
                 End If
 
                 Using oPic As Image = Me.UMetafile
-                    iGraph.DrawImage(oPic, rect, New Rectangle(Point.Empty, oPic.Size), GraphicsUnit.Pixel)
+                    ' the whole image into rect: Mono's drawing enlarges a pixel source rectangle by 100/72 on a printer's graphics
+                    iGraph.DrawImage(oPic, rect)
                 End Using
             Catch ex As Exception
                 AppUtilities.LogException(ex, "", "")

@@ -95,8 +95,8 @@ Public Class PrintTests
                 Assert.False(form.Visible)
                 Assert.Equal("打印中止", form.ErrorMessage)
             End Using
-            Assert.Equal(1, controller.Pages.Sum())
-            Assert.DoesNotContain(2, controller.Pages)
+            ' page 1 printed, and no page (not even a blank one) started after the cancel
+            Assert.Equal(New Integer() {1}, controller.Pages)
         End Using
     End Sub
 
