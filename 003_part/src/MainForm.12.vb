@@ -48,7 +48,9 @@ Partial Friend Class MainForm
             'Reenable the navigation area, and send overlay to back
             DirectCast(_cmbRibbon, Control).Enabled = True
             _tlpMessage.SendToBack()
-            _tlpMessage.Visible = True
+            ' hidden too: Mono restacks it against its neighbour in the panel, the inert WebBrowser, whose window lies outside
+            ' the panel (X refuses it with BadMatch), so it stays drawn above the page
+            _tlpMessage.Visible = False
 
             'Indicate that lock has been turned off
             _isStatusVisible = False

@@ -80,6 +80,21 @@ Public Class ViewTests
     End Function
 
     <Fact>
+    Public Sub TheLoadingBoxNoLongerCoversThePageOnceHiddenAndShowsAgainTheNextTime()
+        Using form As MainForm = OpenForm(TestDocuments.Make(TestDocuments.NewFolder(), "overlay.bimc"))
+            Call_(form, "ShowLoadingOverlay", Nothing, "")
+            Call_(form, "HideLoadingOverlay")
+            Application.DoEvents()
+            Assert.False(form._tlpMessage.Visible)
+            Assert.True(form._tabDocuments.SelectedTab.Visible)
+
+            Call_(form, "ShowLoadingOverlay", Nothing, "")
+            Assert.True(form._tlpMessage.Visible)
+            form.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ZoomStepsStayWithinTheirBoundsAndFitFollowsTheTab()
         Using form As MainForm = OpenForm(TestDocuments.Make(TestDocuments.NewFolder(), "zoom.bimc"))
             Dim document As PrintLayout = Active(form)
