@@ -84,6 +84,7 @@ Partial Friend Class MainForm
                 Dim value = String.Empty
                 AppUtilities.WriteRegistryValue(key, value)
             Next
+            AppUtilities.WriteRegistryValue(StringPool.ResolveString("", 57438), String.Empty)
             UpdateRibbonControls()
             My.Application.DoEvents()
             LoadAboutContent()

@@ -49,6 +49,10 @@ Public Class RecentFilesTests
             Assert.Equal(listed.Count, PopupFiles(form).Count)
             ResetList(form, DialogResult.Yes)
             Assert.Empty(PopupFiles(form))
+            ' the file reopened from the list before the clear is listed again when it is opened after it
+            GetType(MainForm).GetMethod("CloseTabs", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, {False})
+            form.OpenDocuments({paths(1)})
+            Assert.Equal({paths(1)}, PopupFiles(form))
             form.Close()
         End Using
     End Sub
