@@ -40,7 +40,7 @@ Partial Class AboutForm
                 Me.Close()
                 isHandle = True
             End If
-            isHandle = MyBase.ProcessCmdKey(msg, keyData)
+            isHandle = isHandle OrElse MyBase.ProcessCmdKey(msg, keyData)
         Catch ex As Exception
             AppUtilities.LogException(ex, "软件快捷键失效！", "")
         End Try

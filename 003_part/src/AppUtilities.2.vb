@@ -139,7 +139,7 @@ Partial Friend Module AppUtilities
 
         If (svgText Is Nothing) OrElse (svgText.Length = 0) Then Return Nothing
 
-        Dim imageBytes = Encoding.ASCII.GetBytes(svgText)
+        Dim imageBytes = Encoding.UTF8.GetBytes(svgText)
         Using sourceStream As New MemoryStream(imageBytes)
             ImageSVG = Svg.SvgDocument.Open(Of SvgDocument)(sourceStream)
 
@@ -446,7 +446,7 @@ Partial Friend Module AppUtilities
         sub_text = s.Substring(11, 10)
         'find the first index of character: ;
         sub_end_index = sub_text.IndexOf(";")
-        If sub_end_index <> 0 Then
+        If sub_end_index > 0 Then
             img_type = sub_text.Substring(0, sub_end_index)
         Else
             Return String.Empty

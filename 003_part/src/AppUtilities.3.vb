@@ -71,7 +71,7 @@ Partial Module AppUtilities
             Using g = Graphics.FromImage(bitmap)
                 g.Clear(Color.Transparent)
                 g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-                g.DrawImage(loadedImage, 0, 0)
+                g.DrawImage(loadedImage, 0, 0, loadedImage.Width, loadedImage.Height)
             End Using
             DisposeAndNull(loadedImage)
             loadedImage = bitmap

@@ -251,7 +251,7 @@ Partial Module AppUtilities
         Dim index As Integer = -1
         For i As Integer = 0 To Screen.AllScreens.Length - 1
             Dim scrBounds As Rectangle = Screen.AllScreens(i).Bounds
-            If x < scrBounds.Left + scrBounds.Width AndAlso y < scrBounds.Top + scrBounds.Height Then
+            If x >= scrBounds.Left AndAlso y >= scrBounds.Top AndAlso x < scrBounds.Left + scrBounds.Width AndAlso y < scrBounds.Top + scrBounds.Height Then
                 index = i
                 Exit For
             End If
@@ -292,7 +292,7 @@ Partial Module AppUtilities
                 Case ElevationType.TokenElevationTypeFull
                     Return True
                 Case ElevationType.TokenElevationTypeLimited
-                    Return True
+                    Return False
                 Case Else
                     Return False
             End Select

@@ -371,10 +371,10 @@ Partial Module AppUtilities
         End Try
     End Function
     Public Function MakeLong(low As Int16, high As Int16) As Int32
-        Return CInt(high) << 16 Or low And 32767
+        Return CInt(high) << 16 Or low And &HFFFF
     End Function
     Public Function LowWord(value As Int32) As Int16
-        Return value And 32767
+        Return CShort(value << 16 >> 16)
     End Function
     Public Function HighWord(value As Int32) As Int16
         Return value >> 16

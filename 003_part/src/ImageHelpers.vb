@@ -353,8 +353,8 @@ Module ImageHelpers
                 End If
 
                 Width += 1
-                If Width > bmp.Width - 1 Then
-                    Width = bmp.Width - 1
+                If Width > bmp.Width Then
+                    Width = bmp.Width
                 End If
 
                 '计算最下边的位置
@@ -380,8 +380,8 @@ Module ImageHelpers
                     Next
                 End If
                 Height += 1
-                If Height > bmp.Height - 1 Then
-                    Height = bmp.Height - 1
+                If Height > bmp.Height Then
+                    Height = bmp.Height
                 End If
 
                 Result = New Rectangle(Left, Top, Width - Left, Height - Top)

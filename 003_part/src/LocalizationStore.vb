@@ -596,6 +596,7 @@ Module LocalizationStore
 
             ' Create a connection to the database
             conn = OpenConnection()
+            okClose = True
 
             ' Run the query
             cmd = New OdbcCommand(query, conn)

@@ -141,7 +141,7 @@ Partial Friend Class MainForm
                 If 0 <> code Then
 
                     Dim scaled As Integer = ImageHelpers.ScaleAndRound(code)
-                    work = work.Replace(marker & code, CStr(scaled))
+                    work = work.Substring(0, index) & scaled & work.Substring(index + (marker & code).Length)
                 End If
 
                 index = work.IndexOf(marker, index + marker.Length)

@@ -257,7 +257,7 @@ Partial Friend Class MainForm
             e.Graphics.FillRectangle(RecordHelpers.BrushPalette.Sand.Brush, New Rectangle(Point.Empty, New Size(barWidth, Me._picProgress.Height)))
 
             Dim fraction As Single = CSng(Me._downloadPercent / 100)
-            Dim caption As String = StringCodec.Format(StringPool.ResolveString("UPDATED {0}%", 61554), fraction.ToString(StringPool.ResolveString("000", 58667))).ToUpper
+            Dim caption As String = StringCodec.Format(StringPool.ResolveString("UPDATED {0}%", 61554), (fraction * 100).ToString(StringPool.ResolveString("000", 58667))).ToUpper
 
             Dim textBounds As New Rectangle(Point.Empty, Me._picProgress.Size)
             Using textFormat As StringFormat = StringFormat.GenericTypographic

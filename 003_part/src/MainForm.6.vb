@@ -184,8 +184,12 @@ Partial Friend Class MainForm
             If PrintDlg(printDialog) Then
                 printerSettings.SetHdevmode(.DevMode)
                 printerSettings.SetHdevnames(.DevNames)
+                GlobalFree(.DevMode)
+                GlobalFree(.DevNames)
                 Return True
             Else
+                GlobalFree(.DevMode)
+                GlobalFree(.DevNames)
                 Return False
             End If
         End With
@@ -250,7 +254,7 @@ Partial Friend Class MainForm
                     Dim x2 As Boolean = False
                     Dim checkText As String = StringCodec.Format("Always turn off duplex?", New String() {})
                     Cursor = Cursors.Default
-                    Dim result As MsgBoxResult = AppUtilities.ShowMessageWithCheck(Me, StringCodec.Format(frmMessage, New String() {}), AppUtilities.DialogButtons.Question, checkText, x2)
+                    Dim result As MsgBoxResult = AppUtilities.ShowMessageWithCheck(Me, StringCodec.Format(frmMessage, New String() {}), AppUtilities.DialogButtons.Question Or AppUtilities.DialogButtons.inf_YNC, checkText, x2)
 
                     If x2 Then
                         AppUtilities.WriteRegistryValue("DuplexOff", True)
@@ -258,6 +262,9 @@ Partial Friend Class MainForm
 
                     If result = vbCancel Then
                         Exit Sub
+                    End If
+                    If result = vbYes Then
+                        rDoc.Printer.Duplex = Duplex.Simplex
                     End If
                 End If
             End If

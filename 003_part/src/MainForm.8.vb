@@ -54,6 +54,7 @@ Partial Friend Class MainForm
         Try
             Dim defaultCursor As Cursor = Cursors.Default
             Me._tabDocuments.Cursor = defaultCursor
+            Me._currentPageUrl = String.Empty
             If Me._appliedHoverKey <> String.Empty Then
                 Me._appliedHoverKey = String.Empty
                 Me._tabDocuments.Refresh()

@@ -34,7 +34,7 @@ Partial Friend Class MainForm
             Dim maxScrollWidth As String = oElement.GetAttribute("maxScrollWidth")
             Dim suppliedString As String
 
-            suppliedString = maxScrollWidth.Replace(tagName, String.Empty)
+            suppliedString = maxScrollWidth.Replace("noscroll" & tagName, String.Empty)
             suppliedString = suppliedString.Replace("auto", "noscroll")
 
             If Not enabled Then

@@ -849,19 +849,19 @@ Friend Class PrintLayout
                         End If
                         SyncLock Me.m_oStream
                             Me.m_oStream.Position = Me.m_lngChipPosition
-                            Me.m_binMetafileBuffer = New Byte(CInt(Me.m_lngChipLength - 1)) {}
-                            Me.m_oStream.Read(Me.m_binMetafileBuffer, 0, CInt(Me.m_lngChipLength))
+                            Dim binBuffer As Byte() = New Byte(CInt(Me.m_lngChipLength - 1)) {}
+                            Me.m_oStream.Read(binBuffer, 0, CInt(Me.m_lngChipLength))
+                            RecordHelpers.ApplyXorKey(binBuffer)
+                            Me.m_binMetafileBuffer = binBuffer
                         End SyncLock
-                        RecordHelpers.ApplyXorKey(Me.m_binMetafileBuffer)
                     End If
 
                     If (Me.m_binMetafileBuffer Is Nothing) OrElse (Me.m_binMetafileBuffer.Length = 0) Then
                         Return oPic
                     End If
 
-                    Using oMs As New MemoryStream(Me.m_binMetafileBuffer)
-                        oPic = Image.FromStream(oMs)
-                    End Using
+                    ' the image reads its stream as long as it lives (GDI+): the stream stays open with it
+                    oPic = Image.FromStream(New MemoryStream(Me.m_binMetafileBuffer))
                 Catch ex As Exception
                     AppUtilities.LogException(ex, "", "")
                 End Try

@@ -140,7 +140,7 @@ Friend Module StringCodec
 			Dim decompressed(dataLength - 1) As Byte
 			ms.Position = 0
 			Using gz As New GZipStream(ms, CompressionMode.Decompress)
-				gz.Read(decompressed, 0, decompressed.Length)
+				gz.CopyTo(New MemoryStream(decompressed))
 			End Using
 			result = decompressed
 		End Using
@@ -192,7 +192,7 @@ Friend Module StringCodec
 			Dim decompressed(dataLength - 1) As Byte
 			ms.Position = 0
 			Using gz As New GZipStream(ms, CompressionMode.Decompress)
-				gz.Read(decompressed, 0, decompressed.Length)
+				gz.CopyTo(New MemoryStream(decompressed))
 			End Using
 			result = Encoding.Unicode.GetString(decompressed, 0, decompressed.Length)
 		End Using

@@ -278,7 +278,7 @@ Friend NotInheritable Class OperatingSystemInfo
                                         _winName = "Win ME"
                                     End If
                                 Case 90
-                                    _winName = "Win 95 OSR2"
+                                    _winName = "Win ME"
                             End Select
                         End If
                     Case PlatformID.Win32NT

@@ -53,4 +53,17 @@ Public Class StartTests
         End Using
     End Sub
 
+    ' The screen of a window is the one that holds its top left corner: none for a window left of or above every screen.
+    <Fact>
+    Public Sub AWindowOutsideEveryScreenHasNoScreenIndex()
+        Using form As New Form With {.StartPosition = FormStartPosition.Manual}
+            form.Bounds = New Rectangle(10, 10, 400, 300)
+            Assert.Equal(0, AppUtilities.FindScreenIndex(New AppUtilities.DpiContext(form)))
+            For Each corner As Point In {New Point(-900, 10), New Point(10, -700)}
+                form.Bounds = New Rectangle(corner, form.Size)
+                Assert.Equal(-1, AppUtilities.FindScreenIndex(New AppUtilities.DpiContext(form)))
+            Next
+        End Using
+    End Sub
+
 End Class
