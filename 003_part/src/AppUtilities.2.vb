@@ -398,7 +398,7 @@ Partial Friend Module AppUtilities
                 End Select
 
                 Dim buffer = ms.ToArray()
-                result = "data:image/" & format & ";base64," & Convert.ToBase64String(buffer)
+                result = "data:image/" & If(needAlpha, ImageType_png, format) & ";base64," & Convert.ToBase64String(buffer)
                 buffer = Nothing
             End Using
         Catch ex As Exception

@@ -49,7 +49,7 @@ Partial Module AppUtilities
     End Function
     Public Function IsValidFileName(ByVal fileName As String) As Boolean
         If fileName Is Nothing OrElse fileName.Trim() = String.Empty Then Return False
-        For Each ch As Char In Path.GetInvalidPathChars()
+        For Each ch As Char In Path.GetInvalidFileNameChars()
             If InStr(fileName, CStr(ch)) > 0 Then Return False
         Next
         Return True
@@ -251,6 +251,7 @@ Partial Module AppUtilities
             Dim rGotKey As RegistryKey = rkeys
             If (rGotKey IsNot Nothing) Then
                 Result = CStr(rGotKey.GetValue(valueName))
+                rGotKey.Close()
             End If
         Catch
         End Try
@@ -312,7 +313,7 @@ Partial Module AppUtilities
         Dim text As Char() = "0123456789".ToCharArray()
         Dim builder As String = ""
         For index As Integer = 0 To rnd - 1
-            builder &= text(rndo.Next(text.Length - 1))
+            builder &= text(rndo.Next(text.Length))
         Next
         Return builder
     End Function

@@ -96,7 +96,7 @@ Partial Module AppUtilities
                     Dim titleSize As SizeF = SizeF.Empty
                     If LocalizationStore.IsRightToLeft Then
                         If iconImage IsNot Nothing Then
-                            e.Graphics.DrawImage(iconImage, New Rectangle(CInt(e.Bounds.Width - iconImage.Width + ScaleToCurrentDpi(4.0F)), yIcon, sizeIcon.Width, sizeIcon.Height), New Rectangle(0, 0, iconImage.Width, iconImage.Height), GraphicsUnit.Pixel)
+                            e.Graphics.DrawImage(iconImage, New Rectangle(CInt(e.Bounds.Width - iconImage.Width - ScaleToCurrentDpi(4.0F)), yIcon, sizeIcon.Width, sizeIcon.Height), New Rectangle(0, 0, iconImage.Width, iconImage.Height), GraphicsUnit.Pixel)
                         End If
                         sf.FormatFlags = StringFormatFlags.DirectionRightToLeft
                         If toolTipControl.ToolTipTitle.Length <> 0 Then
@@ -158,6 +158,7 @@ Partial Module AppUtilities
 
                         ImageHelpers.DrawFormattedText(e.Graphics, toolTipControl.GetToolTip(e.AssociatedControl), baseFont, Color.White, rect2, sf, Drawing.Text.TextRenderingHint.SystemDefault, Color.Empty)
                     End If
+                    DisposeAndNull(iconImage)
                 End Using
             End If
         Catch ex As Exception
@@ -494,6 +495,7 @@ Partial Module AppUtilities
                 End If
 
                 Dim sTemp As String = CStr(rkAppHKLM.GetValue(StringPool.ResolveString("", 59503), String.Empty))
+                rkAppHKLM.Close()
                 If sTemp = String.Empty Then
                     Return sReaderPath
                 End If

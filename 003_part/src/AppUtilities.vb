@@ -176,6 +176,8 @@ Partial Module AppUtilities
                     Dim featureKey As RegistryKey = parentKey.OpenSubKey(keyName, RegistryKeyPermissionCheck.ReadWriteSubTree, Security.AccessControl.RegistryRights.WriteKey)
                     If featureKey Is Nothing Then featureKey = parentKey.CreateSubKey(keyName)
                     featureKey.SetValue(valueName, 2)
+                    featureKey.Close()
+                    parentKey.Close()
             End Select
 
         Catch ex As Exception
@@ -267,6 +269,7 @@ Partial Module AppUtilities
                     Using HICON As Icon = Icon.FromHandle(iconHandles(0))
                         If HICON Is Nothing = False Then info.Icon = HICON.ToBitmap()
                     End Using
+                    DestroyIcon(iconHandles(0))
                 End If
             End If
 
@@ -298,31 +301,39 @@ Partial Module AppUtilities
             Dim typeKey As RegistryKey
 
             Dim typeName As String = Convert.ToString(extensionKey.GetValue(Nothing))
+            extensionKey.Close()
             typeKey = Registry.ClassesRoot.OpenSubKey(typeName)
 
             If typeKey Is Nothing = False Then
-                Dim iconKey As RegistryKey = typeKey.OpenSubKey(StringPool.ResolveString("", 59957))
-                If iconKey Is Nothing = True Then
-                    'Indirect
-                    Dim linkedKey As RegistryKey = typeKey.OpenSubKey(StringPool.ResolveString("", 59940))
+                Using typeKey
+                    Dim iconKey As RegistryKey = typeKey.OpenSubKey(StringPool.ResolveString("", 59957))
+                    If iconKey Is Nothing = True Then
+                        'Indirect
+                        Dim linkedKey As RegistryKey = typeKey.OpenSubKey(StringPool.ResolveString("", 59940))
 
-                    If linkedKey Is Nothing = False Then
-                        Dim linkedPath As String = StringPool.ResolveString("", 59547) + Convert.ToString(linkedKey.GetValue(Nothing)) + StringPool.ResolveString("", 58891)
-                        iconKey = Registry.ClassesRoot.OpenSubKey(linkedPath)
+                        If linkedKey Is Nothing = False Then
+                            Dim linkedPath As String = StringPool.ResolveString("", 59547) + Convert.ToString(linkedKey.GetValue(Nothing)) + StringPool.ResolveString("", 58891)
+                            linkedKey.Close()
+                            iconKey = Registry.ClassesRoot.OpenSubKey(linkedPath)
 
-                        If iconKey Is Nothing Then Return Nothing
-                    Else
-                        Return Nothing
+                            If iconKey Is Nothing Then Return Nothing
+                        Else
+                            Return Nothing
+                        End If
                     End If
-                End If
 
-                Dim iconSource As String = Convert.ToString(iconKey.GetValue(Nothing))
-                Dim parts() As String = iconSource.Split(","c)
-                Dim iconIndex As Integer = If(parts.Length > 1, Integer.Parse(parts(1)), 0)
-                Dim iconHandles(0) As IntPtr
-                Dim iconCount As Integer = ExtractIconEx(parts(0), iconIndex, iconHandles, Nothing, 1)
+                    Dim iconSource As String = Convert.ToString(iconKey.GetValue(Nothing))
+                    iconKey.Close()
+                    Dim parts() As String = iconSource.Split(","c)
+                    Dim iconIndex As Integer = If(parts.Length > 1, Integer.Parse(parts(1)), 0)
+                    Dim iconHandles(0) As IntPtr
+                    Dim iconCount As Integer = ExtractIconEx(parts(0), iconIndex, iconHandles, Nothing, 1)
 
-                If iconCount > 0 Then result = Icon.FromHandle(iconHandles(0))
+                    If iconCount > 0 Then
+                        result = CType(Icon.FromHandle(iconHandles(0)).Clone(), Icon)
+                        DestroyIcon(iconHandles(0))
+                    End If
+                End Using
             End If
         End If
 
@@ -437,6 +448,7 @@ Partial Module AppUtilities
 #End Region
 #Region "Native functions"
     Private Declare Function AssocQueryString Lib "shlwapi.dll" Alias "AssocQueryStringA" (ByVal flags As Integer, ByVal str As Integer, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal pszAssoc As String, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal pszExtra As String, ByVal pszOut As System.Text.StringBuilder, ByRef pcchOut As UInteger) As Integer
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
     Private Declare Function ExtractIconEx Lib "shell32.dll" Alias "ExtractIconExA" (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpszFile As String, ByVal nIconIndex As Integer, ByVal phiconLarge As IntPtr(), ByVal phiconSmall As IntPtr(), ByVal nIcons As Integer) As Integer
     Private Declare Function memcmp Lib "msvcrt.dll" (ByVal b1 As Byte(), ByVal b2 As Byte(), ByVal count As IntPtr) As Integer
     Private Declare Function GetTickCount64 Lib "Kernel32.dll" () As ULong

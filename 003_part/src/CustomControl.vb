@@ -223,7 +223,9 @@ Friend Class ImageComboBox
                     If ((Me.Images IsNot Nothing) AndAlso (ici.ImageIndex >= 0) AndAlso (ici.ImageIndex < Me.Images.Images.Count)) Then
 
                         If Me.Enabled Then
-                            e.Graphics.DrawImage(Me.Images.Images.Item(ici.ImageIndex), e.Bounds.Left, e.Bounds.Top)
+                            Using img As Image = Me.Images.Images.Item(ici.ImageIndex)
+                                e.Graphics.DrawImage(img, e.Bounds.Left, e.Bounds.Top)
+                            End Using
                         Else
                             Using attributes As System.Drawing.Imaging.ImageAttributes = New System.Drawing.Imaging.ImageAttributes()
                                 attributes.SetColorMatrix(m_cmDisabled, System.Drawing.Imaging.ColorMatrixFlag.[Default], System.Drawing.Imaging.ColorAdjustType.Bitmap)
@@ -231,8 +233,9 @@ Friend Class ImageComboBox
                                 Dim img As Image = Me.Images.Images.Item(ici.ImageIndex)
                                 Dim rect As Rectangle = New Rectangle(e.Bounds.Left, e.Bounds.Top, img.Width, img.Height)
 
-                                e.Graphics.DrawImage(Me.Images.Images.Item(ici.ImageIndex), rect, 0, 0, img.Width, img.Height, GraphicsUnit.Pixel, attributes)
+                                e.Graphics.DrawImage(img, rect, 0, 0, img.Width, img.Height, GraphicsUnit.Pixel, attributes)
 
+                                img.Dispose()
                                 img = Nothing
                             End Using
                         End If

@@ -192,7 +192,7 @@ Module ImageHelpers
 
     Public Function FindEncoder(format As ImageFormat) As ImageCodecInfo
 
-        Dim codecs As ImageCodecInfo() = ImageCodecInfo.GetImageDecoders()
+        Dim codecs As ImageCodecInfo() = ImageCodecInfo.GetImageEncoders()
 
         Dim codec As ImageCodecInfo
 
@@ -495,13 +495,13 @@ Module ImageHelpers
                 gph.Clear(Color.Transparent)
                 gph.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
                 gph.PixelOffsetMode = Drawing2D.PixelOffsetMode.HighQuality
-                Dim huxs As Brush = New TextureBrush(p)
-                Dim gpth As Drawing2D.GraphicsPath = New Drawing2D.GraphicsPath
-                gpth.AddArc(0, 0, d, d, 180, 90)
-                gpth.AddArc(bnm.Width - d, 0, d, d, 270, 90)
-                gpth.AddArc(bnm.Width - d, bnm.Height - d, d, d, 0, 90)
-                gpth.AddArc(0, bnm.Height - d, d, d, 90, 90)
-                gph.FillPath(huxs, gpth)
+                Using huxs As Brush = New TextureBrush(p), gpth As Drawing2D.GraphicsPath = New Drawing2D.GraphicsPath
+                    gpth.AddArc(0, 0, d, d, 180, 90)
+                    gpth.AddArc(bnm.Width - d, 0, d, d, 270, 90)
+                    gpth.AddArc(bnm.Width - d, bnm.Height - d, d, d, 0, 90)
+                    gpth.AddArc(0, bnm.Height - d, d, d, 90, 90)
+                    gph.FillPath(huxs, gpth)
+                End Using
                 rnm = bnm
             End Using
             Return rnm

@@ -262,12 +262,12 @@ Partial Friend Class MainForm
     Private Function GenerateRandomName(ByRef length As Integer) As String
 
         Dim generator As New Random
-        Dim chars() As Char = "0123456789abcdefghigklmnopqrstuvwxyz".ToCharArray
+        Dim chars() As Char = "0123456789abcdefghijklmnopqrstuvwxyz".ToCharArray
 
         Dim result As String = String.Empty
         For i As Integer = 0 To length - 1
 
-            result &= chars(generator.Next(chars.Length - 1))
+            result &= chars(generator.Next(chars.Length))
         Next
 
         Return result

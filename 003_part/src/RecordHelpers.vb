@@ -1120,6 +1120,9 @@ Module RecordHelpers
             Grey.Dispose()
             Ivory.Dispose()
             Linen.Dispose()
+            For Each rampBrush As ColorBrush In rampBrushes
+                rampBrush.Dispose()
+            Next
         End Sub
 
         Friend Class ColorBrush

@@ -73,6 +73,7 @@ Friend Module StringCodec
 	' DecodeSpecialChars: Replaces special characters with their HTML-Code equivalents
 	' DecodeSpecialChars: Ersetzt besondere Zeichen mit ihren HTML-Code-Aequivalenten
 	Public Function DecodeSpecialChars(ByVal e As String) As String
+		e = e.Replace("&", "&amp;")
 		e = e.Replace("""", "&quot;")
 		e = e.Replace("'", "&apos;")
 		e = e.Replace("<", "&lt;")

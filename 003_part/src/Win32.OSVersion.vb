@@ -267,7 +267,7 @@ Friend NotInheritable Class OperatingSystemInfo
                                 Case 0
                                     Select Case csdVersion
                                         Case "B", "C"
-                                            _winName = "Win 98"
+                                            _winName = "Win 95 OSR2"
                                         Case Else
                                             _winName = "Win 95"
                                     End Select
@@ -275,7 +275,7 @@ Friend NotInheritable Class OperatingSystemInfo
                                     If csdVersion = "A" Then
                                         _winName = "Win 98 SE"
                                     Else
-                                        _winName = "Win ME"
+                                        _winName = "Win 98"
                                     End If
                                 Case 90
                                     _winName = "Win ME"
@@ -305,28 +305,30 @@ Friend NotInheritable Class OperatingSystemInfo
                             Case 6
                                 Select Case minor
                                     Case 0
-                                        If productType = 3 Then
+                                        If productType = 1 Then
+                                            _winName = "Windows Vista"
+                                        Else
                                             _winName = "Server 2008"
                                         End If
                                     Case 1
                                         Select Case productType
                                             Case 1
                                                 _winName = "Windows 7"
-                                            Case 3
+                                            Case 2, 3
                                                 _winName = "Server 2008 R2"
                                         End Select
                                     Case 2
                                         Select Case productType
                                             Case 1
                                                 _winName = "Windows 8"
-                                            Case 3
+                                            Case 2, 3
                                                 _winName = "Server 2012"
                                         End Select
                                     Case 3
                                         Select Case productType
                                             Case 1
                                                 _winName = "Windows 8.1"
-                                            Case 3
+                                            Case 2, 3
                                                 _winName = "Server 2012 R2"
                                         End Select
                                 End Select
@@ -421,7 +423,9 @@ Friend NotInheritable Class OperatingSystemInfo
 
         Dim isWow64 As Boolean
         Dim retVal As Boolean
-        retVal = fnDelegate.Invoke(Diagnostics.Process.GetCurrentProcess().Handle, isWow64)
+        Using current As Diagnostics.Process = Diagnostics.Process.GetCurrentProcess()
+            retVal = fnDelegate.Invoke(current.Handle, isWow64)
+        End Using
 
         If retVal = False Then
             Return False

@@ -52,9 +52,9 @@ Friend Module WindowNative
 			Dim close As MethodInfo = multipartEncoder.GetType() _
 									.GetMethod("Close", BindingFlags.Instance Or
 									 BindingFlags.NonPublic)
-			encoded = Encoding.UTF8.GetString(memStream.ToArray())
-			' Clean up.
+			' Close flushes what the writer holds into the stream: before the stream is read
 			close.Invoke(multipartEncoder, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Object() {}, Nothing)
+			encoded = Encoding.UTF8.GetString(memStream.ToArray())
 		End Using
 		encoded = encoded.Replace("MIME-Version: 1.0" & vbCrLf, "")
 		encoded = encoded.Replace(vbCrLf & "null" & vbCrLf & vbCrLf, "")
@@ -130,8 +130,8 @@ Friend Module WindowNative
 				Exit Sub
 			End If
 			Dim rectScreen As Rectangle = Screen.AllScreens(iScreenNum).WorkingArea
-			fOffRight = rectTooltip.Right > rectScreen.Width
-			fOffLeft = rectTooltip.Bottom > rectScreen.Height
+			fOffRight = rectTooltip.Right > rectScreen.Right
+			fOffLeft = rectTooltip.Bottom > rectScreen.Bottom
 			If Not fOffRight AndAlso Not fOffLeft Then
 				Exit Sub
 			End If

@@ -253,6 +253,8 @@ unsigned int ExtractIconExA(const char *file, int index, HANDLE *large, HANDLE *
     return 0;
 }
 
+BOOL DestroyIcon(HANDLE icon) { (void)icon; return 0; /* user32: ExtractIconExA gives no icon to destroy */ }
+
 int32_t AssocQueryStringA(int flags, int str, const char *assoc, const char *extra, char *out, uint32_t *outLen)
 {
     (void)flags; (void)str; (void)assoc; (void)extra; (void)out; (void)outLen;
