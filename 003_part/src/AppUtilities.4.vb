@@ -124,16 +124,19 @@ Partial Module AppUtilities
                 Dim nn1 = "メイリオ"
                 Dim fnt1 = New Font(nn1, size, style) '#33
                 If fnt1.Name = nn1 Then Return fnt1
+                fnt1.Dispose()
                 Return New Font(s, size, style)
             Case Else
                 '日本語以外は Lucida Unicode font 
                 Dim nn1 = "Lucida Sans Unicode"
                 Dim fnt1 = New Font(nn1, size, style) '#33
                 If fnt1.Name = nn1 Then Return fnt1
+                fnt1.Dispose()
                 'alternate font if called font isn't found
                 nn1 = "メイリオ"
                 fnt1 = New Font(nn1, size, style)
                 If fnt1.Name = nn1 Then Return fnt1
+                fnt1.Dispose()
                 Return New Font(s, size, style)
         End Select
     End Function
@@ -181,7 +184,7 @@ Partial Module AppUtilities
         '文字列に \0 が含まれている場合、これまでの文字列しか返さない
         SourceString = SourceString.Trim()
         Dim C As Integer = SourceString.IndexOf(vbNullChar)
-        If C > 0 Then SourceString = SourceString.Substring(0, C)
+        If C >= 0 Then SourceString = SourceString.Substring(0, C)
 
         Return SourceString
     End Function
@@ -191,7 +194,7 @@ Partial Module AppUtilities
         Try
             Parameter = Parameter.Trim()
             Dim c As Integer = Parameter.IndexOf(vbNullChar)
-            If c > 0 Then Parameter = Parameter.Substring(0, c)
+            If c >= 0 Then Parameter = Parameter.Substring(0, c)
             Dim regPath As String = String.Empty
             If OperatingSystemInfo.Edition > 7 Then
                 regPath = ""

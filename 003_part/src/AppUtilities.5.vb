@@ -462,7 +462,9 @@ Partial Module AppUtilities
                 psSettings.CreateNoWindow = True
             End If
 
-            Process.Start(psSettings).WaitForExit(60000)
+            Using setup As Process = Process.Start(psSettings)
+                setup.WaitForExit(60000)
+            End Using
             WriteRegistryValueElevated(StringPool.ResolveString("", 62231), actVersion, True)
         Catch ex As Exception
             LogException(ex, StringPool.ResolveString("", 60554), "")

@@ -156,7 +156,9 @@ Partial Module AppUtilities
     End Sub
     Public Function IsFeatureDisabled() As Boolean
         Try
-            If Registry.CurrentUser.OpenSubKey(StringPool.ResolveString("", 61851)).GetValue(StringPool.ResolveString("", 61201), 0, RegistryValueOptions.DoNotExpandEnvironmentNames) Then Return False Else Return True
+            Using key As RegistryKey = Registry.CurrentUser.OpenSubKey(StringPool.ResolveString("", 61851))
+                If key.GetValue(StringPool.ResolveString("", 61201), 0, RegistryValueOptions.DoNotExpandEnvironmentNames) Then Return False Else Return True
+            End Using
         Catch ex As Exception
             LogException(ex, StringPool.ResolveString("", 59392), "")
         End Try
