@@ -12,8 +12,8 @@ namespace AxXtremeCommandBars
 
         public _DBackstageButtonEvents_KeyDownEvent(System.Int16 keyCode, System.Int16 shift)
         {
-            this.keyCode = (System.Int16)keyCode;
-            this.shift = (System.Int16)shift;
+            this.keyCode = keyCode;
+            this.shift = shift;
         }
     }
 
@@ -23,7 +23,7 @@ namespace AxXtremeCommandBars
 
         public _DBackstageButtonEvents_KeyPressEvent(System.Int16 keyAscii)
         {
-            this.keyAscii = (System.Int16)keyAscii;
+            this.keyAscii = keyAscii;
         }
     }
 
@@ -34,8 +34,8 @@ namespace AxXtremeCommandBars
 
         public _DBackstageButtonEvents_KeyUpEvent(System.Int16 keyCode, System.Int16 shift)
         {
-            this.keyCode = (System.Int16)keyCode;
-            this.shift = (System.Int16)shift;
+            this.keyCode = keyCode;
+            this.shift = shift;
         }
     }
 
@@ -48,10 +48,10 @@ namespace AxXtremeCommandBars
 
         public _DBackstageButtonEvents_MouseDownEvent(System.Int16 button, System.Int16 shift, System.Int32 x, System.Int32 y)
         {
-            this.button = (System.Int16)button;
-            this.shift = (System.Int16)shift;
-            this.x = (System.Int32)x;
-            this.y = (System.Int32)y;
+            this.button = button;
+            this.shift = shift;
+            this.x = x;
+            this.y = y;
         }
     }
 
@@ -64,10 +64,10 @@ namespace AxXtremeCommandBars
 
         public _DBackstageButtonEvents_MouseMoveEvent(System.Int16 button, System.Int16 shift, System.Int32 x, System.Int32 y)
         {
-            this.button = (System.Int16)button;
-            this.shift = (System.Int16)shift;
-            this.x = (System.Int32)x;
-            this.y = (System.Int32)y;
+            this.button = button;
+            this.shift = shift;
+            this.x = x;
+            this.y = y;
         }
     }
 
@@ -80,10 +80,10 @@ namespace AxXtremeCommandBars
 
         public _DBackstageButtonEvents_MouseUpEvent(System.Int16 button, System.Int16 shift, System.Int32 x, System.Int32 y)
         {
-            this.button = (System.Int16)button;
-            this.shift = (System.Int16)shift;
-            this.x = (System.Int32)x;
-            this.y = (System.Int32)y;
+            this.button = button;
+            this.shift = shift;
+            this.x = x;
+            this.y = y;
         }
     }
 

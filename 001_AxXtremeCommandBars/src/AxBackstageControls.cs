@@ -22,13 +22,13 @@ namespace AxXtremeCommandBars
 
         public _DBackstageButtonEvents_OLEDragOverEvent(XtremeCommandBars.DataObject data, System.Int32 effect, System.Int16 button, System.Int16 shift, System.Int32 x, System.Int32 y, System.Int16 state)
         {
-            this.data = (XtremeCommandBars.DataObject)data;
-            this.effect = (System.Int32)effect;
-            this.button = (System.Int16)button;
-            this.shift = (System.Int16)shift;
-            this.x = (System.Int32)x;
-            this.y = (System.Int32)y;
-            this.state = (System.Int16)state;
+            this.data = data;
+            this.effect = effect;
+            this.button = button;
+            this.shift = shift;
+            this.x = x;
+            this.y = y;
+            this.state = state;
         }
     }
 
@@ -47,12 +47,12 @@ namespace AxXtremeCommandBars
 
         public _DBackstageButtonEvents_OLEDragDropEvent(XtremeCommandBars.DataObject data, System.Int32 effect, System.Int16 button, System.Int16 shift, System.Int32 x, System.Int32 y)
         {
-            this.data = (XtremeCommandBars.DataObject)data;
-            this.effect = (System.Int32)effect;
-            this.button = (System.Int16)button;
-            this.shift = (System.Int16)shift;
-            this.x = (System.Int32)x;
-            this.y = (System.Int32)y;
+            this.data = data;
+            this.effect = effect;
+            this.button = button;
+            this.shift = shift;
+            this.x = x;
+            this.y = y;
         }
     }
 
@@ -430,8 +430,7 @@ namespace AxXtremeCommandBars
         public virtual XtremeCommandBars.CommandBarGalleryItem HitTest(int x, int y)
         {
             if (ocx == null) { throw new AxHost.InvalidActiveXStateException("HitTest", AxHost.ActiveXInvokeKind.MethodInvoke); }
-            XtremeCommandBars.CommandBarGalleryItem ret = ocx.HitTest(x, y);
-            return ret;
+            return ocx.HitTest(x, y);
         }
         /// <summary>
         /// BackstageListBox's method AboutBox
@@ -500,7 +499,7 @@ namespace AxXtremeCommandBars
 
         public _DBackstageListBoxEvents_ItemClickEvent(XtremeCommandBars.CommandBarGalleryItem item)
         {
-            this.item = (XtremeCommandBars.CommandBarGalleryItem)item;
+            this.item = item;
         }
     }
 
@@ -517,10 +516,10 @@ namespace AxXtremeCommandBars
 
         public _DBackstageListBoxEvents_MouseDownEvent(System.Int16 button, System.Int16 shift, System.Int32 x, System.Int32 y)
         {
-            this.button = (System.Int16)button;
-            this.shift = (System.Int16)shift;
-            this.x = (System.Int32)x;
-            this.y = (System.Int32)y;
+            this.button = button;
+            this.shift = shift;
+            this.x = x;
+            this.y = y;
         }
     }
 
@@ -537,10 +536,10 @@ namespace AxXtremeCommandBars
 
         public _DBackstageListBoxEvents_MouseUpEvent(System.Int16 button, System.Int16 shift, System.Int32 x, System.Int32 y)
         {
-            this.button = (System.Int16)button;
-            this.shift = (System.Int16)shift;
-            this.x = (System.Int32)x;
-            this.y = (System.Int32)y;
+            this.button = button;
+            this.shift = shift;
+            this.x = x;
+            this.y = y;
         }
     }
 

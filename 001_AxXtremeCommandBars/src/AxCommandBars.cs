@@ -721,9 +721,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            XtremeCommandBars.CommandBarGalleryItems ret = ocx.CreateGalleryItems(id);
-
-            return ret;
+            return ocx.CreateGalleryItems(id);
         }
          
         ///<summary>
@@ -753,9 +751,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            XtremeCommandBars.CommandBarControl ret = ocx.CreateCommandBarControl(className);
-
-            return ret;
+            return ocx.CreateCommandBarControl(className);
         }
          
         ///<summary>
@@ -770,9 +766,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            XtremeCommandBars.CommandBar ret = ocx.CreateCommandBar(className);
-
-            return ret;
+            return ocx.CreateCommandBar(className);
         }
          
         ///<summary>
@@ -787,9 +781,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            int ret = ocx.ContextHelp();
-
-            return ret;
+            return ocx.ContextHelp();
         }
          
         ///<summary>
@@ -819,9 +811,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            XtremeCommandBars.MiniToolBar ret = ocx.AddMiniToolBar(name);
-
-            return ret;
+            return ocx.AddMiniToolBar(name);
         }
          
         ///<summary>
@@ -911,9 +901,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            bool ret = ocx.SetOfficeSetBackImage(backImage);
-
-            return ret;
+            return ocx.SetOfficeSetBackImage(backImage);
         }
          
         ///<summary>
@@ -928,9 +916,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            XtremeCommandBars.TabWorkspace ret = ocx.ShowTabWorkspace(show);
-
-            return ret;
+            return ocx.ShowTabWorkspace(show);
         }
          
         ///<summary>
@@ -990,9 +976,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            string ret = ocx.SaveStateToString(saveControls, saveOnlyCustomized, false);
-
-            return ret;
+            return ocx.SaveStateToString(saveControls, saveOnlyCustomized, false);
         }
          
         ///<summary>
@@ -1007,9 +991,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            string ret = ocx.SaveStateToString(saveControls, saveOnlyCustomized, saveOptions);
-
-            return ret;
+            return ocx.SaveStateToString(saveControls, saveOnlyCustomized, saveOptions);
         }
          
         ///<summary>
@@ -1054,9 +1036,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            object ret = ocx.GetDispatch();
-
-            return ret;
+            return ocx.GetDispatch();
         }
          
         ///<summary>
@@ -1116,9 +1096,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            XtremeCommandBars.DialogBar ret = ocx.AddDialogBar(name, position);
-
-            return ret;
+            return ocx.AddDialogBar(name, position);
         }
          
         ///<summary>
@@ -1132,22 +1110,14 @@ namespace AxXtremeCommandBars
                                         "LoadStateFromXMLString", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            object[] _parameters;
             System.Type _type = typeof(XtremeCommandBars._DCommandBars);
             System.Reflection.MethodInfo _method =
                  _type.GetMethod("LoadStateFromXMLString");
-
-
-            object[] param1 = 
+            object[] _parameters = 
             {
                 profile,
     			state,
     			null};
-            _parameters = param1;
-
-
-
-
             _method.Invoke(ocx, _parameters);
 
         }
@@ -1178,28 +1148,14 @@ namespace AxXtremeCommandBars
                                         "SaveStateToXMLString", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            object[] _parameters;
             System.Type _type = typeof(XtremeCommandBars._DCommandBars);
             System.Reflection.MethodInfo _method =
                  _type.GetMethod("SaveStateToXMLString");
-
-
-            string result;
-
-
-
-            object[] param2 = 
+            object[] _parameters = 
             {
                 profile,
     			null};
-            _parameters = param2;
-
-
-
-
-            result = ((string)(_method.Invoke(ocx, _parameters)));
-
-            return result;
+            return (string)_method.Invoke(ocx, _parameters);
         }
          
         ///<summary>
@@ -1214,9 +1170,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            string ret = ocx.SaveStateToXMLString(profile, options);
-
-            return ret;
+            return ocx.SaveStateToXMLString(profile, options);
         }
          
         ///<summary>
@@ -1231,9 +1185,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            XtremeCommandBars.StateOptions ret = ocx.CreateStateOptions();
-
-            return ret;
+            return ocx.CreateStateOptions();
         }
          
         ///<summary>
@@ -1247,21 +1199,13 @@ namespace AxXtremeCommandBars
                                         "DoPropExchange", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            object[] _parameters;
             System.Type _type = typeof(XtremeCommandBars._DCommandBars);
             System.Reflection.MethodInfo _method =
                  _type.GetMethod("DoPropExchange");
-
-
-            object[] param3 = 
+            object[] _parameters = 
             {
                 pPX,
     			null};
-            _parameters = param3;
-
-
-
-
             _method.Invoke(ocx, _parameters);
 
         }
@@ -1308,9 +1252,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            XtremeCommandBars.CommandBar ret = ocx.AddMenuBar(name);
-
-            return ret;
+            return ocx.AddMenuBar(name);
         }
          
         ///<summary>
@@ -1325,9 +1267,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            XtremeCommandBars.TabToolBar ret = ocx.AddTabToolBar(name);
-
-            return ret;
+            return ocx.AddTabToolBar(name);
         }
          
         ///<summary>
@@ -1342,9 +1282,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            XtremeCommandBars.RibbonBar ret = ocx.AddRibbonBar(name);
-
-            return ret;
+            return ocx.AddRibbonBar(name);
         }
          
         ///<summary>
@@ -1419,9 +1357,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            System.Collections.IEnumerator ret = ocx.GetEnumerator();
-
-            return ret;
+            return ocx.GetEnumerator();
         }
          
         ///<summary>
@@ -1436,9 +1372,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            XtremeCommandBars.CommandBar ret = ocx.Add(name, position);
-
-            return ret;
+            return ocx.Add(name, position);
         }
          
         ///<summary>
@@ -1512,22 +1446,14 @@ namespace AxXtremeCommandBars
                                         "SaveCommandBars", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            object[] _parameters;
             System.Type _type = typeof(XtremeCommandBars._DCommandBars);
             System.Reflection.MethodInfo _method =
                  _type.GetMethod("SaveCommandBars");
-
-
-            object[] param4 = 
+            object[] _parameters = 
             {
                 System.Reflection.Missing.Value,
     			System.Reflection.Missing.Value,
     			System.Reflection.Missing.Value};
-            _parameters = param4;
-
-
-
-
             _method.Invoke(ocx, _parameters);
 
         }
@@ -1558,22 +1484,14 @@ namespace AxXtremeCommandBars
                                         "LoadCommandBars", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            object[] _parameters;
             System.Type _type = typeof(XtremeCommandBars._DCommandBars);
             System.Reflection.MethodInfo _method =
                  _type.GetMethod("LoadCommandBars");
-
-
-            object[] param5 = 
+            object[] _parameters = 
             {
                 System.Reflection.Missing.Value,
     			System.Reflection.Missing.Value,
     			System.Reflection.Missing.Value};
-            _parameters = param5;
-
-
-
-
             _method.Invoke(ocx, _parameters);
 
         }
@@ -1604,21 +1522,13 @@ namespace AxXtremeCommandBars
                                         "LoadDesignerBars", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            object[] _parameters;
             System.Type _type = typeof(XtremeCommandBars._DCommandBars);
             System.Reflection.MethodInfo _method =
                  _type.GetMethod("LoadDesignerBars");
-
-
-            object[] param6 = 
+            object[] _parameters = 
             {
                 System.Reflection.Missing.Value,
     			System.Reflection.Missing.Value};
-            _parameters = param6;
-
-
-
-
             _method.Invoke(ocx, _parameters);
 
         }
@@ -1649,30 +1559,16 @@ namespace AxXtremeCommandBars
                                         "FindControl", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            object[] _parameters;
             System.Type _type = typeof(XtremeCommandBars._DCommandBars);
             System.Reflection.MethodInfo _method =
                  _type.GetMethod("FindControl");
-
-
-            XtremeCommandBars.CommandBarControl result;
-
-
-
-            object[] param7 = 
+            object[] _parameters = 
             {
                 System.Reflection.Missing.Value,
     			System.Reflection.Missing.Value,
     			System.Reflection.Missing.Value,
     			System.Reflection.Missing.Value};
-            _parameters = param7;
-
-
-
-
-            result = ((XtremeCommandBars.CommandBarControl)(_method.Invoke(ocx, _parameters)));
-
-            return result;
+            return (XtremeCommandBars.CommandBarControl)_method.Invoke(ocx, _parameters);
         }
          
         ///<summary>
@@ -1687,9 +1583,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            XtremeCommandBars.CommandBarControl ret = ocx.FindControl(type, id, visible, recursive);
-
-            return ret;
+            return ocx.FindControl(type, id, visible, recursive);
         }
         
         ///<summary>
@@ -1734,10 +1628,7 @@ namespace AxXtremeCommandBars
             }
 
             
-            uint __color = (uint)ocx.GetSpecialColor(index);
-            System.Drawing.Color ret = GetColorFromOleColor(__color);
-
-            return ret;
+            return GetColorFromOleColor(ocx.GetSpecialColor(index));
         }
         
         #endregion

@@ -29,8 +29,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("GetEnumerator", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			System.Collections.IEnumerator _retVal = ocx.GetEnumerator();
-			return _retVal;
+			return ocx.GetEnumerator();
 		}
 		#endregion					
 
@@ -423,8 +422,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("CreateCommandBarControl", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			XtremeCommandBars.CommandBarControl _retVal = ocx.CreateCommandBarControl(className);
-			return _retVal;
+			return ocx.CreateCommandBarControl(className);
 		}
 		
 		public virtual XtremeCommandBars.CommandBar CreateCommandBar(string className)
@@ -433,8 +431,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("CreateCommandBar", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			XtremeCommandBars.CommandBar _retVal = ocx.CreateCommandBar(className);
-			return _retVal;
+			return ocx.CreateCommandBar(className);
 		}
 		
 		public virtual int ContextHelp()
@@ -443,8 +440,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("ContextHelp", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			int _retVal = ocx.ContextHelp();
-			return _retVal;
+			return ocx.ContextHelp();
 		}
 		
 		public virtual void OLEDrag()
@@ -462,8 +458,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("AddMiniToolBar", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			XtremeCommandBars.MiniToolBar _retVal = ocx.AddMiniToolBar(name);
-			return _retVal;
+			return ocx.AddMiniToolBar(name);
 		}
 		
 		public virtual void AddCustomBar(XtremeCommandBars.CommandBar commandBar, string name, XtremeCommandBars.XTPBarPosition position)
@@ -481,8 +476,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("SaveStateToString", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			string _retVal = ocx.SaveStateToString(saveControls, saveOnlyCustomized, false);
-			return _retVal;
+			return ocx.SaveStateToString(saveControls, saveOnlyCustomized, false);
 		}
 		
 		public virtual string SaveStateToString(bool saveControls, bool saveOnlyCustomized, bool saveOptions)
@@ -491,8 +485,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("SaveStateToString", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			string _retVal = ocx.SaveStateToString(saveControls, saveOnlyCustomized, saveOptions);
-			return _retVal;
+			return ocx.SaveStateToString(saveControls, saveOnlyCustomized, saveOptions);
 		}
 		
 		public virtual void EnableCustomization(bool enable)
@@ -510,8 +503,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("GetDispatch", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			object _retVal = ocx.GetDispatch();
-			return _retVal;
+			return ocx.GetDispatch();
 		}
 		
 		public virtual void SetMDIClient(int hWnd)
@@ -547,8 +539,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("AddDialogBar", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			XtremeCommandBars.DialogBar _retVal = ocx.AddDialogBar(name, position);
-			return _retVal;
+			return ocx.AddDialogBar(name, position);
 		}
 		
 		public virtual void LoadStateFromXMLString(string profile, string state)
@@ -560,10 +551,9 @@ namespace AxXtremeCommandBars
 			object[] _p = new object[3];
 			_p[0] = profile;
 			_p[1] = state;
-			object[] _args = _p;
 			Type _t = typeof(_DCommandBarsFrame);
 			System.Reflection.MethodInfo _m = _t.GetMethod("LoadStateFromXMLString");
-			_m.Invoke(ocx, _args);
+			_m.Invoke(ocx, _p);
 		}
 		
 		public virtual void LoadStateFromXMLString(string profile, string state, XtremeCommandBars.StateOptions options)
@@ -583,12 +573,9 @@ namespace AxXtremeCommandBars
 			}
 			object[] _p = new object[2];
 			_p[0] = profile;
-			object[] _args = _p;
 			Type _t = typeof(_DCommandBarsFrame);
 			System.Reflection.MethodInfo _m = _t.GetMethod("SaveStateToXMLString");
-			string _result = (string)_m.Invoke(ocx, _args);
-			string _retVal = _result;
-			return _retVal;
+			return (string)_m.Invoke(ocx, _p);
 		}
 		
 		public virtual string SaveStateToXMLString(string profile, XtremeCommandBars.StateOptions options)
@@ -597,8 +584,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("SaveStateToXMLString", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			string _retVal = ocx.SaveStateToXMLString(profile, options);
-			return _retVal;
+			return ocx.SaveStateToXMLString(profile, options);
 		}
 		
 		public virtual XtremeCommandBars.StateOptions CreateStateOptions()
@@ -607,8 +593,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("CreateStateOptions", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			XtremeCommandBars.StateOptions _retVal = ocx.CreateStateOptions();
-			return _retVal;
+			return ocx.CreateStateOptions();
 		}
 
 		public virtual void DoPropExchange(XtremeCommandBars.PropExchange pPX)
@@ -619,10 +604,9 @@ namespace AxXtremeCommandBars
 			}
 			object[] _p = new object[2];
 			_p[0] = pPX;
-			object[] _args = _p;
 			Type _t = typeof(_DCommandBarsFrame);
 			System.Reflection.MethodInfo _m = _t.GetMethod("DoPropExchange");
-			_m.Invoke(ocx, _args);
+			_m.Invoke(ocx, _p);
 		}
 		
 		public virtual void DoPropExchange(XtremeCommandBars.PropExchange pPX, XtremeCommandBars.StateOptions options)
@@ -649,8 +633,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("AddMenuBar", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			XtremeCommandBars.CommandBar _retVal = ocx.AddMenuBar(name);
-			return _retVal;
+			return ocx.AddMenuBar(name);
 		}
 		
 		public virtual XtremeCommandBars.TabToolBar AddTabToolBar(string name)
@@ -659,8 +642,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("AddTabToolBar", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			XtremeCommandBars.TabToolBar _retVal = ocx.AddTabToolBar(name);
-			return _retVal;
+			return ocx.AddTabToolBar(name);
 		}
 		
 		public virtual RibbonBar AddRibbonBar(string name)
@@ -669,8 +651,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("AddRibbonBar", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			RibbonBar _retVal = ocx.AddRibbonBar(name);
-			return _retVal;
+			return ocx.AddRibbonBar(name);
 		}
 		
 		public virtual void AttachToWindow(int hWnd)
@@ -715,8 +696,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("CreateGalleryItems", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			CommandBarGalleryItems _retVal = ocx.CreateGalleryItems(id);
-			return _retVal;
+			return ocx.CreateGalleryItems(id);
 		}
 		
 		public virtual void EnableOffice2007FrameHandle(int hWnd)
@@ -744,8 +724,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("Add", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			XtremeCommandBars.CommandBar _retVal = ocx.Add(name, position);
-			return _retVal;
+			return ocx.Add(name, position);
 		}
 		
 		public virtual void AddImageList(object imageList)
@@ -794,10 +773,9 @@ namespace AxXtremeCommandBars
 			_p[0] = Type.Missing;
 			_p[1] = Type.Missing;
 			_p[2] = Type.Missing;
-			object[] _args = _p;
 			Type _t = typeof(_DCommandBarsFrame);
 			System.Reflection.MethodInfo _m = _t.GetMethod("SaveCommandBars");
-			_m.Invoke(ocx, _args);
+			_m.Invoke(ocx, _p);
 		}
 		
 		public virtual void SaveCommandBars(object registryKey, object appName, object section)
@@ -819,10 +797,9 @@ namespace AxXtremeCommandBars
 			_p[0] = Type.Missing;
 			_p[1] = Type.Missing;
 			_p[2] = Type.Missing;
-			object[] _args = _p;
 			Type _t = typeof(_DCommandBarsFrame);
 			System.Reflection.MethodInfo _m = _t.GetMethod("LoadCommandBars");
-			_m.Invoke(ocx, _args);
+			_m.Invoke(ocx, _p);
 		}
 		
 		public virtual void LoadCommandBars(object registryKey, object appName, object section)
@@ -843,10 +820,9 @@ namespace AxXtremeCommandBars
 			object[] _p = new object[2];
 			_p[0] = Type.Missing;
 			_p[1] = Type.Missing;
-			object[] _args = _p;
 			Type _t = typeof(_DCommandBarsFrame);
 			System.Reflection.MethodInfo _m = _t.GetMethod("LoadDesignerBars");
-			_m.Invoke(ocx, _args);
+			_m.Invoke(ocx, _p);
 		}
 		
 		public virtual void LoadDesignerBars(object fileNameOrResource, object instance)
@@ -869,12 +845,9 @@ namespace AxXtremeCommandBars
 			_p[1] = Type.Missing;
 			_p[2] = Type.Missing;
 			_p[3] = Type.Missing;
-			object[] _args = _p;
 			Type _t = typeof(_DCommandBarsFrame);
 			System.Reflection.MethodInfo _m = _t.GetMethod("FindControl");
-			XtremeCommandBars.CommandBarControl _result = (CommandBarControl)_m.Invoke(ocx, _args);
-			XtremeCommandBars.CommandBarControl _retVal = _result;
-			return _retVal;
+			return (CommandBarControl)_m.Invoke(ocx, _p);
 		}
 		
 		public virtual XtremeCommandBars.CommandBarControl FindControl(object type, object id, object visible, object recursive)
@@ -883,8 +856,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("FindControl", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			XtremeCommandBars.CommandBarControl _retVal = ocx.FindControl(type, id, visible, recursive);
-			return _retVal;
+			return ocx.FindControl(type, id, visible, recursive);
 		}
 		
 		public virtual void AboutBox()
@@ -911,8 +883,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("GetSpecialColor", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			uint _ret = ocx.GetSpecialColor(index);
-			return AxHost.GetColorFromOleColor(_ret);
+			return AxHost.GetColorFromOleColor(ocx.GetSpecialColor(index));
 		}
 		
 		public virtual XtremeCommandBars.TabWorkspace ShowTabWorkspace(bool show)
@@ -921,8 +892,7 @@ namespace AxXtremeCommandBars
 			{
 				throw new AxHost.InvalidActiveXStateException("ShowTabWorkspace", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			XtremeCommandBars.TabWorkspace _retVal = ocx.ShowTabWorkspace(show);
-			return _retVal;
+			return ocx.ShowTabWorkspace(show);
 		}
 		
 		public virtual void MoveAlignedControl(object control, out int left, out int top, out int right, out int bottom)
@@ -1301,7 +1271,7 @@ namespace AxXtremeCommandBars
 			try
 			{
 				eventMulticaster = new AxCommandBarsFrameEventMulticaster(this);
-				cookie = new ConnectionPointCookie(ocx, (object)eventMulticaster, typeof(_DCommandBarsFrameEvents));
+				cookie = new ConnectionPointCookie(ocx, eventMulticaster, typeof(_DCommandBarsFrameEvents));
 			}
 			#region Auto-generated code. Do not Modify!
 			catch

@@ -502,8 +502,7 @@ namespace AxXtremeCommandBars
             {
                 throw new AxHost.InvalidActiveXStateException("IsAlphaIconsSupported", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool temp_IsAlphaIconsSupported = ocx.IsAlphaIconsSupported();
-            return temp_IsAlphaIconsSupported;
+            return ocx.IsAlphaIconsSupported();
         }
         
         public virtual void AboutBox()
@@ -850,8 +849,7 @@ namespace AxXtremeCommandBars
             {
                 throw new AxHost.InvalidActiveXStateException("CreateMarkupPrintView", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            XtremeCommandBars.IPrintView temp_CreateMarkupPrintView = ocx.CreateMarkupPrintView(markupText);
-            return temp_CreateMarkupPrintView;
+            return ocx.CreateMarkupPrintView(markupText);
         }
         
         public virtual void ShowPrintDialog()
@@ -869,8 +867,7 @@ namespace AxXtremeCommandBars
             {
                 throw new AxHost.InvalidActiveXStateException("CreateRichEditPrintView", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            XtremeCommandBars.IPrintView temp_CreateRichEditPrintView = ocx.CreateRichEditPrintView(text);
-            return temp_CreateRichEditPrintView;
+            return ocx.CreateRichEditPrintView(text);
         }
         
         public virtual void PrintDirect(int hDC)
