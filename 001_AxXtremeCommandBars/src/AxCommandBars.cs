@@ -1189,7 +1189,7 @@ namespace AxXtremeCommandBars
         }
          
         ///<summary>
-        /// Fills data path into an XXCmdbarStateOptions object.
+        /// Fills data path into a StateOptions object.
         ///</summary>
         public virtual void DoPropExchange(XtremeCommandBars.PropExchange pPX)
         {
@@ -1211,7 +1211,7 @@ namespace AxXtremeCommandBars
         }
          
         ///<summary>
-        /// Fills data path into an XXCmdbarStateOptions object.
+        /// Fills data path into a StateOptions object.
         ///</summary>
         public virtual void DoPropExchange(XtremeCommandBars.PropExchange pPX, XtremeCommandBars.StateOptions options)
         {

@@ -717,7 +717,6 @@ namespace AxXtremeCommandBars
 			ocx.DisableOffice2007FrameHandle(hWnd);
 		}
 		
-		#region Auto-generated methods. Do not modify!
 		public virtual XtremeCommandBars.CommandBar Add(string name, XtremeCommandBars.XTPBarPosition position)
 		{
 			if (ocx == null)
@@ -921,7 +920,6 @@ namespace AxXtremeCommandBars
 			}
 			ocx.LoadStateFromString(profile, restoreControls, restoreOptions, silent);
 		}
-		#endregion
 		#endregion
 		
 		#region Properties Section
@@ -1273,11 +1271,9 @@ namespace AxXtremeCommandBars
 				eventMulticaster = new AxCommandBarsFrameEventMulticaster(this);
 				cookie = new ConnectionPointCookie(ocx, eventMulticaster, typeof(_DCommandBarsFrameEvents));
 			}
-			#region Auto-generated code. Do not Modify!
 			catch
 			{
 			} 
-			#endregion
 		}
         protected override void DetachSink()
 		{
@@ -1285,11 +1281,9 @@ namespace AxXtremeCommandBars
 			{
 				cookie.Disconnect();
 			}
-			#region Auto-generated code. Do not Modify!
 			catch
 			{
 			} 
-			#endregion
 		}
         protected override void AttachInterfaces()
 		{
@@ -1297,11 +1291,9 @@ namespace AxXtremeCommandBars
 			{
 				ocx = (_DCommandBarsFrame)GetOcx();
 			}
-			#region Auto-generated code. Do not Modify!
 			catch
 			{
 			} 
-			#endregion
 		}
 		
 		#region RaiseOnEvent
