@@ -122,11 +122,9 @@ namespace XtremeCommandBars
         private void Init()
         {
             System.Runtime.InteropServices.ComTypes.IConnectionPoint point = null;
-            Guid interface_id = new Guid(new byte[] { 
-                0x8f, 0x5b, 0x98, 0x9f, 0x3b, 0x40, 0xc9, 0x41, 0x97, 0x29, 0x7c, 150, 0x5e, 0xcc, 0xa5, 0x43
-             });
+            Guid interface_id = typeof(_DPrintPreviewEvents).GUID;
             this.m_ConnectionPointContainer.FindConnectionPoint(ref interface_id, out point);
-            this.m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)point;
+            this.m_ConnectionPoint = point;
             this.m_aEventSinkHelpers = new ArrayList();
         }
 
