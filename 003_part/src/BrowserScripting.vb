@@ -11,7 +11,7 @@ Namespace ljReader
         End Sub
 
         Public Sub GoToPage(index As Integer)
-            _owner.GoToPage(index)
+            _owner.ApplyLanguage(index)
         End Sub
 
         Public Sub ApplyModeFromName(modeName As String)

@@ -6,7 +6,7 @@ Partial Friend Class MainForm
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub LaunchUpdate()
+    Private Sub OpenInCompanionProgram()
         Try
             Dim application As String = AppUtilities.InstalledExecutablePath
 
@@ -134,7 +134,7 @@ Partial Friend Class MainForm
     End Sub
 
 
-    Private Sub SetLevel(ByVal language As LocalizationStore.LanguageId)
+    Private Sub SetLanguage(ByVal language As LocalizationStore.LanguageId)
         Try
             Select Case language
                 Case 0 To 26
@@ -211,7 +211,7 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Public Sub GoToPage(ByVal index As Integer)
+    Public Sub ApplyLanguage(ByVal index As Integer)
         Try
             Select Case CType(index, LocalizationStore.LanguageId)
                 Case 0 To 26

@@ -47,11 +47,11 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub OnDocumentCompleted2(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles _wbSidebar.DocumentCompleted
-        _documentLoaded = True
+    Private Sub OnSidebarDocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles _wbSidebar.DocumentCompleted
+        _sidebarPageLoaded = True
     End Sub
 
-    Private Sub OnNavigating(sender As Object, e As WebBrowserNavigatingEventArgs) Handles _wbSidebar.Navigating
+    Private Sub OnSidebarNavigating(sender As Object, e As WebBrowserNavigatingEventArgs) Handles _wbSidebar.Navigating
         Dim eUrl As Boolean = True
 
         Try
@@ -106,7 +106,7 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub OnRedrawRequested(sender As Object, e As EventArgs) Handles Me.Activated
+    Private Sub OnFormActivated(sender As Object, e As EventArgs) Handles Me.Activated
         Me.Refresh()
     End Sub
 

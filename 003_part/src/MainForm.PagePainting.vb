@@ -155,11 +155,11 @@ Partial Friend Class MainForm
                 zoom = layout.PendingZoom
             End If
             Dim pageSize As Size = New Size(ToPixels(layout.Info.Width) * zoom, ToPixels(layout.Info.Height) * zoom)
-            Dim availableWidth As Integer = bounds.Right - _delayMilliseconds - SystemInformation.VerticalScrollBarWidth
-            Dim columns As Integer = availableWidth \ (pageSize.Width + _delayMilliseconds)
+            Dim availableWidth As Integer = bounds.Right - _pageMargin - SystemInformation.VerticalScrollBarWidth
+            Dim columns As Integer = availableWidth \ (pageSize.Width + _pageMargin)
             If columns = 0 Then columns = 1
-            Dim y As Integer = _delayMilliseconds
-            Dim x As Integer = _delayMilliseconds
+            Dim y As Integer = _pageMargin
+            Dim x As Integer = _pageMargin
             Dim maxRight As Integer = 0
             layout._pageBounds.Clear()
             For i As Integer = 0 To layout.PageCount - 1
@@ -167,23 +167,23 @@ Partial Friend Class MainForm
                 layout._pageBounds.Add(pageRect)
                 If pageRect.Right > maxRight Then maxRight = pageRect.Right
                 If i < layout.PageCount - 1 Then
-                    If pageRect.Right + _delayMilliseconds + pageSize.Width > availableWidth Then
+                    If pageRect.Right + _pageMargin + pageSize.Width > availableWidth Then
                         If i + 1 + columns > layout.PageCount Then
-                            Dim rowWidth As Integer = (layout.PageCount - (i + 1)) * (pageSize.Width + _delayMilliseconds) - _delayMilliseconds
-                            Dim totalWidth As Integer = maxRight - _delayMilliseconds
-                            x = CInt(_delayMilliseconds + (totalWidth - rowWidth) / 2)
+                            Dim rowWidth As Integer = (layout.PageCount - (i + 1)) * (pageSize.Width + _pageMargin) - _pageMargin
+                            Dim totalWidth As Integer = maxRight - _pageMargin
+                            x = CInt(_pageMargin + (totalWidth - rowWidth) / 2)
                         Else
-                            x = _delayMilliseconds
+                            x = _pageMargin
                         End If
-                        y = pageRect.Bottom + _delayMilliseconds
+                        y = pageRect.Bottom + _pageMargin
                     Else
-                        x = pageRect.Right + _delayMilliseconds
+                        x = pageRect.Right + _pageMargin
                     End If
                 End If
             Next
             Dim lastPage As Rectangle = layout._pageBounds(layout.PageCount - 1)
             Dim bottom As Integer = lastPage.Bottom
-            tab.AutoScrollMinSize = New Size(maxRight + _delayMilliseconds, bottom + _delayMilliseconds)
+            tab.AutoScrollMinSize = New Size(maxRight + _pageMargin, bottom + _pageMargin)
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("гу~XV", 61610), "")
         End Try
@@ -201,9 +201,9 @@ Partial Friend Class MainForm
     ''' <summary>
     ''' Отображение справочной информации
     ''' </summary>
-    Private Sub LoadAboutContent()
+    Private Sub ShowWelcomePage()
         Try
-            If _isLoaded = True Then
+            If _isShown = True Then
                 _lblWelcomeBottomDesc.Text = StringCodec.Format(StringPool.ResolveString("ОперацияVsЕщёОперация", 60499))
                 _lnkWelcomeBottom.Text = StringCodec.Format(StringPool.ResolveString("BВРаботеVО программе...", 58647))
                 _lblWelcomeBottomInfo.Text = StringCodec.Format(StringPool.ResolveString("ОперацияVПrfПраваVПerfПо программе...", 60464), AppUtilities.GetAppVersion) &
@@ -241,10 +241,10 @@ Partial Friend Class MainForm
                 _lnkWelcomeBottom.Visible = files.Count <> 0
                 html = html.Replace(StringPool.ResolveString("~BROWSER_WIDTH~", 61051), ImageHelpers.ScaleAndRound(760) & StringPool.ResolveString(" px", 59020))
                 html = html.Replace(StringPool.ResolveString("~BROWSER_HEIGHT~", 59940), ImageHelpers.ScaleAndRound(346) & StringPool.ResolveString(" px", 59020))
-                html = ConvertCodes(html)
-                html = html.Replace(StringPool.ResolveString("~TITLE~", 58097), BuildStatusReport())
+                html = ScaleHtmlNumbers(html)
+                html = html.Replace(StringPool.ResolveString("~TITLE~", 58097), BuildLanguageListHtml())
                 If files.Count <> 0 Then
-                    html = html.Replace(StringPool.ResolveString("~FILES~", 62225), BuildItemsText(files))
+                    html = html.Replace(StringPool.ResolveString("~FILES~", 62225), BuildRecentFilesHtml(files))
                     html = html.Replace(StringPool.ResolveString("~LNG_OPEN_LAST_DOC~", 62794), StringCodec.Format(StringPool.ResolveString("ОперацияVIHelpОткрытьImport последний open", 60213)))
                 Else
                     html = html.Replace(StringPool.ResolveString("~LNG_REST_OF_DOC~", 62321), StringCodec.Format(StringPool.ResolveString("ОперацияVOnlineВАгентVАAгент...", 62296)))

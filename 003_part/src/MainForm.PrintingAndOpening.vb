@@ -103,9 +103,9 @@ Partial Friend Class MainForm
             End With
         End If
 
-        LoadAboutContent()
+        ShowWelcomePage()
         UpdateStatusPanes()
-        UpdatePreview()
+        UpdateSidePanel()
 
     End Sub
 
@@ -135,7 +135,7 @@ Partial Friend Class MainForm
     End Sub
 
 
-    Private Sub ShowPrinterPropertiesDialog()
+    Private Sub ShowExportDialog()
         Try
             Dim rDoc = ActiveDocument()
             If rDoc Is Nothing Then Exit Sub
@@ -151,8 +151,8 @@ Partial Friend Class MainForm
 
 
 #Region "#printer"
-    Public Function TryApplyDevMode(nparenthandle As IntPtr, printerSettings As System.Drawing.Printing.PrinterSettings) As Boolean
-        TryApplyDevMode = False
+    Public Function ShowPrinterPropertiesDialog(nparenthandle As IntPtr, printerSettings As System.Drawing.Printing.PrinterSettings) As Boolean
+        ShowPrinterPropertiesDialog = False
 
         Dim devMode As IntPtr = printerSettings.GetHdevmode(printerSettings.DefaultPageSettings)
         Dim dMPtr As IntPtr = GlobalLock(devMode)
@@ -162,7 +162,7 @@ Partial Friend Class MainForm
         Const DM_OUT_BUFFER As Integer = 2
         Dim num4 As Integer = DocumentPropertiesW(nparenthandle, IntPtr.Zero, printerSettings.PrinterName, hdevmode, dMPtr, DM_IN_BUFFER Or DM_IN_PROMPT Or DM_OUT_BUFFER)
         If (num4 = 1) Then
-            TryApplyDevMode = True
+            ShowPrinterPropertiesDialog = True
             printerSettings.SetHdevmode(hdevmode)
             printerSettings.DefaultPageSettings.SetHdevmode(hdevmode)
         End If
@@ -171,7 +171,7 @@ Partial Friend Class MainForm
         Marshal.FreeHGlobal(hdevmode)
     End Function
 
-    Private Function ShowPrintDialog(ByVal printerSettings As System.Drawing.Printing.PrinterSettings) As Boolean
+    Private Function ShowPrintSetupDialog(ByVal printerSettings As System.Drawing.Printing.PrinterSettings) As Boolean
         Dim printDialog As New PrintDialogData
         Dim nsize As Integer = Marshal.SizeOf(GetType(PrintDialogData))
 
@@ -196,7 +196,7 @@ Partial Friend Class MainForm
 
     End Function
 
-    Private Sub PrintCurrentDocument(copiesSelect As Boolean)
+    Private Sub EditPrinterSettings(showProperties As Boolean)
         Dim rDoc = ActiveDocument()
         Try
             If rDoc Is Nothing Then Exit Sub
@@ -205,10 +205,10 @@ Partial Friend Class MainForm
             rDoc.Printer.Collate = rDoc.RowMajor
 
             Dim blnPrint As Boolean = False
-            If copiesSelect Then
-                blnPrint = TryApplyDevMode(Me.Handle, rDoc.Printer)
+            If showProperties Then
+                blnPrint = ShowPrinterPropertiesDialog(Me.Handle, rDoc.Printer)
             Else
-                blnPrint = ShowPrintDialog(rDoc.Printer)
+                blnPrint = ShowPrintSetupDialog(rDoc.Printer)
             End If
 
             If blnPrint Then
@@ -322,15 +322,15 @@ Partial Friend Class MainForm
 
     End Sub
 
-    Private Function AddDocumentTab(ByVal index As String) As TabPage
+    Private Function AddDocumentTab(ByVal filePath As String) As TabPage
         AddDocumentTab = Nothing
         Try
-            _tabDocuments.TabPages.Add(BuildTabTitle(index))
+            _tabDocuments.TabPages.Add(BuildTabTitle(filePath))
 
             AddDocumentTab = _tabDocuments.TabPages.Item(_tabDocuments.TabCount - 1)
-            AddDocumentTab.Tag = index
+            AddDocumentTab.Tag = filePath
             AddDocumentTab.BackColor = System.Drawing.SystemColors.Window
-            AddDocumentTab.ToolTipText = index
+            AddDocumentTab.ToolTipText = filePath
 
             AddHandler AddDocumentTab.Paint, AddressOf PaintTabPage
             AddHandler AddDocumentTab.Scroll, AddressOf OnTabScrolled
@@ -350,7 +350,7 @@ Partial Friend Class MainForm
             Cursor = Cursors.WaitCursor
 
             Dim dtEnd As ULong = Convert.ToUInt64(AppUtilities.GetUptimeMilliseconds() + 2000)
-            _isBulkClosing = True
+            _suppressSidePanelUpdate = True
 
             Dim n As Integer = 0
 
@@ -360,12 +360,12 @@ Partial Friend Class MainForm
                     If Not _documents.ContainsKey(filepath) Then
 
                         Dim rDoc As New PrintLayout(filepath)
-                        AddHandler rDoc.ZoomChanged, AddressOf OnTabSelected
+                        AddHandler rDoc.ZoomChanged, AddressOf OnDocumentZoomChanged
 
                         _documents.Add(filepath, rDoc)
                         AddDocumentTab(filepath)
 
-                        ApplyDocumentMode(rDoc)
+                        ApplyDefaultZoom(rDoc)
                         PromoteRecentFile(filepath)
 
                         _tabDocuments.Visible = True
@@ -380,13 +380,13 @@ Partial Friend Class MainForm
                 ' Update the UI to show the progress
                 '
                 If filepaths.Length > 1 Then
-                    If Not _isStatusVisible Then
+                    If Not _isOverlayShown Then
                         If AppUtilities.GetUptimeMilliseconds() > dtEnd Then
                             ShowLoadingOverlay(My.Resources.BinaryResource09, StringCodec.Format("Importing files ({0}/{1})...", New String() {CStr(n), CStr(filepaths.Length)}))
                             Application.DoEvents()
                         End If
                     Else
-                        SetStatusText(StringCodec.Format("Importing files ({0}/{1})...", New String() {CStr(n), CStr(filepaths.Length)}))
+                        SetOverlayText(StringCodec.Format("Importing files ({0}/{1})...", New String() {CStr(n), CStr(filepaths.Length)}))
                     End If
                 End If
             Next
@@ -395,20 +395,20 @@ Partial Friend Class MainForm
                 HideLoadingOverlay()
                 SelectTabByTag(firstFilePath)
                 UpdateCommandStates()
-                UpdateRibbonControls()
+                UpdateOpenButtons()
                 UpdateStatusPanes()
                 UpdatePrinterTooltip()
                 SyncZoomControls(_documents(firstFilePath))
                 UpdatePageControls()
-                _isBulkClosing = False
-                UpdatePreview()
+                _suppressSidePanelUpdate = False
+                UpdateSidePanel()
                 _tabDocuments.SelectedTab.Refresh()
             End If
         Catch ex As Exception
             AppUtilities.ShowMessage(Me, ex.Message, AppUtilities.DialogButtons.Error)
             AppUtilities.LogException(ex, "OpenDocuments", "")
         Finally
-            _isBulkClosing = False
+            _suppressSidePanelUpdate = False
             Cursor = Cursors.Default
             HideLoadingOverlay()
         End Try

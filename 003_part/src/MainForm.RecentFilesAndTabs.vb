@@ -4,7 +4,7 @@ Imports XtremeCommandBars
 Partial Friend Class MainForm
     Inherits Form
 
-    Private Sub ApplyDocumentMode(layout As PrintLayout)
+    Private Sub ApplyDefaultZoom(layout As PrintLayout)
         Try
             If layout Is Nothing Then
                 Return
@@ -52,20 +52,20 @@ Partial Friend Class MainForm
                 Return
             End If
             Dim layout As New PrintLayout(path)
-            AddHandler layout.ZoomChanged, AddressOf OnTabSelected
+            AddHandler layout.ZoomChanged, AddressOf OnDocumentZoomChanged
             _documents.Add(path, layout)
             AddDocumentTab(path)
-            ApplyDocumentMode(layout)
+            ApplyDefaultZoom(layout)
             SelectTabByTag(path)
             UpdateCommandStates()
             UpdateStatusPanes()
             UpdatePrinterTooltip()
             SyncZoomControls(_documents(path))
             PromoteRecentFile(path)
-            UpdateRibbonControls()
+            UpdateOpenButtons()
             UpdatePageControls()
             If _tabDocuments.TabCount = 1 Then
-                UpdatePreview()
+                UpdateSidePanel()
             End If
             _tabDocuments.SelectedTab.Refresh()
         Catch ex As Exception
@@ -85,9 +85,9 @@ Partial Friend Class MainForm
                 AppUtilities.WriteRegistryValue(key, value)
             Next
             AppUtilities.WriteRegistryValue(StringPool.ResolveString("", 57438), String.Empty)
-            UpdateRibbonControls()
+            UpdateOpenButtons()
             My.Application.DoEvents()
-            LoadAboutContent()
+            ShowWelcomePage()
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 63322), "")
         End Try
@@ -104,7 +104,7 @@ Partial Friend Class MainForm
                 End If
             Next
             If found Then
-                RemoveRecentFile(path)
+                MoveRecentFileToTop(path)
             Else
                 AddRecentFile(path)
             End If
@@ -146,7 +146,7 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub RemoveRecentFile(path As String)
+    Private Sub MoveRecentFileToTop(path As String)
         Try
             Dim recentFiles(15) As String
             Dim position As Integer = -1
@@ -176,7 +176,7 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub UpdateRibbonControls()
+    Private Sub UpdateOpenButtons()
         Try
             Dim hasItems As Boolean = False
             For index = 0 To 15
@@ -198,7 +198,7 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub HandleDragEnter(sender As Object, e As DragEventArgs)
+    Private Sub HandleDragOver(sender As Object, e As DragEventArgs)
         Try
             If e.Data.GetDataPresent(DataFormats.FileDrop) Then
                 Dim files = DirectCast(e.Data.GetData(DataFormats.FileDrop), String())
@@ -276,13 +276,13 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub SyncHeaderVisibility(sender As Object, e As EventArgs) Handles _tabDocuments.VisibleChanged
+    Private Sub SyncSidebarVisibility(sender As Object, e As EventArgs) Handles _tabDocuments.VisibleChanged
         _wbSidebar.Visible = _tabDocuments.Visible
     End Sub
 
     Private Sub DrawTabItem(sender As Object, e As DrawItemEventArgs) Handles _tabDocuments.DrawItem
         Try
-            If _highlightIcon Is Nothing Then
+            If _closeIconHot Is Nothing Then
                 Return
             End If
             Dim tabBounds As Rectangle = e.Bounds
@@ -315,12 +315,12 @@ Partial Friend Class MainForm
             End Using
             Dim icon As Image = Nothing
             If (e.State And DrawItemState.Selected) <> 0 Then
-                icon = _iconActive
+                icon = _closeIconSelected
             Else
-                icon = _iconHover
+                icon = _closeIconNormal
             End If
-            If _tabDocuments.TabPages(e.Index).Tag = _appliedHoverKey Then
-                icon = _highlightIcon
+            If _tabDocuments.TabPages(e.Index).Tag = _highlightedClosePath Then
+                icon = _closeIconHot
             End If
             Dim iconLocation As New Point(e.Bounds.Right - icon.Width - ImageHelpers.ScaleAndRound(4), CInt(e.Bounds.Top + (e.Bounds.Height - icon.Height) / 2))
             e.Graphics.DrawImageUnscaled(icon, iconLocation)

@@ -269,15 +269,15 @@ Partial Class MainForm
                 Case 31301
                     CloseTabs(False)
                 Case 31400
-                    ShowPrinterPropertiesDialog()
+                    ShowExportDialog()
                 Case 32200
                     ExecutePrintJob(True)
                 Case 32201
                     ExecutePrintJob(False)
                 Case 32203
-                    PrintCurrentDocument(True)
+                    EditPrinterSettings(True)
                 Case 32202
-                    PrintCurrentDocument(False)
+                    EditPrinterSettings(False)
                 Case 33100
                     NavigatePage(NavigationAction.FirstPage, 0)
                 Case 33101
@@ -287,9 +287,9 @@ Partial Class MainForm
                 Case 33103
                     NavigatePage(NavigationAction.LastPage, 0)
                 Case 34202 To 34228
-                    SetLevel(CType(commandBarEvent.control.Id - 34202, LocalizationStore.LanguageId))
+                    SetLanguage(CType(commandBarEvent.control.Id - 34202, LocalizationStore.LanguageId))
                 Case 35100
-                    LaunchUpdate()
+                    OpenInCompanionProgram()
                 Case 34100
                     Process.Start(AppUtilities.ContactText)
                 Case 34400
@@ -297,7 +297,7 @@ Partial Class MainForm
                 Case 34500
                     Process.Start(AppUtilities.CopyrightText)
                 Case 34300
-                    StartDownload(False)
+                    CheckForUpdates(False)
                 Case 34600
                     ShowAboutDialog()
 

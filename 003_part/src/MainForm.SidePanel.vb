@@ -32,14 +32,14 @@ Partial Friend Class MainForm
         End Try
 
         'Indicate that lock has been activated so the unlock sub will be initialized
-        _isStatusVisible = True
+        _isOverlayShown = True
     End Sub
 
     Private Sub HideLoadingOverlay()
         Try
 
             'Only proceed if a lock was activated previously
-            If _isStatusVisible = False Then Exit Sub
+            If _isOverlayShown = False Then Exit Sub
 
             'Reenable the label form controls
             _tlpWelcome.Enabled = True
@@ -53,13 +53,13 @@ Partial Friend Class MainForm
             _tlpMessage.Visible = False
 
             'Indicate that lock has been turned off
-            _isStatusVisible = False
+            _isOverlayShown = False
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("Method=pUnlockTables", 60069), "")
         End Try
     End Sub
 
-    Private Sub RenderHtmlDocument()
+    Private Sub LoadSidebarPage()
         Try
             'Open web page content (in outer html tags)
             Dim html As String = My.Resources.StringResource2
@@ -73,7 +73,7 @@ Partial Friend Class MainForm
             End Select
 
             'Convert the codes of the web page
-            html = ConvertCodes(html)
+            html = ScaleHtmlNumbers(html)
 
             'Insert the mode text
             html = Replace(html, StringPool.ResolveString("Method=[Module], Tag=14", 63711), modeText, 1, 1)
@@ -121,10 +121,10 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub UpdatePreview()
+    Private Sub UpdateSidePanel()
         Try
             'Exit while all documents are being closed
-            If _isBulkClosing Then Exit Sub
+            If _suppressSidePanelUpdate Then Exit Sub
 
             'Exit if no document is active
             Dim document As PrintLayout = ActiveDocument

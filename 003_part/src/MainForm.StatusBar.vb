@@ -4,7 +4,7 @@ Imports XtremeCommandBars
 Partial Friend Class MainForm
     Inherits Form
 
-    Private _zoomFactor As Double
+    Private _sliderZoomScale As Double
 
     ''' <summary>
     ''' Builds the panes of the status bar
@@ -85,10 +85,10 @@ Partial Friend Class MainForm
             sliderPane.Min = 0
             sliderPane.Max = 100
 
-            'zoom = _zoomLevel + _zoomFactor * Exp(_zoomMaximum * slider / 100), 25% at 0 and 1600% at 100
-            _zoomLevel = 21.05263157894737
-            _zoomFactor = 3.9473684210526314
-            _zoomMaximum = 2 * Math.Log(20)
+            'zoom = _sliderZoomOffset + _sliderZoomScale * Exp(_sliderZoomRate * slider / 100), 25% at 0 and 1600% at 100
+            _sliderZoomOffset = 21.05263157894737
+            _sliderZoomScale = 3.9473684210526314
+            _sliderZoomRate = 2 * Math.Log(20)
 
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 61327), "")
@@ -158,8 +158,8 @@ Partial Friend Class MainForm
             End Select
 
             Dim area As Rectangle = tab.ClientRectangle
-            area.Width -= (_delayMilliseconds * 2 + SystemInformation.VerticalScrollBarWidth)
-            area.Height -= (_delayMilliseconds * 2 + SystemInformation.HorizontalScrollBarHeight)
+            area.Width -= (_pageMargin * 2 + SystemInformation.VerticalScrollBarWidth)
+            area.Height -= (_pageMargin * 2 + SystemInformation.HorizontalScrollBarHeight)
 
             zoom = CSng(area.Width / contentSize.Width)
             If zoom < 0.25 Then zoom = 0.25
@@ -210,12 +210,12 @@ Partial Friend Class MainForm
                 Case XTPSliderCommand.XTP_SB_PAGERIGHT
                     stepValue = 25
                 Case XTPSliderCommand.XTP_SB_THUMBTRACK
-                    percent = CInt(_zoomLevel + _zoomFactor * Math.Exp(_zoomMaximum * (position / 100)))
-                    _pageIndex = position
+                    percent = CInt(_sliderZoomOffset + _sliderZoomScale * Math.Exp(_sliderZoomRate * (position / 100)))
+                    _pendingSliderValue = position
                 Case XTPSliderCommand.XTP_SB_ENDSCROLL
-                    If _pageIndex <> 0 Then
-                        pane.Value = _pageIndex
-                        _pageIndex = 0
+                    If _pendingSliderValue <> 0 Then
+                        pane.Value = _pendingSliderValue
+                        _pendingSliderValue = 0
                     End If
                     Return
                 Case Else
@@ -234,7 +234,7 @@ Partial Friend Class MainForm
                 Else
                     percent += stepValue
                 End If
-                Dim sliderValue As Integer = CInt(Math.Log((percent - _zoomLevel) / _zoomFactor) / _zoomMaximum * 100)
+                Dim sliderValue As Integer = CInt(Math.Log((percent - _sliderZoomOffset) / _sliderZoomScale) / _sliderZoomRate * 100)
                 pane.Value = sliderValue
             End If
 
@@ -289,7 +289,7 @@ Partial Friend Class MainForm
 
                 Dim sliderPane As StatusBarSliderPane = CType(RibbonStatusBar.FindPane(60015), StatusBarSliderPane)
                 If sliderPane IsNot Nothing Then
-                    Dim sliderValue As Integer = CInt(Math.Log((zoom * 100 - _zoomLevel) / _zoomFactor) / _zoomMaximum * 100)
+                    Dim sliderValue As Integer = CInt(Math.Log((zoom * 100 - _sliderZoomOffset) / _sliderZoomScale) / _sliderZoomRate * 100)
                     sliderPane.Value = sliderValue
                 End If
 
@@ -315,10 +315,10 @@ Partial Friend Class MainForm
     ''' <remarks></remarks>
     Private Sub SyncZoomControls(layout As PrintLayout)
         Try
-            If Not _isCheckPending Then Return
-            If _zoomLevel = 0 Then Return
-            If _zoomFactor = 0 Then Return
-            If _zoomMaximum = 0 Then Return
+            If Not _isInitialized Then Return
+            If _sliderZoomOffset = 0 Then Return
+            If _sliderZoomScale = 0 Then Return
+            If _sliderZoomRate = 0 Then Return
             If layout Is Nothing Then Return
             If layout.Zoom <= 0 Then Return
 
@@ -339,7 +339,7 @@ Partial Friend Class MainForm
 
             Dim sliderPane As StatusBarSliderPane = CType(RibbonStatusBar.FindPane(60015), StatusBarSliderPane)
             If sliderPane IsNot Nothing Then
-                Dim sliderValue As Integer = CInt(Math.Log((zoom * 100 - _zoomLevel) / _zoomFactor) / _zoomMaximum * 100)
+                Dim sliderValue As Integer = CInt(Math.Log((zoom * 100 - _sliderZoomOffset) / _sliderZoomScale) / _sliderZoomRate * 100)
                 If sliderValue >= 0 And sliderValue <= 100 Then
                     sliderPane.Value = sliderValue
                 End If
@@ -451,7 +451,7 @@ Partial Friend Class MainForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub HandleMouseMove(sender As Object, e As AppUtilities.MouseHoverTracker.WindowMessageEventArgs) Handles RibbonStatusBarSubclass.MessageReceived
+    Private Sub OnStatusBarMouseMessage(sender As Object, e As AppUtilities.MouseHoverTracker.WindowMessageEventArgs) Handles RibbonStatusBarSubclass.MessageReceived
         Try
             If RibbonStatusBar Is Nothing Then Return
 

@@ -24,13 +24,13 @@ Partial Friend Class MainForm
             Dim hitEntry As PrintLayout = FindEntryAt(e.Location)
             Dim hoveredEntry As PrintLayout = hitEntry
             If hoveredEntry IsNot Nothing Then
-                _currentPageUrl = hoveredEntry.FilePath
+                _closeTargetPath = hoveredEntry.FilePath
                 newCursor = Cursors.Hand
             Else
-                _currentPageUrl = String.Empty
+                _closeTargetPath = String.Empty
             End If
-            If Me._appliedHoverKey <> _currentPageUrl Then
-                Me._appliedHoverKey = Me._currentPageUrl
+            If Me._highlightedClosePath <> _closeTargetPath Then
+                Me._highlightedClosePath = Me._closeTargetPath
                 Me._tabDocuments.Refresh()
             End If
 
@@ -54,9 +54,9 @@ Partial Friend Class MainForm
         Try
             Dim defaultCursor As Cursor = Cursors.Default
             Me._tabDocuments.Cursor = defaultCursor
-            Me._currentPageUrl = String.Empty
-            If Me._appliedHoverKey <> String.Empty Then
-                Me._appliedHoverKey = String.Empty
+            Me._closeTargetPath = String.Empty
+            If Me._highlightedClosePath <> String.Empty Then
+                Me._highlightedClosePath = String.Empty
                 Me._tabDocuments.Refresh()
             End If
         Catch ex As System.Exception
@@ -112,12 +112,12 @@ Partial Friend Class MainForm
         Try
             clickedEntry = Me.FindEntryAt(e.Location)
             If clickedEntry Is Nothing Then Return
-            If clickedEntry.FilePath <> Me._currentPageUrl Then Return
+            If clickedEntry.FilePath <> Me._closeTargetPath Then Return
             Me.RemoveEntry(clickedEntry)
         Catch ex As System.Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 58814), "")
         Finally
-            Me._currentPageUrl = String.Empty
+            Me._closeTargetPath = String.Empty
         End Try
     End Sub
 
@@ -139,7 +139,7 @@ Partial Friend Class MainForm
                 Dim entry As PrintLayout = documents.Item(key)
                 Me.RemoveEntry(entry)
             Else
-                Me._isBulkClosing = True
+                Me._suppressSidePanelUpdate = True
                 Dim entries As New List(Of PrintLayout)
                 For Each pair As KeyValuePair(Of String, PrintLayout) In documents
                     entries.Add(pair.Value)
@@ -152,7 +152,7 @@ Partial Friend Class MainForm
         Catch ex As System.Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 61695), "")
         Finally
-            Me._isBulkClosing = False
+            Me._suppressSidePanelUpdate = False
         End Try
 
     End Sub
@@ -167,7 +167,7 @@ Partial Friend Class MainForm
 
         Try
             If entry Is Nothing Then Return
-            Me._currentPageUrl = entry.FilePath
+            Me._closeTargetPath = entry.FilePath
 
             Dim found As Boolean = False
             Dim selectedIndex As Integer = 0
@@ -196,10 +196,10 @@ Partial Friend Class MainForm
 
             If Not found Then Return
 
-            RemoveHandler entry.ZoomChanged, AddressOf OnTabSelected
+            RemoveHandler entry.ZoomChanged, AddressOf OnDocumentZoomChanged
             Me._documents.Remove(entry.FilePath)
             AppUtilities.DisposeAndNull(entry)
-            Me._currentPageUrl = String.Empty
+            Me._closeTargetPath = String.Empty
 
             If Me._tabDocuments.TabPages.Count <> 0 Then
                 If selectedIndex = 0 Then
@@ -208,14 +208,14 @@ Partial Friend Class MainForm
                     Me._tabDocuments.SelectTab(Me._tabDocuments.TabPages(selectedIndex - 1))
                 End If
             Else
-                Me.LoadAboutContent()
+                Me.ShowWelcomePage()
                 Me._tabDocuments.Visible = False
                 Me.UpdateStatusPanes()
                 Me.UpdatePageControls()
                 Me.UpdatePrinterTooltip()
             End If
 
-            Me.UpdateRibbonControls()
+            Me.UpdateOpenButtons()
         Catch ex As System.Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 57401), "")
         End Try
@@ -234,7 +234,7 @@ Partial Friend Class MainForm
         Try
 
             ' only that tab: Mono's TabControl selects a remaining tab while a page is removed, and must be let do so
-            e.Cancel = (Me._currentPageUrl <> String.Empty AndAlso e.TabPage IsNot Nothing AndAlso CStr(e.TabPage.Tag) = Me._currentPageUrl)
+            e.Cancel = (Me._closeTargetPath <> String.Empty AndAlso e.TabPage IsNot Nothing AndAlso CStr(e.TabPage.Tag) = Me._closeTargetPath)
 
         Catch ex As System.Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 60424), "")
@@ -247,7 +247,7 @@ Partial Friend Class MainForm
 #Region "Display rendering"
 
 
-    Private Sub RebuildTabs(sender As Object, e As EventArgs) Handles _tabDocuments.SelectedIndexChanged
+    Private Sub OnSelectedTabChanged(sender As Object, e As EventArgs) Handles _tabDocuments.SelectedIndexChanged
 
         Try
             Me.UpdateStatusPanes()
@@ -257,7 +257,7 @@ Partial Friend Class MainForm
                 Me.SyncZoomControls(activeEntry)
             End If
             Me.UpdatePageControls()
-            Me.UpdatePreview()
+            Me.UpdateSidePanel()
         Catch ex As System.Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 61394), "")
         End Try

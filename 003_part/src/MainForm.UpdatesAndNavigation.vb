@@ -53,7 +53,7 @@ Partial Friend Class MainForm
 
             Dim remoteHash As String = lines(0).Substring(8, 10)
 
-            Dim localHash As String = AppUtilities.ComputeMd5Hex(Me._tempFileName & StringPool.ResolveString(".hash", 57680))
+            Dim localHash As String = AppUtilities.ComputeMd5Hex(Me._updateNonce & StringPool.ResolveString(".hash", 57680))
 
             errorMessage = StringCodec.Format(StringPool.ResolveString("Update is not available right now", 62013))
             If Len(localHash) <> 32 Then
@@ -98,7 +98,7 @@ Partial Friend Class MainForm
                     End If
                 End If
 
-                Me.StartDownload()
+                Me.DownloadSetup()
             ElseIf Me._isSilent = False Then
                 AppUtilities.ShowMessage(Me, StringCodec.Format(StringPool.ResolveString("You have the latest version", 61202)), AppUtilities.DialogButtons.Information)
             End If
@@ -139,7 +139,7 @@ Partial Friend Class MainForm
         Return result
     End Function
 
-    Private Sub StartDownload()
+    Private Sub DownloadSetup()
         Try
             If Me.SetupWebClient Is Nothing Then
                 Return
@@ -149,10 +149,10 @@ Partial Friend Class MainForm
                 Return
             End If
 
-            Me._documentPath = System.IO.Path.Combine(AppUtilities.CommonDataFolder, StringPool.ResolveString("LJRUpdate.exe", 62313))
+            Me._setupFilePath = System.IO.Path.Combine(AppUtilities.CommonDataFolder, StringPool.ResolveString("LJRUpdate.exe", 62313))
 
-            If IO.File.Exists(Me._documentPath) Then
-                Dim existingFile As String = Me._documentPath
+            If IO.File.Exists(Me._setupFilePath) Then
+                Dim existingFile As String = Me._setupFilePath
                 IO.File.Delete(existingFile)
             End If
 
@@ -163,7 +163,7 @@ Partial Friend Class MainForm
                 pane.Visible = True
             End If
 
-            Me.SetupWebClient.DownloadFileAsync(New Uri(StringPool.ResolveString("", 58053)), _documentPath)
+            Me.SetupWebClient.DownloadFileAsync(New Uri(StringPool.ResolveString("", 58053)), _setupFilePath)
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("DownloadUpdate", 57778), "")
         End Try
@@ -187,7 +187,7 @@ Partial Friend Class MainForm
             Dim message As String = StringCodec.Format(StringPool.ResolveString("New version downloaded", 63130)) & StringPool.ResolveString(vbCrLf & vbCrLf, 63154) & StringCodec.Format(StringPool.ResolveString("It'll be installed when program closing", 57776))
 
             AppUtilities.ShowMessage(Me, message, AppUtilities.DialogButtons.Information)
-            Me._downloadAllowed = True
+            Me._setupDownloaded = True
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("CompleteDownload", 60157), "")
         End Try
@@ -207,7 +207,7 @@ Partial Friend Class MainForm
     End Sub
 #End Region
 
-    Private Sub OnTabSelected(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnDocumentZoomChanged(ByVal sender As Object, ByVal e As EventArgs)
         Try
             Dim document As PrintLayout = TryCast(sender, PrintLayout)
             If document Is Nothing Then
@@ -278,11 +278,11 @@ Partial Friend Class MainForm
 
     Private Sub OnAutoCheckTick(ByVal sender As Object, ByVal e As EventArgs) Handles UpdateTimer.Tick
         Try
-            If Me._isLoaded = False Then
+            If Me._isShown = False Then
                 Return
             End If
 
-            If Me._isCheckPending = False Then
+            If Me._isInitialized = False Then
                 Return
             End If
 
@@ -291,7 +291,7 @@ Partial Friend Class MainForm
             End If
 
             Me.UpdateTimer.Enabled = False
-            Me.StartDownload(True)
+            Me.CheckForUpdates(True)
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("CheckUpdate", 58140), "")
         End Try
@@ -354,7 +354,7 @@ Partial Friend Class MainForm
             Me.UpdatePageControls()
 
             If Not ((targetPage >= document.FirstRow) AndAlso (targetPage <= document.FirstPage)) Then
-                Me._tabDocuments.SelectedTab.VerticalScroll.Value = document._pageBounds((targetPage - 1)).Top - Me._delayMilliseconds
+                Me._tabDocuments.SelectedTab.VerticalScroll.Value = document._pageBounds((targetPage - 1)).Top - Me._pageMargin
                 Me._tabDocuments.SelectedTab.PerformLayout()
             End If
             Me._tabDocuments.SelectedTab.Refresh()
@@ -415,9 +415,9 @@ Partial Friend Class MainForm
     End Sub
 
 #Region "Infos"
-    Private Sub SetStatusText(ByVal message As String)
+    Private Sub SetOverlayText(ByVal message As String)
         Try
-            If Not Me._isStatusVisible Then
+            If Not Me._isOverlayShown Then
                 Return
             End If
 

@@ -47,7 +47,7 @@ Partial Friend Class MainForm
         Return result
     End Function
 
-    Private Function BuildItemsText(files As List(Of String)) As String
+    Private Function BuildRecentFilesHtml(files As List(Of String)) As String
 
         Dim result As String = String.Empty
         Try
@@ -86,7 +86,7 @@ Partial Friend Class MainForm
         Return result
     End Function
 
-    Private Function BuildStatusReport() As String
+    Private Function BuildLanguageListHtml() As String
 
         Dim result As String = String.Empty
         Try
@@ -107,7 +107,7 @@ Partial Friend Class MainForm
         Return result
     End Function
 
-    Private Function ConvertCodes(text As String) As String
+    Private Function ScaleHtmlNumbers(text As String) As String
 
         Dim result As String = text
         Try
@@ -160,7 +160,7 @@ Partial Friend Class MainForm
 
         Try
 
-            If Not Me._isLoaded Then
+            If Not Me._isShown Then
                 Exit Try
             End If
 
@@ -197,12 +197,12 @@ Partial Friend Class MainForm
 
     End Sub
 
-    Private Sub OnDocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles _wbWelcome.DocumentCompleted
+    Private Sub OnWelcomeDocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles _wbWelcome.DocumentCompleted
 
-        _browserReady = True
+        _welcomePageLoaded = True
     End Sub
 
-    Private Sub OnWebBrowserNavigating(sender As Object, e As WebBrowserNavigatingEventArgs) Handles _wbWelcome.Navigating
+    Private Sub OnWelcomeNavigating(sender As Object, e As WebBrowserNavigatingEventArgs) Handles _wbWelcome.Navigating
 
         Try
 
@@ -245,7 +245,7 @@ Partial Friend Class MainForm
 
                 Case target.Contains("#close")
                     e.Cancel = True
-                    Me.LaunchUpdate()
+                    Me.OpenInCompanionProgram()
             End Select
 
         Catch ex As Exception
@@ -259,7 +259,7 @@ Partial Friend Class MainForm
         Process.Start(AppUtilities.HelpLinkText)
     End Sub
 
-    Private Function GenerateRandomName(ByRef length As Integer) As String
+    Private Function GenerateNonce(ByRef length As Integer) As String
 
         Dim generator As New Random
         Dim chars() As Char = "0123456789abcdefghijklmnopqrstuvwxyz".ToCharArray
@@ -273,7 +273,7 @@ Partial Friend Class MainForm
         Return result
     End Function
 
-    Private Sub StartDownload(ByVal silent As Boolean)
+    Private Sub CheckForUpdates(ByVal silent As Boolean)
 
         Try
 
@@ -285,12 +285,12 @@ Partial Friend Class MainForm
                 Exit Try
             End If
 
-            If True = Me._downloadAllowed Then
-                If False = File.Exists(Me._documentPath) Then
+            If True = Me._setupDownloaded Then
+                If False = File.Exists(Me._setupFilePath) Then
                     Me._isSilent = silent
 
-                    Me._tempFileName = Me.GenerateRandomName(20)
-                    Me.UpdateWebClient.DownloadStringAsync(New Uri("https://updates.example/version?r=" & Me._tempFileName))
+                    Me._updateNonce = Me.GenerateNonce(20)
+                    Me.UpdateWebClient.DownloadStringAsync(New Uri("https://updates.example/version?r=" & Me._updateNonce))
                 Else
                     If False = silent Then
 
@@ -301,8 +301,8 @@ Partial Friend Class MainForm
             Else
                 Me._isSilent = silent
 
-                Me._tempFileName = Me.GenerateRandomName(20)
-                Me.UpdateWebClient.DownloadStringAsync(New Uri("https://updates.example/version?r=" & Me._tempFileName))
+                Me._updateNonce = Me.GenerateNonce(20)
+                Me.UpdateWebClient.DownloadStringAsync(New Uri("https://updates.example/version?r=" & Me._updateNonce))
             End If
 
         Catch ex As Exception

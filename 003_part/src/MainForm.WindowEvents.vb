@@ -25,18 +25,18 @@ Partial Friend Class MainForm
         Try
             Select Case m.Msg
                 Case &H2E0 ' WM_DPICHANGED
-                    If _isCheckPending Then
+                    If _isInitialized Then
                         If OperatingSystemInfo.Edition >= 20 Then
                             Dim rect As NativeRect = CType(Marshal.PtrToStructure(m.LParam, GetType(NativeRect)), NativeRect)
                             Dim newContext As New AppUtilities.DpiContext(Me)
                             Me.Bounds = New Rectangle(rect.Left, rect.Top, rect.Right - rect.Left, rect.Bottom - rect.Top)
                         End If
                     End If
-                    If _isCheckPending AndAlso OperatingSystemInfo.Edition >= 20 Then
+                    If _isInitialized AndAlso OperatingSystemInfo.Edition >= 20 Then
                         Dim dpiContext As New AppUtilities.DpiContext(Me)
                         Dim screenIndex As Integer = AppUtilities.FindScreenIndex(dpiContext)
-                        If screenIndex >= 0 AndAlso screenIndex <> _currentIndex Then
-                            _currentIndex = screenIndex
+                        If screenIndex >= 0 AndAlso screenIndex <> _screenIndex Then
+                            _screenIndex = screenIndex
                         End If
                         If AppUtilities.GetDpi(dpiContext) <> _dpi Then
                             AppUtilities.CurrentDpiContext = dpiContext
@@ -56,14 +56,14 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub OnResizeEnd(sender As Object, e As EventArgs) Handles Me.Move
+    Private Sub OnFormMoved(sender As Object, e As EventArgs) Handles Me.Move
         Try
             If WindowState <> FormWindowState.Minimized Then
                 Dim screenIndex As Integer = AppUtilities.FindScreenIndex(New AppUtilities.DpiContext(Me))
                 If screenIndex >= 0 Then
-                    If screenIndex <> _currentIndex Then
-                        _currentIndex = screenIndex
-                        If _isCheckPending AndAlso OperatingSystemInfo.Edition >= 20 Then
+                    If screenIndex <> _screenIndex Then
+                        _screenIndex = screenIndex
+                        If _isInitialized AndAlso OperatingSystemInfo.Edition >= 20 Then
                             Dim dpiContext As New AppUtilities.DpiContext(Me)
                             If AppUtilities.GetDpi(dpiContext) <> _dpi Then
                                 AppUtilities.CurrentDpiContext = dpiContext
@@ -78,7 +78,7 @@ Partial Friend Class MainForm
                 End If
             End If
         Catch ex As Exception
-            _currentIndex = -1
+            _screenIndex = -1
         End Try
     End Sub
 
@@ -91,7 +91,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub OnLoadComplete(sender As Object, e As EventArgs) Handles Me.Resize
+    Private Sub OnFormResized(sender As Object, e As EventArgs) Handles Me.Resize
         LayoutControls()
         InvalidatePaint()
     End Sub
@@ -103,11 +103,11 @@ Partial Friend Class MainForm
             If WindowState <> FormWindowState.Minimized Then
                 AppUtilities.WriteRegistryValue(StringPool.ResolveString("", 57850), Convert.ToInt32(WindowState))
             End If
-            AppUtilities.WriteRegistryValue(StringPool.ResolveString("", 59628), _currentIndex)
+            AppUtilities.WriteRegistryValue(StringPool.ResolveString("", 59628), _screenIndex)
             AppUtilities.WriteRegistryValue(StringPool.ResolveString("", 63043), Screen.AllScreens.Length)
             AppUtilities.WriteRegistryValue(StringPool.ResolveString("", 58221), _viewMode = ViewMode.Thumbnails)
-            If _downloadAllowed AndAlso File.Exists(_documentPath) Then
-                Process.Start(_documentPath)
+            If _setupDownloaded AndAlso File.Exists(_setupFilePath) Then
+                Process.Start(_setupFilePath)
             End If
             RibbonStatusBarSubclass.ReleaseHandle()
             CleanOldFiles()
@@ -116,7 +116,7 @@ Partial Friend Class MainForm
                 If _documents.ContainsKey(CStr(page.Tag)) Then
                     Dim layout As PrintLayout = _documents(CStr(page.Tag))
                     If layout IsNot Nothing Then
-                        RemoveHandler layout.ZoomChanged, AddressOf OnTabSelected
+                        RemoveHandler layout.ZoomChanged, AddressOf OnDocumentZoomChanged
                         _documents.Remove(layout.FilePath)
                         AppUtilities.DisposeAndNull(layout)
                     End If
@@ -124,9 +124,9 @@ Partial Friend Class MainForm
                 RemoveHandler page.Paint, AddressOf PaintTabPage
                 _tabDocuments.TabPages.Remove(page)
             Next
-            RemoveHandler Me.DragOver, AddressOf HandleDragEnter
+            RemoveHandler Me.DragOver, AddressOf HandleDragOver
             RemoveHandler _pnlClient.DragDrop, AddressOf HandleDragDrop
-            RemoveHandler Me.DragOver, AddressOf HandleDragEnter
+            RemoveHandler Me.DragOver, AddressOf HandleDragOver
             RemoveHandler _pnlClient.DragDrop, AddressOf HandleDragDrop
             WireDragHandlers(_pnlClient.Controls, False)
         Catch ex As Exception
@@ -149,7 +149,7 @@ Partial Friend Class MainForm
 
     Private Sub InitializeAfterShow(sender As Object, e As EventArgs) Handles Me.Shown
         Try
-            Me._isLoaded = True
+            Me._isShown = True
             LayoutControls()
             My.Application.IsReady = True
             My.Application.DoEvents()
@@ -157,9 +157,9 @@ Partial Friend Class MainForm
                 OpenDocuments(My.Application.PendingFiles.ToArray())
                 My.Application.PendingFiles.Clear()
             End If
-            UpdateRibbonControls()
+            UpdateOpenButtons()
             UpdateCommandStates()
-            LoadAboutContent()
+            ShowWelcomePage()
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 59809), "")
         End Try
@@ -167,13 +167,13 @@ Partial Friend Class MainForm
 
     Friend Sub RestoreFromMinimized()
         If WindowState = FormWindowState.Minimized Then
-            WindowState = _lastNormalState
+            WindowState = _lastUnminimizedState
         End If
     End Sub
 
     Private Sub TrackWindowState(sender As Object, e As EventArgs) Handles _pnlClient.Resize
         If WindowState <> FormWindowState.Minimized Then
-            _lastNormalState = WindowState
+            _lastUnminimizedState = WindowState
         End If
     End Sub
 
@@ -210,7 +210,7 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub OnHelpKey(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
+    Private Sub OnShortcutKeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
         Try
             Select Case e.KeyCode
                 Case Keys.O
@@ -284,7 +284,7 @@ Partial Friend Class MainForm
             Me._cmbRibbon.PaintManager.AutoResizeIcons = True
             LoadIcons(Me._cmbRibbon.Icons)
             BuildRibbon()
-            UpdateRibbonControls()
+            UpdateOpenButtons()
             InitializeStatusBar()
             Me._cmbRibbon.EnableOffice2007Frame(False)
             Me._cmbRibbon.PaintManager.ClearTypeTextQuality = True
@@ -318,9 +318,9 @@ Partial Friend Class MainForm
             LayoutControls()
             ApplySidebarState()
             ApplyLocalizedText()
-            Me._highlightIcon = AppUtilities.LoadImage(My.Resources.BinaryResource43, RotateFlipType.RotateNoneFlipNone, New Size(ImageHelpers.ScaleAndRound(14), ImageHelpers.ScaleAndRound(14)), RecordHelpers.BrushPalette.Slate.Color, True, 0)
-            Me._iconActive = AppUtilities.LoadImage(My.Resources.BinaryResource43, RotateFlipType.RotateNoneFlipNone, New Size(ImageHelpers.ScaleAndRound(14), ImageHelpers.ScaleAndRound(14)), RecordHelpers.BrushPalette.Grey.Color, True, 0)
-            Me._iconHover = AppUtilities.LoadImage(My.Resources.BinaryResource43, RotateFlipType.RotateNoneFlipNone, New Size(ImageHelpers.ScaleAndRound(14), ImageHelpers.ScaleAndRound(14)), RecordHelpers.BrushPalette.Clay.Color, True, 0)
+            Me._closeIconHot = AppUtilities.LoadImage(My.Resources.BinaryResource43, RotateFlipType.RotateNoneFlipNone, New Size(ImageHelpers.ScaleAndRound(14), ImageHelpers.ScaleAndRound(14)), RecordHelpers.BrushPalette.Slate.Color, True, 0)
+            Me._closeIconSelected = AppUtilities.LoadImage(My.Resources.BinaryResource43, RotateFlipType.RotateNoneFlipNone, New Size(ImageHelpers.ScaleAndRound(14), ImageHelpers.ScaleAndRound(14)), RecordHelpers.BrushPalette.Grey.Color, True, 0)
+            Me._closeIconNormal = AppUtilities.LoadImage(My.Resources.BinaryResource43, RotateFlipType.RotateNoneFlipNone, New Size(ImageHelpers.ScaleAndRound(14), ImageHelpers.ScaleAndRound(14)), RecordHelpers.BrushPalette.Clay.Color, True, 0)
 
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 59074), "")

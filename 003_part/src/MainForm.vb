@@ -8,12 +8,12 @@ Partial Friend Class MainForm
     Inherits System.Windows.Forms.Form
 
     Private _dpi As Single = 96.0F
-    Private _isCheckPending As Boolean = False
+    Private _isInitialized As Boolean = False
     Private Const MinimumClientWidth As Integer = 736
-    Private _currentIndex As Integer = -1
+    Private _screenIndex As Integer = -1
     Private _rememberWindowBounds As Boolean = False
-    Private _isLoaded As Boolean = False
-    Private _lastNormalState As FormWindowState = FormWindowState.Normal
+    Private _isShown As Boolean = False
+    Private _lastUnminimizedState As FormWindowState = FormWindowState.Normal
     Private Const WelcomeLogoHeight As Integer = 120
     Private Const WelcomeMargin As Integer = 18
     Private Const WelcomePadding As Integer = 4
@@ -101,15 +101,15 @@ Partial Friend Class MainForm
     Private Const IdOptions As Integer = 34600
     Private Const IdTabExtra As Integer = 35000
     Private Const IdGroupExtra As Integer = 35100
-    Private _zoomLevel As Double
+    Private _sliderZoomOffset As Double
     Private _zoomMinimum As Double
-    Private _zoomMaximum As Double
+    Private _sliderZoomRate As Double
     Private Const ZoomMinimumPercent As Double = 25.0
     Private Const ZoomDefaultPercent As Double = 100.0
     Private Const ZoomMaximumPercent As Double = 1600.0
     Private Const WelcomeImageWidth As Integer = 512
     Private Const WelcomeImageHeight As Integer = 675
-    Private _pageIndex As Integer = 0
+    Private _pendingSliderValue As Integer = 0
     Private _hotPaneId As Integer = 0
     Private _commandBarSettings As XtremeCommandBars.CommandBarsGlobalSettings
     Private _ribbonBar As XtremeCommandBars.RibbonBar
@@ -120,28 +120,28 @@ Partial Friend Class MainForm
     Private Const DmInBuffer As Integer = 8
     Private Const PdPrintSetup As Integer = 64
     Private _documents As New Dictionary(Of String, PrintLayout)
-    Private _highlightIcon As Image = Nothing
-    Private _iconActive As Image = Nothing
-    Private _iconHover As Image = Nothing
-    Private _appliedHoverKey As String = String.Empty
-    Private _currentPageUrl As String = String.Empty
+    Private _closeIconHot As Image = Nothing
+    Private _closeIconSelected As Image = Nothing
+    Private _closeIconNormal As Image = Nothing
+    Private _highlightedClosePath As String = String.Empty
+    Private _closeTargetPath As String = String.Empty
     Friend WithEvents PaintRefreshTimer As New Timer() With {.Enabled = False, .Interval = 500}
     Private _layoutCache As LayoutSnapshot
     Private Const ObjBitmap As Integer = 7
-    Private _delayMilliseconds As Integer = ImageHelpers.ScaleAndRound(20)
-    Private _browserReady As Boolean = False
-    Private _scriptingBridge As New ljReader.BrowserScripting(Me)
+    Private _pageMargin As Integer = ImageHelpers.ScaleAndRound(20)
+    Private _welcomePageLoaded As Boolean = False
+    Private _welcomeScripting As New ljReader.BrowserScripting(Me)
     Friend WithEvents UpdateWebClient As New WebClient()
     Friend WithEvents UpdateTimer As New Timer() With {.Enabled = True, .Interval = 10000}
     Private _isSilent As Boolean = False
-    Private _tempFileName As String = String.Empty
+    Private _updateNonce As String = String.Empty
     Friend WithEvents SetupWebClient As New WebClient()
-    Private _documentPath As String = String.Empty
-    Private _downloadAllowed As Boolean = False
+    Private _setupFilePath As String = String.Empty
+    Private _setupDownloaded As Boolean = False
     Private _downloadPercent As Integer = 0
-    Private _isStatusVisible As Boolean = False
-    Private _secondaryScriptingBridge As New ljReader.BrowserScripting(Me)
-    Private _isBulkClosing As Boolean = False
+    Private _isOverlayShown As Boolean = False
+    Private _sidebarScripting As New ljReader.BrowserScripting(Me)
+    Private _suppressSidePanelUpdate As Boolean = False
     Private _elementIds As String() = {StringPool.ResolveString("", 60230), StringPool.ResolveString("", 60230), StringPool.ResolveString("", 60230)}
     Private _welcomeTextsSecondary As String() = {StringPool.ResolveString("", 63691), StringPool.ResolveString("", 61861), StringPool.ResolveString("", 58370)}
     Private _welcomeTextsTertiary As String() = {StringPool.ResolveString("", 63394), StringPool.ResolveString("", 58563)}
@@ -149,7 +149,7 @@ Partial Friend Class MainForm
     Private _welcomeTextsFive As String() = {StringPool.ResolveString("", 62150), StringPool.ResolveString("", 58370)}
     Private _welcomeTextsSix As String() = {StringPool.ResolveString("", 59976), StringPool.ResolveString("", 62734), StringPool.ResolveString("", 58453)}
     Private _welcomeFooterText As String = StringPool.ResolveString("", 62131) & New String(" "c, 16)
-    Private _documentLoaded As Boolean = False
+    Private _sidebarPageLoaded As Boolean = False
     Private _viewMode As ViewMode = ViewMode.None
     Friend WithEvents _progressPicture As PictureBox
     Friend WithEvents _ribbonBars As AxXtremeCommandBars.AxCommandBars
@@ -273,16 +273,16 @@ Partial Friend Class MainForm
         End If
 
         Dim timeout As ULong = CULng(AppUtilities.GetUptimeMilliseconds() + 2000L)
-        Do While Not _browserReady OrElse Not _documentLoaded
+        Do While Not _welcomePageLoaded OrElse Not _sidebarPageLoaded
             Application.DoEvents()
             If AppUtilities.GetUptimeMilliseconds() > timeout Then
                 Exit Do
             End If
         Loop
 
-        _wbWelcome.ObjectForScripting = _scriptingBridge
-        _wbSidebar.ObjectForScripting = _secondaryScriptingBridge
-        _isCheckPending = True
+        _wbWelcome.ObjectForScripting = _welcomeScripting
+        _wbSidebar.ObjectForScripting = _sidebarScripting
+        _isInitialized = True
 
         If CBool(AppUtilities.ReadRegistryValue(StringPool.ResolveString("", 58221), False)) Then
             _viewMode = ViewMode.Extended
@@ -290,10 +290,10 @@ Partial Friend Class MainForm
             _viewMode = ViewMode.Normal
         End If
 
-        RenderHtmlDocument()
+        LoadSidebarPage()
         InitializeRibbon()
         UpdateTitle(String.Empty)
-        UpdateRibbonControls()
+        UpdateOpenButtons()
         UpdateCommandStates()
         LogStartupInfo()
 
@@ -322,10 +322,10 @@ Partial Friend Class MainForm
         End If
 
         AllowDrop = True
-        AddHandler DragOver, AddressOf HandleDragEnter
+        AddHandler DragOver, AddressOf HandleDragOver
         AddHandler DragDrop, AddressOf HandleDragDrop
         _pnlClient.AllowDrop = True
-        AddHandler _pnlClient.DragOver, AddressOf HandleDragEnter
+        AddHandler _pnlClient.DragOver, AddressOf HandleDragOver
         AddHandler _pnlClient.DragDrop, AddressOf HandleDragDrop
         WireDragHandlers(_pnlClient.Controls, True)
         _rememberWindowBounds = True
@@ -347,10 +347,10 @@ Partial Friend Class MainForm
                 End If
                 If attach Then
                     child.AllowDrop = True
-                    AddHandler child.DragOver, AddressOf HandleDragEnter
+                    AddHandler child.DragOver, AddressOf HandleDragOver
                     AddHandler child.DragDrop, AddressOf HandleDragDrop
                 Else
-                    RemoveHandler child.DragOver, AddressOf HandleDragEnter
+                    RemoveHandler child.DragOver, AddressOf HandleDragOver
                     RemoveHandler child.DragDrop, AddressOf HandleDragDrop
                 End If
                 WireDragHandlers(child.Controls, attach)

@@ -1,4 +1,4 @@
-// Stand-in for the companion program, which can't be had here. The viewer (MainForm.LaunchUpdate, ribbon 35100)
+// Stand-in for the companion program, which can't be had here. The viewer (MainForm.OpenInCompanionProgram, ribbon 35100)
 // finds it through the machine-wide registry (AppUtilities.InstalledExecutablePath: a key naming the folder that holds
 // the installed program file), starts it with the document's extra data written to a file, and waits for a file
 // beside that one that holds the companion's window handle, which it keeps to bring the companion forward later.

@@ -1,6 +1,6 @@
 #!/usr/bin/env python3
 # Stand-in for the program's update server (stubs/updateserver), written from the client's code
-# (MainForm.StartDownload(silent) and MainForm.OnVersionCheckCompleted): over HTTPS it answers GET /version?r=<nonce>
+# (MainForm.CheckForUpdates(silent) and MainForm.OnVersionCheckCompleted): over HTTPS it answers GET /version?r=<nonce>
 # with two lines, the echo of the nonce (8 characters, then the first 10 hex digits, upper case, of the MD5 of the
 # UTF-8 of nonce & ".hash") and VERSION=<the version given at start>. --wrong-echo answers a false echo instead.
 # Usage: server.py VERSION --cert CERT --key KEY [--port 443] [--wrong-echo]   (run.sh beside it sets up and starts it)

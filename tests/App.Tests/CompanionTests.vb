@@ -1,6 +1,6 @@
 Imports CompanionStandIn
 
-' Open in the companion program (ribbon 35100, MainForm.LaunchUpdate) with the companion stand-in (stubs/companion),
+' Open in the companion program (ribbon 35100, MainForm.OpenInCompanionProgram) with the companion stand-in (stubs/companion),
 ' the website in its place, and the links and html of the welcome page and the side panel (inert web browsers here).
 Public Class CompanionTests
 

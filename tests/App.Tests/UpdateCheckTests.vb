@@ -30,7 +30,7 @@ Public Class UpdateCheckTests
             form.Show()
             Application.DoEvents()
             Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
-            GetType(MainForm).GetField("_tempFileName", flags).SetValue(form, Nonce)
+            GetType(MainForm).GetField("_updateNonce", flags).SetValue(form, Nonce)
             GetType(MainForm).GetField("_isSilent", flags).SetValue(form, silent)
             Dim args As Object = GetType(DownloadStringCompletedEventArgs).GetConstructors(flags)(0).Invoke({result, failure, False, Nothing})
             Dim dialog As MessageDialog = StartTests.CloseDialogDuring(Of MessageDialog)(Sub() GetType(WebClient).GetMethod("OnDownloadStringCompleted", flags).Invoke(form.UpdateWebClient, {args}))
