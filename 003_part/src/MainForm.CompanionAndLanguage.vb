@@ -8,88 +8,88 @@ Partial Friend Class MainForm
 
     Private Sub OpenInCompanionProgram()
         Try
-            Dim application As String = AppUtilities.InstalledExecutablePath
+            Dim companionPath As String = AppUtilities.InstalledExecutablePath
 
-            If application = String.Empty Then
+            If companionPath = String.Empty Then
                 Process.Start(AppUtilities.WebsiteText)
                 Exit Sub
             End If
 
-            Dim waittime As UInt64 = AppUtilities.GetUptimeMilliseconds() + 5000
-            Dim canshowmsg As Boolean = False
+            Dim overlayTime As UInt64 = AppUtilities.GetUptimeMilliseconds() + 5000
+            Dim overlayShown As Boolean = False
             Dim filepath As String = String.Empty
-            Dim tmpfile As String = String.Empty
-            Dim tcontrol As PrintLayout = ActiveDocument
+            Dim handleFile As String = String.Empty
+            Dim document As PrintLayout = ActiveDocument
 
-            If tcontrol IsNot Nothing AndAlso tcontrol.Info.SVGDataLoaded AndAlso tcontrol._extraData IsNot Nothing AndAlso tcontrol._extraData.Length > 0 Then
-                If CInt(tcontrol.Handle) <> 0 AndAlso IsWindow(CInt(tcontrol.Handle)) Then
+            If document IsNot Nothing AndAlso document.Info.SVGDataLoaded AndAlso document._extraData IsNot Nothing AndAlso document._extraData.Length > 0 Then
+                If CInt(document.Handle) <> 0 AndAlso IsWindow(CInt(document.Handle)) Then
                     'Already opened, bring in focus
-                    ShowWindow(CInt(tcontrol.Handle), 9)
-                    SetForegroundWindow(CInt(tcontrol.Handle))
+                    ShowWindow(CInt(document.Handle), 9)
+                    SetForegroundWindow(CInt(document.Handle))
                     Exit Sub
                 Else
-                    Dim fi As New FileInfo(tcontrol.FilePath)
-                    Dim protofilepath As String = Path.Combine(AppUtilities.HiddenDataFolder, fi.Name.Substring(0, fi.Name.Length - fi.Extension.Length))
-                    filepath = protofilepath & StringPool.ResolveString("", 63261)
+                    Dim fi As New FileInfo(document.FilePath)
+                    Dim basePath As String = Path.Combine(AppUtilities.HiddenDataFolder, fi.Name.Substring(0, fi.Name.Length - fi.Extension.Length))
+                    filepath = basePath & StringPool.ResolveString("", 63261)
                     Dim i As Integer = 1
                     Do While File.Exists(filepath)
-                        filepath = protofilepath & StringPool.ResolveString("", 61584) & i & StringPool.ResolveString("", 57774)
+                        filepath = basePath & StringPool.ResolveString("", 61584) & i & StringPool.ResolveString("", 57774)
                         i += 1
                         If i > 500 Then
                             Throw New Exception(StringPool.ResolveString("", 58642))
                         End If
                     Loop
 
-                    File.WriteAllBytes(filepath, tcontrol._extraData)
+                    File.WriteAllBytes(filepath, document._extraData)
 
-                    tmpfile = filepath & StringPool.ResolveString("", 61425)
-                    If File.Exists(tmpfile) Then File.Delete(tmpfile)
+                    handleFile = filepath & StringPool.ResolveString("", 61425)
+                    If File.Exists(handleFile) Then File.Delete(handleFile)
                     filepath = StringPool.ResolveString("", 57850) & filepath
                 End If
             End If
 
             If AppUtilities.ReadRegistryValue(StringPool.ResolveString("", 61645), False) = False Then
-                Dim accept As Boolean = False
-                Dim captiontext As String = StringCodec.Format(StringPool.ResolveString("", 61794), New String() {})
+                Dim dontShowAgain As Boolean = False
+                Dim checkText As String = StringCodec.Format(StringPool.ResolveString("", 61794), New String() {})
                 Dim textmessage As String = String.Empty
 
                 If filepath = String.Empty Then
-                    If tcontrol Is Nothing Then
+                    If document Is Nothing Then
                         textmessage = StringCodec.Format(StringPool.ResolveString("", 58258), New String() {})
-                        AppUtilities.ShowMessageWithCheck(Me, textmessage, AppUtilities.DialogButtons.Information, captiontext, accept)
+                        AppUtilities.ShowMessageWithCheck(Me, textmessage, AppUtilities.DialogButtons.Information, checkText, dontShowAgain)
                     Else
                         textmessage = StringCodec.Format(StringPool.ResolveString("", 61707), New String() {}) & StringPool.ResolveString("", 63154) & StringCodec.Format(StringPool.ResolveString("", 60906), New String() {})
-                        If AppUtilities.ShowMessageWithCheck(Me, textmessage, AppUtilities.DialogButtons.OkCancel Or AppUtilities.DialogButtons.Question, captiontext, accept) <> MsgBoxResult.Ok Then Exit Sub
+                        If AppUtilities.ShowMessageWithCheck(Me, textmessage, AppUtilities.DialogButtons.OkCancel Or AppUtilities.DialogButtons.Question, checkText, dontShowAgain) <> MsgBoxResult.Ok Then Exit Sub
                     End If
                 Else
                     textmessage = StringCodec.Format(StringPool.ResolveString("", 58927), New String() {}) & StringPool.ResolveString("", 63154) & StringCodec.Format(StringPool.ResolveString("", 60980), New String() {})
-                    AppUtilities.ShowMessageWithCheck(Me, textmessage, AppUtilities.DialogButtons.Information, captiontext, accept)
+                    AppUtilities.ShowMessageWithCheck(Me, textmessage, AppUtilities.DialogButtons.Information, checkText, dontShowAgain)
                 End If
-                AppUtilities.WriteRegistryValue(StringPool.ResolveString("", 61645), accept)
+                AppUtilities.WriteRegistryValue(StringPool.ResolveString("", 61645), dontShowAgain)
             End If
 
             Me.Cursor = Cursors.WaitCursor
 
             Dim maxwait As UInt64 = AppUtilities.GetUptimeMilliseconds() + 40000
             'Application start
-            Call Process.Start(application, filepath)
+            Call Process.Start(companionPath, filepath)
 
 
             If filepath = String.Empty Then Exit Sub
 
-            While Not File.Exists(tmpfile)
+            While Not File.Exists(handleFile)
                 Threading.Thread.Sleep(100)
                 Dim currenttime As UInt64 = AppUtilities.GetUptimeMilliseconds()
                 If currenttime > maxwait Then
                     Exit While
                 End If
 
-                If Not canshowmsg AndAlso currenttime > waittime Then
+                If Not overlayShown AndAlso currenttime > overlayTime Then
                     ShowLoadingOverlay(My.Resources.Resources.BinaryResource16, StringCodec.Format(StringPool.ResolveString("", 61266), New String() {}))
-                    canshowmsg = True
+                    overlayShown = True
                 End If
             End While
-            If Not File.Exists(tmpfile) Then Exit Sub
+            If Not File.Exists(handleFile) Then Exit Sub
 
 
             Dim filedata() As Byte = Nothing
@@ -97,7 +97,7 @@ Partial Friend Class MainForm
             'Read bytes
             While filedata Is Nothing OrElse filedata.Length = 0
                 Try
-                    filedata = File.ReadAllBytes(tmpfile)
+                    filedata = File.ReadAllBytes(handleFile)
                     Exit While
                 Catch ex As Exception
                     'Wait
@@ -107,10 +107,10 @@ Partial Friend Class MainForm
                 Dim currenttime As UInt64 = AppUtilities.GetUptimeMilliseconds()
                 If currenttime > maxwait Then Exit While
 
-                If Not canshowmsg AndAlso currenttime > waittime Then
+                If Not overlayShown AndAlso currenttime > overlayTime Then
                     ShowLoadingOverlay(My.Resources.Resources.BinaryResource16, StringCodec.Format(StringPool.ResolveString("", 61266), New String() {}))
 
-                    canshowmsg = True
+                    overlayShown = True
                 End If
             End While
 
@@ -121,7 +121,7 @@ Partial Friend Class MainForm
 
             newhandler = BitConverter.ToInt32(filedata, 0)
             tpointer = New IntPtr(newhandler)
-            tcontrol.Handle = tpointer
+            document.Handle = tpointer
 
         Catch exa As Exception
             AppUtilities.LogException(exa, StringPool.ResolveString("", 60917), "")
@@ -180,18 +180,18 @@ Partial Friend Class MainForm
         Try
 
             If _ribbonBar Is Nothing Then Exit Sub
-            Dim fileC As PrintLayout = ActiveDocument
-            If fileC IsNot Nothing Then
+            Dim document As PrintLayout = ActiveDocument
+            If document IsNot Nothing Then
 
-                _ribbonBar.FindControl(Nothing, 33100, Nothing, Nothing).Enabled = fileC.Copies > 1
-                _ribbonBar.FindControl(Nothing, 33101, Nothing, Nothing).Enabled = fileC.Copies > 1
-                _ribbonBar.FindControl(Nothing, 33102, Nothing, Nothing).Enabled = fileC.Copies < fileC.PageCount
-                _ribbonBar.FindControl(Nothing, 33103, Nothing, Nothing).Enabled = fileC.Copies < fileC.PageCount
+                _ribbonBar.FindControl(Nothing, 33100, Nothing, Nothing).Enabled = document.Copies > 1
+                _ribbonBar.FindControl(Nothing, 33101, Nothing, Nothing).Enabled = document.Copies > 1
+                _ribbonBar.FindControl(Nothing, 33102, Nothing, Nothing).Enabled = document.Copies < document.PageCount
+                _ribbonBar.FindControl(Nothing, 33103, Nothing, Nothing).Enabled = document.Copies < document.PageCount
 
                 _txtPage.Enabled = True
                 _txtPage.ForeColor = SystemColors.MenuText
 
-                If CDbl(_txtPage.Text) <> fileC.Copies Then _txtPage.Text = CStr(fileC.Copies)
+                If CDbl(_txtPage.Text) <> document.Copies Then _txtPage.Text = CStr(document.Copies)
 
             Else
 

@@ -22,26 +22,26 @@ Partial Friend Class MainForm
     Friend WithEvents _ttMain As System.Windows.Forms.ToolTip
     Friend WithEvents _tabDocuments As CompositedTabControl
 
-    Private Sub UpdateElementAttribute(Element As String, enabled As Boolean)
+    Private Sub UpdateElementAttribute(elementId As String, enabled As Boolean)
         Try
-            Dim oElement As HtmlElement = _wbSidebar.Document.GetElementById(Element)
+            Dim element As HtmlElement = _wbSidebar.Document.GetElementById(elementId)
 
-            If oElement Is Nothing Then
+            If element Is Nothing Then
                 Exit Sub
             End If
 
             Dim tagName As String = "HTML"
-            Dim maxScrollWidth As String = oElement.GetAttribute("maxScrollWidth")
-            Dim suppliedString As String
+            Dim currentValue As String = element.GetAttribute("maxScrollWidth")
+            Dim newValue As String
 
-            suppliedString = maxScrollWidth.Replace("noscroll" & tagName, String.Empty)
-            suppliedString = suppliedString.Replace("auto", "noscroll")
+            newValue = currentValue.Replace("noscroll" & tagName, String.Empty)
+            newValue = newValue.Replace("auto", "noscroll")
 
             If Not enabled Then
-                suppliedString = suppliedString & "noscroll" & tagName
+                newValue = newValue & "noscroll" & tagName
             End If
 
-            oElement.SetAttribute("maxScrollWidth", suppliedString)
+            element.SetAttribute("maxScrollWidth", newValue)
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 63705), "")
         End Try
@@ -55,9 +55,9 @@ Partial Friend Class MainForm
         Dim eUrl As Boolean = True
 
         Try
-            Dim suppliedString As String = e.Url.ToString.ToLower
+            Dim url As String = e.Url.ToString.ToLower
 
-            If eUrl = suppliedString.Contains("eldano.example") Then
+            If eUrl = url.Contains("eldano.example") Then
                 ToggleSidebar()
                 e.Cancel = True
             End If

@@ -37,9 +37,9 @@ Partial Friend Class MainForm
                     offsetY = CInt((page.ClientRectangle.Height - page.AutoScrollMinSize.Height) / 2)
                 End If
                 Dim firstVisible As Integer = -1
-                For WN As Integer = 0 To layout._pageBounds.Count - 1
-                    If layout._pageBounds(WN).IntersectsWith(visibleRect) = True Then
-                        firstVisible = WN
+                For pageIndex As Integer = 0 To layout._pageBounds.Count - 1
+                    If layout._pageBounds(pageIndex).IntersectsWith(visibleRect) = True Then
+                        firstVisible = pageIndex
                         Exit For
                     End If
                 Next
@@ -50,45 +50,45 @@ Partial Friend Class MainForm
                 Dim bestSize As Size = Size.Empty
                 Dim nextCurrent As Integer = 0
                 Dim currentFound As Boolean = False
-                For WN As Integer = firstVisible To layout._pageBounds.Count - 1
-                    If layout._pageBounds(WN).IntersectsWith(visibleRect) = False Then
+                For pageIndex As Integer = firstVisible To layout._pageBounds.Count - 1
+                    If layout._pageBounds(pageIndex).IntersectsWith(visibleRect) = False Then
                         Exit For
                     End If
-                    Dim pageRect As Rectangle = layout._pageBounds(WN)
+                    Dim pageRect As Rectangle = layout._pageBounds(pageIndex)
                     pageRect.Offset(-page.HorizontalScroll.Value + offsetX, -page.VerticalScroll.Value + offsetY)
                     ' Найдём наиболее заполненную страницу
                     If firstFilled < 0 Then
-                        Dim firstIntersection As Rectangle = Rectangle.Intersect(layout._pageBounds(WN), visibleRect)
+                        Dim firstIntersection As Rectangle = Rectangle.Intersect(layout._pageBounds(pageIndex), visibleRect)
                         If firstIntersection.Width * firstIntersection.Height > minArea Then
-                            firstFilled = WN
+                            firstFilled = pageIndex
                         End If
                     End If
-                    Dim intersection As Rectangle = Rectangle.Intersect(layout._pageBounds(WN), visibleRect)
+                    Dim intersection As Rectangle = Rectangle.Intersect(layout._pageBounds(pageIndex), visibleRect)
                     If intersection.Width * intersection.Height > minArea Then
-                        lastFilled = WN
+                        lastFilled = pageIndex
                     End If
                     ' Закрасим прямоугольник белым цветом и отрисуем страницу
                     e.Graphics.FillRectangle(Brushes.White, pageRect)
-                    layout.DrawPage(e.Graphics, pageRect, WN)
+                    layout.DrawPage(e.Graphics, pageRect, pageIndex)
                     ' Отобразим рамку безопасности
                     pageRect.Inflate(1, 1) : pageRect.Width -= 1 : pageRect.Height -= 1
                     e.Graphics.DrawRectangle(RecordHelpers.BrushPalette.Grey.Pen, pageRect)
-                    For CP As Integer = 0 To RecordHelpers.BrushPalette.Ramp.Length - 1
+                    For rampIndex As Integer = 0 To RecordHelpers.BrushPalette.Ramp.Length - 1
                         pageRect.Inflate(1, 1)
-                        e.Graphics.DrawRectangle(RecordHelpers.BrushPalette.Ramp(CP).Pen, pageRect)
+                        e.Graphics.DrawRectangle(RecordHelpers.BrushPalette.Ramp(rampIndex).Pen, pageRect)
                     Next
-                    lastDrawn = WN
+                    lastDrawn = pageIndex
                     If nextCurrent <= 0 AndAlso currentFound = False Then
-                        Dim visiblePart As Rectangle = Rectangle.Intersect(layout._pageBounds(WN), visibleRect)
+                        Dim visiblePart As Rectangle = Rectangle.Intersect(layout._pageBounds(pageIndex), visibleRect)
                         If visiblePart.IsEmpty = True Then
-                            nextCurrent = WN + 1
+                            nextCurrent = pageIndex + 1
                         ElseIf bestSize.Width * bestSize.Height < visiblePart.Width * visiblePart.Height Then
-                            nextCurrent = -WN - 1
+                            nextCurrent = -pageIndex - 1
                             bestSize = visiblePart.Size
                         End If
                     End If
-                    layout._pageAreas.Add(New PrintLayout.PageArea(pageRect, WN + 1))
-                    If currentFound = False Then currentFound = (WN + 1) = layout.Copies
+                    layout._pageAreas.Add(New PrintLayout.PageArea(pageRect, pageIndex + 1))
+                    If currentFound = False Then currentFound = (pageIndex + 1) = layout.Copies
                 Next
                 If firstFilled < 0 Then firstFilled = firstVisible
                 If lastFilled < 0 Then lastFilled = lastDrawn
@@ -104,9 +104,9 @@ Partial Friend Class MainForm
                     With _layoutCache
                         Dim hdc As IntPtr = e.Graphics.GetHdc
                         If CInt(hdc) <> 0 Then
-                            Dim bm As Integer = GetCurrentObject(CInt(hdc), 7)
-                            If bm <> 0 Then
-                                .Image = Image.FromHbitmap(bm)
+                            Dim bitmapHandle As Integer = GetCurrentObject(CInt(hdc), 7)
+                            If bitmapHandle <> 0 Then
+                                .Image = Image.FromHbitmap(bitmapHandle)
                                 .ClientSize = page.ClientRectangle.Size
                                 .FilePath = layout.FilePath
                                 .ScrollPosition = New Point(page.HorizontalScroll.Value, page.VerticalScroll.Value)

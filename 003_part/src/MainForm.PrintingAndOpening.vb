@@ -151,24 +151,24 @@ Partial Friend Class MainForm
 
 
 #Region "#printer"
-    Public Function ShowPrinterPropertiesDialog(nparenthandle As IntPtr, printerSettings As System.Drawing.Printing.PrinterSettings) As Boolean
+    Public Function ShowPrinterPropertiesDialog(parentHandle As IntPtr, printerSettings As System.Drawing.Printing.PrinterSettings) As Boolean
         ShowPrinterPropertiesDialog = False
 
         Dim devMode As IntPtr = printerSettings.GetHdevmode(printerSettings.DefaultPageSettings)
-        Dim dMPtr As IntPtr = GlobalLock(devMode)
-        Dim hdevmode As IntPtr = Marshal.AllocHGlobal(DocumentPropertiesW(nparenthandle, IntPtr.Zero, printerSettings.PrinterName, IntPtr.Zero, dMPtr, 0))
+        Dim lockedDevMode As IntPtr = GlobalLock(devMode)
+        Dim newDevMode As IntPtr = Marshal.AllocHGlobal(DocumentPropertiesW(parentHandle, IntPtr.Zero, printerSettings.PrinterName, IntPtr.Zero, lockedDevMode, 0))
         Const DM_IN_BUFFER As Integer = 8
         Const DM_IN_PROMPT As Integer = 4
         Const DM_OUT_BUFFER As Integer = 2
-        Dim num4 As Integer = DocumentPropertiesW(nparenthandle, IntPtr.Zero, printerSettings.PrinterName, hdevmode, dMPtr, DM_IN_BUFFER Or DM_IN_PROMPT Or DM_OUT_BUFFER)
-        If (num4 = 1) Then
+        Dim result As Integer = DocumentPropertiesW(parentHandle, IntPtr.Zero, printerSettings.PrinterName, newDevMode, lockedDevMode, DM_IN_BUFFER Or DM_IN_PROMPT Or DM_OUT_BUFFER)
+        If (result = 1) Then
             ShowPrinterPropertiesDialog = True
-            printerSettings.SetHdevmode(hdevmode)
-            printerSettings.DefaultPageSettings.SetHdevmode(hdevmode)
+            printerSettings.SetHdevmode(newDevMode)
+            printerSettings.DefaultPageSettings.SetHdevmode(newDevMode)
         End If
         GlobalUnlock(devMode)
         GlobalFree(devMode)
-        Marshal.FreeHGlobal(hdevmode)
+        Marshal.FreeHGlobal(newDevMode)
     End Function
 
     Private Function ShowPrintSetupDialog(ByVal printerSettings As System.Drawing.Printing.PrinterSettings) As Boolean
@@ -204,14 +204,14 @@ Partial Friend Class MainForm
             rDoc.Printer.Copies = CType(rDoc.RowCount, Short)
             rDoc.Printer.Collate = rDoc.RowMajor
 
-            Dim blnPrint As Boolean = False
+            Dim accepted As Boolean = False
             If showProperties Then
-                blnPrint = ShowPrinterPropertiesDialog(Me.Handle, rDoc.Printer)
+                accepted = ShowPrinterPropertiesDialog(Me.Handle, rDoc.Printer)
             Else
-                blnPrint = ShowPrintSetupDialog(rDoc.Printer)
+                accepted = ShowPrintSetupDialog(rDoc.Printer)
             End If
 
-            If blnPrint Then
+            If accepted Then
                 rDoc.RowCount = rDoc.Printer.Copies
                 rDoc.RowMajor = rDoc.Printer.Collate
             End If
@@ -250,13 +250,13 @@ Partial Friend Class MainForm
             If AppUtilities.ReadRegistryValue("DuplexOff", False) = False Then
                 If (rDoc.LastColumn - rDoc.FirstColumn + 1) * rDoc.RowCount > 1 AndAlso rDoc.Printer.CanDuplex AndAlso rDoc.Printer.Duplex > Duplex.Simplex AndAlso AppUtilities.ReadRegistryValue("DuplexOff", False) = False Then
 
-                    Dim frmMessage As String = "The printer is duplex.\n\nDo you want the duplex mode to be turned off when the PDF file created?\n\nChange the 'always set page' settings of document type at the menu 'Setting - Default' if you want to always remember your choice."
-                    Dim x2 As Boolean = False
+                    Dim duplexQuestion As String = "The printer is duplex.\n\nDo you want the duplex mode to be turned off when the PDF file created?\n\nChange the 'always set page' settings of document type at the menu 'Setting - Default' if you want to always remember your choice."
+                    Dim alwaysTurnOff As Boolean = False
                     Dim checkText As String = StringCodec.Format("Always turn off duplex?", New String() {})
                     Cursor = Cursors.Default
-                    Dim result As MsgBoxResult = AppUtilities.ShowMessageWithCheck(Me, StringCodec.Format(frmMessage, New String() {}), AppUtilities.DialogButtons.Question Or AppUtilities.DialogButtons.inf_YNC, checkText, x2)
+                    Dim result As MsgBoxResult = AppUtilities.ShowMessageWithCheck(Me, StringCodec.Format(duplexQuestion, New String() {}), AppUtilities.DialogButtons.Question Or AppUtilities.DialogButtons.inf_YNC, checkText, alwaysTurnOff)
 
-                    If x2 Then
+                    If alwaysTurnOff Then
                         AppUtilities.WriteRegistryValue("DuplexOff", True)
                     End If
 
@@ -292,13 +292,13 @@ Partial Friend Class MainForm
 
     Private Sub OpenFiles()
         Try
-            Dim SearchPath As String = AppUtilities.ReadRegistryValue("ImportFolder", My.Computer.FileSystem.SpecialDirectories.Desktop)
+            Dim initialFolder As String = AppUtilities.ReadRegistryValue("ImportFolder", My.Computer.FileSystem.SpecialDirectories.Desktop)
 
             Dim filepath As String = String.Empty
             Dim filepaths As String() = Nothing
             With _ofdMain
                 .FileName = String.Empty
-                .InitialDirectory = SearchPath
+                .InitialDirectory = initialFolder
                 .DereferenceLinks = True
                 .Title = StringCodec.Format("Open Eldano files", New String() {})
                 If .ShowDialog(Me) = DialogResult.OK Then
@@ -346,10 +346,10 @@ Partial Friend Class MainForm
 
     Public Sub OpenDocuments(filepaths As String())
         Try
-            Dim firstFilePath As String = String.Empty
+            Dim lastOpenedPath As String = String.Empty
             Cursor = Cursors.WaitCursor
 
-            Dim dtEnd As ULong = Convert.ToUInt64(AppUtilities.GetUptimeMilliseconds() + 2000)
+            Dim overlayTime As ULong = Convert.ToUInt64(AppUtilities.GetUptimeMilliseconds() + 2000)
             _suppressSidePanelUpdate = True
 
             Dim n As Integer = 0
@@ -373,7 +373,7 @@ Partial Friend Class MainForm
                         My.Application.DoEvents()
 
                     End If
-                    firstFilePath = filepath
+                    lastOpenedPath = filepath
 
                 End If
 
@@ -381,7 +381,7 @@ Partial Friend Class MainForm
                 '
                 If filepaths.Length > 1 Then
                     If Not _isOverlayShown Then
-                        If AppUtilities.GetUptimeMilliseconds() > dtEnd Then
+                        If AppUtilities.GetUptimeMilliseconds() > overlayTime Then
                             ShowLoadingOverlay(My.Resources.BinaryResource09, StringCodec.Format("Importing files ({0}/{1})...", New String() {CStr(n), CStr(filepaths.Length)}))
                             Application.DoEvents()
                         End If
@@ -391,14 +391,14 @@ Partial Friend Class MainForm
                 End If
             Next
 
-            If firstFilePath <> String.Empty Then
+            If lastOpenedPath <> String.Empty Then
                 HideLoadingOverlay()
-                SelectTabByTag(firstFilePath)
+                SelectTabByTag(lastOpenedPath)
                 UpdateCommandStates()
                 UpdateOpenButtons()
                 UpdateStatusPanes()
                 UpdatePrinterTooltip()
-                SyncZoomControls(_documents(firstFilePath))
+                SyncZoomControls(_documents(lastOpenedPath))
                 UpdatePageControls()
                 _suppressSidePanelUpdate = False
                 UpdateSidePanel()

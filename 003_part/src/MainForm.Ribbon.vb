@@ -122,8 +122,8 @@ Partial Class MainForm
     Private Function ToPictureHandle(icoData() As Byte, size As Size, Optional color As Color = Nothing) As Integer
         Using icon As Image = AppUtilities.LoadImage(icoData, RotateFlipType.RotateNoneFlipNone, size, color, True, 0.0F)
 
-            Dim hBmp As stdole.StdPicture = CType(AppUtilities.AxPictureHelper.ToPictureDisp(icon), stdole.StdPicture)
-            If Not hBmp Is Nothing Then Return hBmp.Handle
+            Dim picture As stdole.StdPicture = CType(AppUtilities.AxPictureHelper.ToPictureDisp(icon), stdole.StdPicture)
+            If Not picture Is Nothing Then Return picture.Handle
 
         End Using
     End Function
@@ -153,80 +153,80 @@ Partial Class MainForm
     End Sub
 
     Private Sub PopulateFileMenu(cbar As CommandBar)
-        Dim font_style As FontStyle
+        Dim menuFontStyle As FontStyle
         Try
             cbar.Controls.DeleteAll()
-            Dim oCcom As CommandBarControl = cbar.Controls.Add(XTPControlType.xtpControlButton, 31202, StringCodec.Format(StringPool.ResolveString("tab_RecentFiles", 62294)))
-            oCcom.Style = XTPButtonStyle.xtpButtonIconAndCaption
-            oCcom.Flags = XTPControlFlags.xtpFlagControlStretched
-            oCcom.TooltipText = String.Empty
-            Dim bln = AppUtilities.IsFeatureDisabled()
-            Dim dict As New List(Of String)
-            Dim fontSize400 = ImageHelpers.ScaleAndRound(400)
+            Dim menuItem As CommandBarControl = cbar.Controls.Add(XTPControlType.xtpControlButton, 31202, StringCodec.Format(StringPool.ResolveString("tab_RecentFiles", 62294)))
+            menuItem.Style = XTPButtonStyle.xtpButtonIconAndCaption
+            menuItem.Flags = XTPControlFlags.xtpFlagControlStretched
+            menuItem.TooltipText = String.Empty
+            Dim showExtensions = AppUtilities.IsFeatureDisabled()
+            Dim listedPaths As New List(Of String)
+            Dim maxTextWidth = ImageHelpers.ScaleAndRound(400)
             With _cmbRibbon.Options.Font
                 If .Italic Then
-                    font_style = font_style Or FontStyle.Italic
+                    menuFontStyle = menuFontStyle Or FontStyle.Italic
                 End If
 
                 If .Bold Then
-                    font_style = font_style Or FontStyle.Bold
+                    menuFontStyle = menuFontStyle Or FontStyle.Bold
                 End If
 
                 If .Strikethrough Then
-                    font_style = font_style Or FontStyle.Strikeout
+                    menuFontStyle = menuFontStyle Or FontStyle.Strikeout
                 End If
 
                 If .Underline Then
-                    font_style = font_style Or FontStyle.Underline
+                    menuFontStyle = menuFontStyle Or FontStyle.Underline
                 End If
             End With
 
 
-            Using print_font As Font = New Font(
+            Using menuFont As Font = New Font(
                     _cmbRibbon.Options.Font.Name,
                     Convert.ToSingle(_cmbRibbon.Options.Font.Size),
-                    font_style)
+                    menuFontStyle)
                 For ix = 0 To 15
                     Dim path As String = CStr(AppUtilities.ReadRegistryValue(StringPool.ResolveString("", 58996) & ix, String.Empty))
-                    If File.Exists(path) AndAlso Not dict.Contains(path) Then
-                        dict.Add(path)
-                        Dim data As String = String.Empty
+                    If File.Exists(path) AndAlso Not listedPaths.Contains(path) Then
+                        listedPaths.Add(path)
+                        Dim displayPath As String = String.Empty
                         Dim cropText As String
 
-                        If Not bln Then
+                        If Not showExtensions Then
                             Dim fi = New FileInfo(path)
-                            data = fi.FullName.Substring(0, (fi.FullName.Length) - fi.Extension.Length)
+                            displayPath = fi.FullName.Substring(0, (fi.FullName.Length) - fi.Extension.Length)
 
                         Else
-                            data = path
+                            displayPath = path
                         End If
 
 
-                        cropText = AppUtilities.EllipsizeText(data, fontSize400, print_font, False)
+                        cropText = AppUtilities.EllipsizeText(displayPath, maxTextWidth, menuFont, False)
 
-                        If Len(data) Then
-                            oCcom = cbar.Controls.Add(XTPControlType.xtpControlButton, 31204 + ix, Replace(cropText, StringPool.ResolveString("&", 58028), StringPool.ResolveString("&&", 63474)))
-                            oCcom.BeginGroup = dict.Count = 1
-                            oCcom.Parameter = path
-                            oCcom.Style = XTPButtonStyle.xtpButtonIconAndCaption
-                            oCcom.Flags = XTPControlFlags.xtpFlagWrapRow Or XTPControlFlags.xtpFlagControlStretched
-                            oCcom.IconId = 500000
-                            If cropText <> data Then
-                                oCcom.TooltipText = data
+                        If Len(displayPath) Then
+                            menuItem = cbar.Controls.Add(XTPControlType.xtpControlButton, 31204 + ix, Replace(cropText, StringPool.ResolveString("&", 58028), StringPool.ResolveString("&&", 63474)))
+                            menuItem.BeginGroup = listedPaths.Count = 1
+                            menuItem.Parameter = path
+                            menuItem.Style = XTPButtonStyle.xtpButtonIconAndCaption
+                            menuItem.Flags = XTPControlFlags.xtpFlagWrapRow Or XTPControlFlags.xtpFlagControlStretched
+                            menuItem.IconId = 500000
+                            If cropText <> displayPath Then
+                                menuItem.TooltipText = displayPath
                             Else
-                                oCcom.TooltipText = String.Empty
+                                menuItem.TooltipText = String.Empty
                             End If
 
                         End If
 
                     End If
                 Next
-                If dict.Count Then
-                    oCcom = cbar.Controls.Add(XTPControlType.xtpControlButton, 31203,
+                If listedPaths.Count Then
+                    menuItem = cbar.Controls.Add(XTPControlType.xtpControlButton, 31203,
                                               StringCodec.Format(StringPool.ResolveString("tab_show_sidebar", 60621)))
-                    oCcom.Style = XTPButtonStyle.xtpButtonIconAndCaption
-                    oCcom.Flags = XTPControlFlags.xtpFlagWrapRow Or XTPControlFlags.xtpFlagControlStretched
-                    oCcom.TooltipText = String.Empty
+                    menuItem.Style = XTPButtonStyle.xtpButtonIconAndCaption
+                    menuItem.Flags = XTPControlFlags.xtpFlagWrapRow Or XTPControlFlags.xtpFlagControlStretched
+                    menuItem.TooltipText = String.Empty
                 End If
 
 
@@ -234,19 +234,19 @@ Partial Class MainForm
                     Dim selTab = Me._tabDocuments.SelectedTab
 
                     If selTab IsNot Nothing Then
-                        Dim disp = StringPool.ResolveString("[", 61355) & AppUtilities.EllipsizeText(CStr(selTab.Tag), fontSize400, print_font, False) & StringPool.ResolveString("]", 61355)
-                        oCcom = cbar.Controls.Add(XTPControlType.xtpControlButton, 31300, StringCodec.Format(StringPool.ResolveString("menu_export_image", 58199), disp))
-                        oCcom.Style = XTPButtonStyle.xtpButtonIconAndCaption
-                        oCcom.Flags = XTPControlFlags.xtpFlagWrapRow Or XTPControlFlags.xtpFlagControlStretched
-                        oCcom.TooltipText = String.Empty
-                        oCcom.BeginGroup = True
+                        Dim tabCaption = StringPool.ResolveString("[", 61355) & AppUtilities.EllipsizeText(CStr(selTab.Tag), maxTextWidth, menuFont, False) & StringPool.ResolveString("]", 61355)
+                        menuItem = cbar.Controls.Add(XTPControlType.xtpControlButton, 31300, StringCodec.Format(StringPool.ResolveString("menu_export_image", 58199), tabCaption))
+                        menuItem.Style = XTPButtonStyle.xtpButtonIconAndCaption
+                        menuItem.Flags = XTPControlFlags.xtpFlagWrapRow Or XTPControlFlags.xtpFlagControlStretched
+                        menuItem.TooltipText = String.Empty
+                        menuItem.BeginGroup = True
                     End If
                     If _tabDocuments.TabPages.Count > 1 Then
-                        oCcom = cbar.Controls.Add(XTPControlType.xtpControlButton, 31301,
+                        menuItem = cbar.Controls.Add(XTPControlType.xtpControlButton, 31301,
                                                   StringCodec.Format(StringPool.ResolveString("menu_export_images", 60221)))
-                        oCcom.Style = XTPButtonStyle.xtpButtonIconAndCaption
-                        oCcom.Flags = XTPControlFlags.xtpFlagWrapRow Or XTPControlFlags.xtpFlagControlStretched
-                        oCcom.TooltipText = String.Empty
+                        menuItem.Style = XTPButtonStyle.xtpButtonIconAndCaption
+                        menuItem.Flags = XTPControlFlags.xtpFlagWrapRow Or XTPControlFlags.xtpFlagControlStretched
+                        menuItem.TooltipText = String.Empty
                     End If
                 End If
             End Using

@@ -57,7 +57,7 @@ Partial Friend Class MainForm
             End If
 
             Dim template As String = My.Resources.Resources.StringResource5
-            Dim featureDisabled As Boolean = AppUtilities.IsFeatureDisabled()
+            Dim showExtensions As Boolean = AppUtilities.IsFeatureDisabled()
 
             Dim index As Integer = 0
             For Each fileName As String In files
@@ -65,7 +65,7 @@ Partial Friend Class MainForm
                 Dim info As FileInfo = New FileInfo(fileName)
 
                 Dim name As String = info.Name
-                If False = featureDisabled Then
+                If False = showExtensions Then
                     name = name.Substring(0, name.Length - info.Extension.Length)
                 End If
 

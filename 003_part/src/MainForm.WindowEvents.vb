@@ -302,19 +302,19 @@ Partial Friend Class MainForm
             Me._ribbonBar.RibbonPaintManager.CaptionFont.Size = ImageHelpers.ScaleAndRound(9)
             Me._ribbonBar.RibbonPaintManager.WindowCaptionFont.Size = ImageHelpers.ScaleAndRound(9)
             'detect width of menu-bar-entries
-            Dim breiteLeiste As Integer = 0
+            Dim navButtonsWidth As Integer = 0
             Dim searchedControl As CommandBarControl = Me._ribbonBar.FindControl(Missing.Value, 33103, Missing.Value, Missing.Value)
-            breiteLeiste = searchedControl.Left + searchedControl.Width
+            navButtonsWidth = searchedControl.Left + searchedControl.Width
             searchedControl = Nothing
 
             searchedControl = Me._ribbonBar.FindControl(Missing.Value, 33100, Missing.Value, Missing.Value)
-            breiteLeiste = breiteLeiste - searchedControl.Left
+            navButtonsWidth = navButtonsWidth - searchedControl.Left
             searchedControl = Nothing
-            Me._ribbonBar.FindControl(Missing.Value, 33104, Missing.Value, Missing.Value).Width = breiteLeiste + ImageHelpers.ScaleAndRound(4)
-            Dim i As ICommandBarControlCustom = Me._ribbonBar.FindControl(Missing.Value, 33105, Missing.Value, Missing.Value)
-            i.Width = breiteLeiste
-            Me._txtPage.Width = breiteLeiste
-            i.Handle = CInt(Me._txtPage.Handle)
+            Me._ribbonBar.FindControl(Missing.Value, 33104, Missing.Value, Missing.Value).Width = navButtonsWidth + ImageHelpers.ScaleAndRound(4)
+            Dim pageBoxControl As ICommandBarControlCustom = Me._ribbonBar.FindControl(Missing.Value, 33105, Missing.Value, Missing.Value)
+            pageBoxControl.Width = navButtonsWidth
+            Me._txtPage.Width = navButtonsWidth
+            pageBoxControl.Handle = CInt(Me._txtPage.Handle)
             LayoutControls()
             ApplySidebarState()
             ApplyLocalizedText()
