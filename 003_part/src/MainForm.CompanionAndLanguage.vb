@@ -22,10 +22,10 @@ Partial Friend Class MainForm
             Dim document As PrintLayout = ActiveDocument
 
             If document IsNot Nothing AndAlso document.Info.SVGDataLoaded AndAlso document._extraData IsNot Nothing AndAlso document._extraData.Length > 0 Then
-                If CInt(document.Handle) <> 0 AndAlso IsWindow(CInt(document.Handle)) Then
+                If CInt(document.CompanionWindowHandle) <> 0 AndAlso IsWindow(CInt(document.CompanionWindowHandle)) Then
                     'Already opened, bring in focus
-                    ShowWindow(CInt(document.Handle), 9)
-                    SetForegroundWindow(CInt(document.Handle))
+                    ShowWindow(CInt(document.CompanionWindowHandle), 9)
+                    SetForegroundWindow(CInt(document.CompanionWindowHandle))
                     Exit Sub
                 Else
                     Dim fi As New FileInfo(document.FilePath)
@@ -121,7 +121,7 @@ Partial Friend Class MainForm
 
             newhandler = BitConverter.ToInt32(filedata, 0)
             tpointer = New IntPtr(newhandler)
-            document.Handle = tpointer
+            document.CompanionWindowHandle = tpointer
 
         Catch exa As Exception
             AppUtilities.LogException(exa, StringPool.ResolveString("", 60917), "")
@@ -183,15 +183,15 @@ Partial Friend Class MainForm
             Dim document As PrintLayout = ActiveDocument
             If document IsNot Nothing Then
 
-                _ribbonBar.FindControl(Nothing, 33100, Nothing, Nothing).Enabled = document.Copies > 1
-                _ribbonBar.FindControl(Nothing, 33101, Nothing, Nothing).Enabled = document.Copies > 1
-                _ribbonBar.FindControl(Nothing, 33102, Nothing, Nothing).Enabled = document.Copies < document.PageCount
-                _ribbonBar.FindControl(Nothing, 33103, Nothing, Nothing).Enabled = document.Copies < document.PageCount
+                _ribbonBar.FindControl(Nothing, 33100, Nothing, Nothing).Enabled = document.CurrentPage > 1
+                _ribbonBar.FindControl(Nothing, 33101, Nothing, Nothing).Enabled = document.CurrentPage > 1
+                _ribbonBar.FindControl(Nothing, 33102, Nothing, Nothing).Enabled = document.CurrentPage < document.PageCount
+                _ribbonBar.FindControl(Nothing, 33103, Nothing, Nothing).Enabled = document.CurrentPage < document.PageCount
 
                 _txtPage.Enabled = True
                 _txtPage.ForeColor = SystemColors.MenuText
 
-                If CDbl(_txtPage.Text) <> document.Copies Then _txtPage.Text = CStr(document.Copies)
+                If CDbl(_txtPage.Text) <> document.CurrentPage Then _txtPage.Text = CStr(document.CurrentPage)
 
             Else
 

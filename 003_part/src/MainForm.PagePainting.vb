@@ -88,16 +88,16 @@ Partial Friend Class MainForm
                         End If
                     End If
                     layout._pageAreas.Add(New PrintLayout.PageArea(pageRect, pageIndex + 1))
-                    If currentFound = False Then currentFound = (pageIndex + 1) = layout.Copies
+                    If currentFound = False Then currentFound = (pageIndex + 1) = layout.CurrentPage
                 Next
                 If firstFilled < 0 Then firstFilled = firstVisible
                 If lastFilled < 0 Then lastFilled = lastDrawn
-                layout.FirstRow = firstFilled + 1
-                layout.FirstPage = lastFilled + 1
+                layout.FirstVisiblePage = firstFilled + 1
+                layout.LastVisiblePage = lastFilled + 1
                 UpdatePageText(layout)
                 If currentFound = False Then
                     If nextCurrent < 0 Then nextCurrent = -nextCurrent
-                    If nextCurrent <> 0 Then layout.Copies = nextCurrent
+                    If nextCurrent <> 0 Then layout.CurrentPage = nextCurrent
                     UpdatePageControls()
                 End If
                 If layout.FullResolution = True Then
@@ -124,7 +124,7 @@ Partial Friend Class MainForm
                 End If
             End If
             For Each area As PrintLayout.PageArea In layout._pageAreas
-                If area.Order = layout.Copies Then
+                If area.PageNumber = layout.CurrentPage Then
                     Dim highlight As Rectangle = area.Area
                     highlight.Inflate(-(RecordHelpers.BrushPalette.Ramp.Length - 1) - 1, -(RecordHelpers.BrushPalette.Ramp.Length - 1) - 1)
                     e.Graphics.DrawRectangle(SystemPens.Highlight, highlight)

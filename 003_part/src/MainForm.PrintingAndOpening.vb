@@ -201,8 +201,8 @@ Partial Friend Class MainForm
         Try
             If rDoc Is Nothing Then Exit Sub
 
-            rDoc.Printer.Copies = CType(rDoc.RowCount, Short)
-            rDoc.Printer.Collate = rDoc.RowMajor
+            rDoc.Printer.Copies = CType(rDoc.CopyCount, Short)
+            rDoc.Printer.Collate = rDoc.Collate
 
             Dim accepted As Boolean = False
             If showProperties Then
@@ -212,8 +212,8 @@ Partial Friend Class MainForm
             End If
 
             If accepted Then
-                rDoc.RowCount = rDoc.Printer.Copies
-                rDoc.RowMajor = rDoc.Printer.Collate
+                rDoc.CopyCount = rDoc.Printer.Copies
+                rDoc.Collate = rDoc.Printer.Collate
             End If
 
         Catch ex As Exception
@@ -248,7 +248,7 @@ Partial Friend Class MainForm
             End If
 
             If AppUtilities.ReadRegistryValue("DuplexOff", False) = False Then
-                If (rDoc.LastColumn - rDoc.FirstColumn + 1) * rDoc.RowCount > 1 AndAlso rDoc.Printer.CanDuplex AndAlso rDoc.Printer.Duplex > Duplex.Simplex AndAlso AppUtilities.ReadRegistryValue("DuplexOff", False) = False Then
+                If (rDoc.LastPrintPage - rDoc.FirstPrintPage + 1) * rDoc.CopyCount > 1 AndAlso rDoc.Printer.CanDuplex AndAlso rDoc.Printer.Duplex > Duplex.Simplex AndAlso AppUtilities.ReadRegistryValue("DuplexOff", False) = False Then
 
                     Dim duplexQuestion As String = "The printer is duplex.\n\nDo you want the duplex mode to be turned off when the PDF file created?\n\nChange the 'always set page' settings of document type at the menu 'Setting - Default' if you want to always remember your choice."
                     Dim alwaysTurnOff As Boolean = False

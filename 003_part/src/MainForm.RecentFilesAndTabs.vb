@@ -329,7 +329,7 @@ Partial Friend Class MainForm
             If Not _documents.ContainsKey(key) Then
                 Return
             End If
-            _documents(key).Bounds = iconBounds
+            _documents(key).CloseIconBounds = iconBounds
             If (e.State And DrawItemState.Selected) <> 0 Then
                 Dim pageBounds As Rectangle = _tabDocuments.TabPages(e.Index).Bounds
                 pageBounds.Inflate(1, 1)

@@ -428,15 +428,15 @@ Partial Friend Class MainForm
         Try
             If RibbonStatusBar Is Nothing Then Return
             If layout Is Nothing Then Return
-            If layout.FirstRow = 0 Then Return
-            If layout.FirstPage = 0 Then Return
+            If layout.FirstVisiblePage = 0 Then Return
+            If layout.LastVisiblePage = 0 Then Return
 
             With RibbonStatusBar.FindPane(60000)
                 .Visible = True
-                If layout.FirstRow = layout.FirstPage Then
-                    .Text = StringCodec.Format(StringPool.ResolveString("", 58674), New String() {CStr(layout.FirstRow), CStr(layout.PageCount)})
+                If layout.FirstVisiblePage = layout.LastVisiblePage Then
+                    .Text = StringCodec.Format(StringPool.ResolveString("", 58674), New String() {CStr(layout.FirstVisiblePage), CStr(layout.PageCount)})
                 Else
-                    .Text = StringCodec.Format(StringPool.ResolveString("", 58674), New String() {CStr(layout.FirstRow) & StringPool.ResolveString("", 59530) & CStr(layout.FirstPage), CStr(layout.PageCount)})
+                    .Text = StringCodec.Format(StringPool.ResolveString("", 58674), New String() {CStr(layout.FirstVisiblePage) & StringPool.ResolveString("", 59530) & CStr(layout.LastVisiblePage), CStr(layout.PageCount)})
                 End If
             End With
 

@@ -84,8 +84,8 @@ Partial Friend Class MainForm
             If documents.Count = 0 Then Return Nothing
 
             For Each pair As KeyValuePair(Of String, PrintLayout) In documents
-                If (Not pair.Value.Bounds.IsEmpty) Then
-                    If (pair.Value.Bounds.Contains(location)) Then
+                If (Not pair.Value.CloseIconBounds.IsEmpty) Then
+                    If (pair.Value.CloseIconBounds.Contains(location)) Then
                         foundEntry = pair.Value
                         Exit For
                     End If
@@ -288,7 +288,7 @@ Partial Friend Class MainForm
             Dim tipText As String = String.Empty
             For Each area As PrintLayout.PageArea In entry._pageAreas
                 If area.Area.Contains(e.Location) Then
-                    tipText = StringCodec.Format(StringPool.ResolveString("", 60415), New String() {CStr(area.Order)})
+                    tipText = StringCodec.Format(StringPool.ResolveString("", 60415), New String() {CStr(area.PageNumber)})
                     Exit For
                 End If
             Next

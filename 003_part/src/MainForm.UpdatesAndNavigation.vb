@@ -316,18 +316,18 @@ Partial Friend Class MainForm
 
             Select Case action
                 Case NavigationAction.Number
-                    If (pageNumber < 1) OrElse (pageNumber > document.PageCount) OrElse (pageNumber = document.Copies) Then
+                    If (pageNumber < 1) OrElse (pageNumber > document.PageCount) OrElse (pageNumber = document.CurrentPage) Then
                         Return
                     End If
             End Select
 
             Select Case action
                 Case NavigationAction.First, NavigationAction.Back
-                    If document.Copies = 1 Then
+                    If document.CurrentPage = 1 Then
                         Return
                     End If
                 Case NavigationAction.Forward, NavigationAction.Last
-                    If document.Copies = document.PageCount Then
+                    If document.CurrentPage = document.PageCount Then
                         Return
                     End If
             End Select
@@ -339,21 +339,21 @@ Partial Friend Class MainForm
                 Case NavigationAction.First
                     targetPage = 1
                 Case NavigationAction.Back
-                    targetPage = document.Copies - 1
+                    targetPage = document.CurrentPage - 1
                 Case NavigationAction.Forward
-                    targetPage = document.Copies + 1
+                    targetPage = document.CurrentPage + 1
                 Case NavigationAction.Last
                     targetPage = document.PageCount
             End Select
 
-            If (targetPage < 1) OrElse (targetPage > document.PageCount) OrElse (targetPage = document.Copies) Then
+            If (targetPage < 1) OrElse (targetPage > document.PageCount) OrElse (targetPage = document.CurrentPage) Then
                 Return
             End If
 
-            document.Copies = targetPage
+            document.CurrentPage = targetPage
             Me.UpdatePageControls()
 
-            If Not ((targetPage >= document.FirstRow) AndAlso (targetPage <= document.FirstPage)) Then
+            If Not ((targetPage >= document.FirstVisiblePage) AndAlso (targetPage <= document.LastVisiblePage)) Then
                 Me._tabDocuments.SelectedTab.VerticalScroll.Value = document._pageBounds((targetPage - 1)).Top - Me._pageMargin
                 Me._tabDocuments.SelectedTab.PerformLayout()
             End If
@@ -386,7 +386,7 @@ Partial Friend Class MainForm
                 Me._txtPage.SelectAll()
             End If
 
-            If pageNumber = document.Copies Then
+            If pageNumber = document.CurrentPage Then
                 Return
             End If
 
@@ -404,11 +404,11 @@ Partial Friend Class MainForm
                 Return
             End If
 
-            If Val(Me._txtPage.Text) = document.Copies Then
+            If Val(Me._txtPage.Text) = document.CurrentPage Then
                 Return
             End If
 
-            Me._txtPage.Text = document.Copies
+            Me._txtPage.Text = document.CurrentPage
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("PageTextLeave", 61439), "")
         End Try

@@ -30,20 +30,20 @@ Friend Class PrintLayout
     ''' <remarks></remarks>
     Public Property Zoom() As Single
         Get
-            Return Me.m_sngChZoom
+            Return Me.m_sngZoom
         End Get
         Set(ByVal value As Single)
             If value < 0.25 OrElse value > 16 Then
                 Return
             End If
-            If value = Me.m_sngChZoom Then
+            If value = Me.m_sngZoom Then
                 Return
             End If
-            Me.m_sngChZoom = value
+            Me.m_sngZoom = value
             RaiseEvent ZoomChanged(Me, EventArgs.Empty)
         End Set
     End Property
-    Private m_sngChZoom As Single = 1
+    Private m_sngZoom As Single = 1
 
     ''' <summary>
     ''' 获取或设置等待生效的缩放因子，0表示没有。
@@ -60,7 +60,7 @@ Friend Class PrintLayout
             If Me.PendingZoom < 0.25 OrElse Me.PendingZoom > 16 Then
                 Return
             End If
-            Me.m_sngChZoom = Me.PendingZoom
+            Me.m_sngZoom = Me.PendingZoom
             Me.PendingZoom = 0
             RaiseEvent ZoomChanged(Me, EventArgs.Empty)
         Catch ex As Exception
@@ -69,14 +69,14 @@ Friend Class PrintLayout
     End Sub
 
     ''' <summary>
-    ''' 每项打印的份数。
+    ''' 当前页码，从1开始。
     ''' </summary>
     ''' <remarks></remarks>
-    Public Property Copies As Integer = 1
+    Public Property CurrentPage As Integer = 1
 
-    Public Property FirstRow As Integer = 0
+    Public Property FirstVisiblePage As Integer = 0
 
-    Public Property FirstPage As Integer = 0
+    Public Property LastVisiblePage As Integer = 0
 
     ''' <summary>
     ''' 获取文件图片总数量。
@@ -84,16 +84,16 @@ Friend Class PrintLayout
     ''' <remarks></remarks>
     Public ReadOnly Property PageCount() As Integer
         Get
-            Return Me.m_olstChip.Count
+            Return Me.m_olstPages.Count
         End Get
     End Property
-    Private m_olstChip As New List(Of PageEntry)
+    Private m_olstPages As New List(Of PageEntry)
 
     ''' <summary>
     ''' 获取或设置最后一个查询过的句柄。
     ''' </summary>
     ''' <remarks></remarks>
-    Public Property Handle As IntPtr = IntPtr.Zero
+    Public Property CompanionWindowHandle As IntPtr = IntPtr.Zero
 
     ''' <summary>
     ''' 获取文件头，文件结构和Key定义。
@@ -150,7 +150,7 @@ Friend Class PrintLayout
     Private m_blnHasSettingFile As Boolean = False
 
     ' 加载信息。
-    Private WithEvents m_oBgwMain As New BackgroundWorker() With {.WorkerReportsProgress = True, .WorkerSupportsCancellation = True}
+    Private WithEvents m_oBgwPreload As New BackgroundWorker() With {.WorkerReportsProgress = True, .WorkerSupportsCancellation = True}
 #End Region
 
 #Region "公共属性"
@@ -224,61 +224,61 @@ Friend Class PrintLayout
         Me.m_oStream = New FileStream(strFile, FileMode.Open, FileAccess.Read, FileShare.Read)
 
         ' 读取并校验标识。
-        Dim strFlag As String
+        Dim strMark As String
         Dim binBuffer(13) As Byte
         Me.m_oStream.Read(binBuffer, 0, 14)
-        strFlag = Encoding.ASCII.GetString(binBuffer).TrimEnd(ChrW(0))
-        If strFlag <> "Lanneza.bimc" Then
+        strMark = Encoding.ASCII.GetString(binBuffer).TrimEnd(ChrW(0))
+        If strMark <> "Lanneza.bimc" Then
             Throw New Exception(StringCodec.Format("文件标识不符！", New String() {}))
         End If
 
-        ' 读取并校验签名长度。
+        ' 读取并校验文件头长度。
         binBuffer = New Byte(3) {}
         Me.m_oStream.Read(binBuffer, 0, 4)
-        Dim intSignBytesLen As UInteger = CUInt(BitConverter.ToInt32(binBuffer, 0))
-        If intSignBytesLen < 100 Then
+        Dim intHeaderLength As UInteger = CUInt(BitConverter.ToInt32(binBuffer, 0))
+        If intHeaderLength < 100 Then
             Throw New Exception(StringCodec.Format("签名类型信息不符！", New String() {}))
         End If
-        If intSignBytesLen > 20000 Then
+        If intHeaderLength > 20000 Then
             Throw New Exception(StringCodec.Format("签名类型信息不符！", New String() {}))
         End If
 
-        ' 读取签名。
-        Dim binSignBytes(CInt(intSignBytesLen - 1)) As Byte
-        Me.m_oStream.Read(binSignBytes, 0, CInt(intSignBytesLen))
+        ' 读取文件头。
+        Dim binHeaderBytes(CInt(intHeaderLength - 1)) As Byte
+        Me.m_oStream.Read(binHeaderBytes, 0, CInt(intHeaderLength))
 
         ' 解密。
-        RecordHelpers.ApplyXorKey(binSignBytes)
-        Dim map As RecordHelpers.ScanRecord = Me.Info
-        Dim blnIsValid As Boolean = RecordHelpers.TryReadHeader(binSignBytes, map)
-        Me.m_mapHeader = map
+        RecordHelpers.ApplyXorKey(binHeaderBytes)
+        Dim header As RecordHelpers.ScanRecord = Me.Info
+        Dim blnIsValid As Boolean = RecordHelpers.TryReadHeader(binHeaderBytes, header)
+        Me.m_mapHeader = header
         If Not blnIsValid Then
             Throw New Exception(StringCodec.Format("文件结构不符！", New String() {}))
         End If
 
-        If Not RecordHelpers.ValidateHeader(Me.Info, CUInt(oFileInfo.Length), CUInt(intSignBytesLen + 14 + 4)) Then
+        If Not RecordHelpers.ValidateHeader(Me.Info, CUInt(oFileInfo.Length), CUInt(intHeaderLength + 14 + 4)) Then
             Throw New Exception(StringCodec.Format("图片数量和大小不符！", New String() {}))
         End If
 
         ' 至此成功读取文件结构信息
 
         ' 开始读取内容信息
-        For intChIndex As Integer = 0 To CInt(Me.Info.SegmentCount - 1)
+        For intPageIndex As Integer = 0 To CInt(Me.Info.SegmentCount - 1)
             binBuffer = New Byte(7) {}
             Me.m_oStream.Read(binBuffer, 0, 8)
-            Dim lngChLen As Long = ToChunkLength(BitConverter.ToDouble(binBuffer, 0), oFileInfo.Length - Me.m_oStream.Position)
-            Me.m_olstChip.Add(New PageEntry(Me.m_oStream.Position, lngChLen, Me.m_oStream))
+            Dim lngChunkLength As Long = ToChunkLength(BitConverter.ToDouble(binBuffer, 0), oFileInfo.Length - Me.m_oStream.Position)
+            Me.m_olstPages.Add(New PageEntry(Me.m_oStream.Position, lngChunkLength, Me.m_oStream))
             ' 偏移。
-            Me.m_oStream.Position += lngChLen
+            Me.m_oStream.Position += lngChunkLength
         Next
 
         If Me.Info.IsPrinted AndAlso Me.m_oStream.Position < oFileInfo.Length Then
             binBuffer = New Byte(7) {}
             Me.m_oStream.Read(binBuffer, 0, 8)
-            Dim lngChLen As Long = ToChunkLength(BitConverter.ToDouble(binBuffer, 0), oFileInfo.Length - Me.m_oStream.Position)
+            Dim lngChunkLength As Long = ToChunkLength(BitConverter.ToDouble(binBuffer, 0), oFileInfo.Length - Me.m_oStream.Position)
 
-            Me._extraData = New Byte(CInt(lngChLen - 1)) {}
-            Me.m_oStream.Read(Me._extraData, 0, CInt(lngChLen))
+            Me._extraData = New Byte(CInt(lngChunkLength - 1)) {}
+            Me.m_oStream.Read(Me._extraData, 0, CInt(lngChunkLength))
         End If
 
         Me.m_strFilePath = strFile
@@ -287,7 +287,7 @@ Friend Class PrintLayout
         Me.m_tmLastWrite = oFileInfo.LastWriteTime
 
         Me.m_oPrintSetting = New PrinterSettings
-        Me.LastColumn = Me.PageCount - 1
+        Me.LastPrintPage = Me.PageCount - 1
         Me.LastPage = Me.PageCount - 1
 
         ' 尝试加载设置文件。
@@ -296,7 +296,7 @@ Friend Class PrintLayout
         ' 确保 PrintSetting.PrinterName 可用后执行。
         Me.m_oPrintSetting.DefaultPageSettings.PrinterSettings = Me.m_oPrintSetting
 
-        Me.m_oBgwMain.RunWorkerAsync()
+        Me.m_oBgwPreload.RunWorkerAsync()
     End Sub
 
     ''' <summary>
@@ -329,8 +329,8 @@ Friend Class PrintLayout
             If value < 0.25 OrElse value > 16 Then
                 Return
             End If
-            If value <> Me.m_sngChZoom Then
-                Me.m_sngChZoom = value
+            If value <> Me.m_sngZoom Then
+                Me.m_sngZoom = value
                 Me.m_blnHasSettingFile = True
             End If
         End Set
@@ -338,9 +338,9 @@ Friend Class PrintLayout
 #End Region
 
 #Region "辅助加载"
-    Private Sub BgwMain_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs) Handles m_oBgwMain.DoWork
+    Private Sub BgwPreload_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs) Handles m_oBgwPreload.DoWork
         Try
-            For Each c As PageEntry In Me.m_olstChip
+            For Each c As PageEntry In Me.m_olstPages
                 If Me.m_blnIsDisposed Then
                     Return
                 End If
@@ -352,7 +352,7 @@ Friend Class PrintLayout
         End Try
     End Sub
 
-    Public Property Bounds As Rectangle = Rectangle.Empty
+    Public Property CloseIconBounds As Rectangle = Rectangle.Empty
 
     Public ReadOnly _pageBounds As New List(Of Rectangle)
 
@@ -371,7 +371,7 @@ Friend Class PrintLayout
                 Return
             End If
 
-            For Each v As PageEntry In Me.m_olstChip
+            For Each v As PageEntry In Me.m_olstPages
                 v.IsFullResolution = value
             Next
 
@@ -380,13 +380,13 @@ Friend Class PrintLayout
     End Property
     Private m_blnFullResolution As Boolean = True
 
-    Private Sub RenderChip(ByVal iGraph As Graphics, ByVal rect As Rectangle, ByVal page As Integer)
+    Private Sub DrawPageImage(ByVal iGraph As Graphics, ByVal rect As Rectangle, ByVal page As Integer)
         Try
-            If page < 0 OrElse page > Me.m_olstChip.Count - 1 Then
+            If page < 0 OrElse page > Me.m_olstPages.Count - 1 Then
                 Return
             End If
 
-            Me.m_olstChip(page).DrawImage(iGraph, rect)
+            Me.m_olstPages(page).DrawImage(iGraph, rect)
         Catch ex As Exception
             AppUtilities.LogException(ex, "", "")
         End Try
@@ -394,11 +394,11 @@ Friend Class PrintLayout
 
     Public Sub DrawPage(ByVal iGraph As Graphics, ByVal rect As Rectangle, ByVal page As Integer)
         Try
-            If page < 0 OrElse page > Me.m_olstChip.Count - 1 Then
+            If page < 0 OrElse page > Me.m_olstPages.Count - 1 Then
                 Return
             End If
 
-            Me.m_olstChip(page).DrawPreview(iGraph, rect)
+            Me.m_olstPages(page).DrawPreview(iGraph, rect)
         Catch ex As Exception
             AppUtilities.LogException(ex, "", "")
         End Try
@@ -412,14 +412,14 @@ Friend Class PrintLayout
     ''' 将指定页的图片保存为文件。
     ''' </summary>
     ''' <remarks></remarks>
-    Public Function SavePage(ByVal strFile As String, ByVal tier As RecordHelpers.Tier, ByVal page As Integer, ByVal dpi As Single) As Boolean
+    Public Function SavePage(ByVal strFile As String, ByVal fileFormat As RecordHelpers.Tier, ByVal page As Integer, ByVal dpi As Single) As Boolean
         Dim isOk As Boolean = False
         Try
-            If page < 0 OrElse page > Me.m_olstChip.Count - 1 Then
+            If page < 0 OrElse page > Me.m_olstPages.Count - 1 Then
                 Return isOk
             End If
 
-            isOk = Me.m_olstChip(page).SaveAs(strFile, tier, dpi, New SizeF(Me.Info.Width, Me.Info.Height))
+            isOk = Me.m_olstPages(page).SaveAs(strFile, fileFormat, dpi, New SizeF(Me.Info.Width, Me.Info.Height))
         Catch ex As Exception
             AppUtilities.LogException(ex, "", "")
         End Try
@@ -428,17 +428,17 @@ Friend Class PrintLayout
 #End Region
 
 #Region "打印相关"
-    ' 打印的第一项。
-    Public Property FirstColumn As Integer = 0
+    ' 打印的第一页，0基。
+    Public Property FirstPrintPage As Integer = 0
 
-    ' 打印的最后一项。
-    Public Property LastColumn As Integer = 0
+    ' 打印的最后一页，0基。
+    Public Property LastPrintPage As Integer = 0
 
-    ' 每项包含的页数。
-    Public Property RowCount As Integer = 1
+    ' 打印份数。
+    Public Property CopyCount As Integer = 1
 
-    ' 是否按行优先排列打印顺序。
-    Public Property RowMajor As Boolean = True
+    ' 是否逐份打印。
+    Public Property Collate As Boolean = True
 
     ' 从几个线程访问打印机可能比较危险
     ' 这里不做同步，只用来存储用户选择设置。
@@ -486,13 +486,13 @@ Friend Class PrintLayout
     ' 本次任务需要打印的页面总数量。
     Private m_intPrintPageTotal As Integer = 0
     ' 已打印的页面数量，0基。
-    Private m_intPrintChIndex As Integer = 0
-    ' 每行的图片数量。
-    Private m_intPrintItemCount As Integer = 0
+    Private m_intPrintPageIndex As Integer = 0
+    ' 打印范围内的页数。
+    Private m_intPrintRangePageCount As Integer = 0
 
     Private m_arrPrintSlots As PageSlot()
 
-    Private Sub oPrinterDoc_QChPrintStarted(sender As Object, e As PrintEventArgs) Handles m_oPrinterDoc.BeginPrint
+    Private Sub PrinterDoc_BeginPrint(sender As Object, e As PrintEventArgs) Handles m_oPrinterDoc.BeginPrint
         Try
             RaiseEvent PrintStarted(Me, EventArgs.Empty)
         Catch ex As Exception
@@ -500,7 +500,7 @@ Friend Class PrintLayout
         End Try
     End Sub
 
-    Private Sub oPrinterDoc_QChPrintDone(sender As Object, e As PrintEventArgs) Handles m_oPrinterDoc.EndPrint
+    Private Sub PrinterDoc_EndPrint(sender As Object, e As PrintEventArgs) Handles m_oPrinterDoc.EndPrint
         Try
             RaiseEvent PrintEnded(Me, EventArgs.Empty)
         Catch ex As Exception
@@ -508,15 +508,15 @@ Friend Class PrintLayout
         End Try
     End Sub
 
-    Private Sub oPrinterDoc_CtxPrintPage(sender As Object, e As PrintPageEventArgs) Handles m_oPrinterDoc.PrintPage
+    Private Sub PrinterDoc_PrintPage(sender As Object, e As PrintPageEventArgs) Handles m_oPrinterDoc.PrintPage
         Try
             ' Mono ends and sends every page that it starts, a cancelled one too: so the first page is asked for here and
             ' each further one before the page before it ends (below), and a cancel starts no further page
-            If Me.m_intPrintChIndex = 0 AndAlso Me.IsPageCancelled() Then
+            If Me.m_intPrintPageIndex = 0 AndAlso Me.IsPageCancelled() Then
                 e.Cancel = True
                 Return
             End If
-            Dim sInfo As PageSlot = Me.m_arrPrintSlots(Me.m_intPrintChIndex)
+            Dim slot As PageSlot = Me.m_arrPrintSlots(Me.m_intPrintPageIndex)
 
             If Me.Info.ProcessStage = RecordHelpers.Stage.Custom Then
                 '*****************************************
@@ -530,10 +530,10 @@ Friend Class PrintLayout
 
             ' 计算真正打印范围。
             Dim sizImageSize As New Size(CInt(Me.Info.Width / 0.254), CInt(Me.Info.Height / 0.254))
-            RenderChip(e.Graphics, New Rectangle(Point.Empty, sizImageSize), sInfo.ImageIndex)
+            DrawPageImage(e.Graphics, New Rectangle(Point.Empty, sizImageSize), slot.ImageIndex)
 
-            Me.m_intPrintChIndex += 1
-            e.HasMorePages = Me.m_intPrintChIndex < Me.m_intPrintPageTotal AndAlso Not Me.IsPageCancelled()
+            Me.m_intPrintPageIndex += 1
+            e.HasMorePages = Me.m_intPrintPageIndex < Me.m_intPrintPageTotal AndAlso Not Me.IsPageCancelled()
         Catch ex As Exception
             AppUtilities.LogException(ex, "", "")
         End Try
@@ -541,13 +541,13 @@ Friend Class PrintLayout
 
     ' Raises PagePrinting for the page to print next; True where it is cancelled.
     Private Function IsPageCancelled() As Boolean
-        Dim sInfo As PageSlot = Me.m_arrPrintSlots(Me.m_intPrintChIndex)
-        Dim args As New PagePrintEventArgs(Me.m_intPrintItemCount, sInfo.PageNumber, Me.RowCount, sInfo.Row, CSng((Me.m_intPrintChIndex + 1) / Me.m_intPrintPageTotal))
+        Dim slot As PageSlot = Me.m_arrPrintSlots(Me.m_intPrintPageIndex)
+        Dim args As New PagePrintEventArgs(Me.m_intPrintRangePageCount, slot.PageNumber, Me.CopyCount, slot.Copy, CSng((Me.m_intPrintPageIndex + 1) / Me.m_intPrintPageTotal))
         RaiseEvent PagePrinting(Me, args)
         Return args.Cancel
     End Function
 
-    Private Sub oPrinterDoc_CtxPrintPageQuery(sender As Object, e As QueryPageSettingsEventArgs) Handles m_oPrinterDoc.QueryPageSettings
+    Private Sub PrinterDoc_QueryPageSettings(sender As Object, e As QueryPageSettingsEventArgs) Handles m_oPrinterDoc.QueryPageSettings
         Try
             If Me.Info.ProcessStage <> RecordHelpers.Stage.Custom Then
                 Return
@@ -562,9 +562,9 @@ Friend Class PrintLayout
     ''' 使用当前设置开始打印。
     ''' </summary>
     ''' <remarks></remarks>
-    Public Function TryPrint(ByRef e As String) As Boolean
+    Public Function TryPrint(ByRef strError As String) As Boolean
         ' 默认失败。
-        Dim bl As Boolean = False
+        Dim blnPrinted As Boolean = False
 
         Try
             ' 必须提供打印设置。
@@ -575,58 +575,58 @@ Friend Class PrintLayout
             ' 创建打印任务。
             Me.m_oPrinterDoc = New PrintDocument() With {.DocumentName = Me.FileName, .PrinterSettings = Me.m_oPrintSetting, .PrintController = New StandardPrintController()}
 
-            Me.m_intPrintItemCount = Me.LastColumn - Me.FirstColumn + 1
-            Me.m_intPrintPageTotal = Me.m_intPrintItemCount * Me.RowCount
+            Me.m_intPrintRangePageCount = Me.LastPrintPage - Me.FirstPrintPage + 1
+            Me.m_intPrintPageTotal = Me.m_intPrintRangePageCount * Me.CopyCount
             If Me.m_intPrintPageTotal <= 0 Then
                 Throw New Exception(StringCodec.Format("没有选择打印页面范围！", New String() {}))
             End If
-            Me.m_intPrintChIndex = 0
+            Me.m_intPrintPageIndex = 0
             Me.m_arrPrintSlots = Nothing
             Me.m_arrPrintSlots = New PageSlot(Me.m_intPrintPageTotal - 1) {}
-            Dim t As Integer = 0
-            Dim s As Integer = 1
-            If Me.RowMajor Then
-                For p As Integer = 1 To Me.RowCount
-                    For I As Integer = Me.FirstColumn To Me.LastColumn
-                        With Me.m_arrPrintSlots(t)
-                            .Row = p
-                            .ImageIndex = I
-                            .PageNumber = s
+            Dim intSlot As Integer = 0
+            Dim intPageNumber As Integer = 1
+            If Me.Collate Then
+                For intCopy As Integer = 1 To Me.CopyCount
+                    For intPage As Integer = Me.FirstPrintPage To Me.LastPrintPage
+                        With Me.m_arrPrintSlots(intSlot)
+                            .Copy = intCopy
+                            .ImageIndex = intPage
+                            .PageNumber = intPageNumber
                         End With
-                        t += 1
-                        s += 1
+                        intSlot += 1
+                        intPageNumber += 1
                     Next
-                    s = 1
+                    intPageNumber = 1
                 Next
             Else
-                For I As Integer = Me.FirstColumn To Me.LastColumn
-                    For P As Integer = 1 To Me.RowCount
-                        With Me.m_arrPrintSlots(t)
-                            .Row = P
-                            .ImageIndex = I
-                            .PageNumber = s
+                For intPage As Integer = Me.FirstPrintPage To Me.LastPrintPage
+                    For intCopy As Integer = 1 To Me.CopyCount
+                        With Me.m_arrPrintSlots(intSlot)
+                            .Copy = intCopy
+                            .ImageIndex = intPage
+                            .PageNumber = intPageNumber
                         End With
-                        t += 1
+                        intSlot += 1
                     Next
-                    s += 1
+                    intPageNumber += 1
                 Next
             End If
 
             Me.m_oPrinterDoc.Print()
 
             ' 打印成功。
-            If Me.m_intPrintChIndex = Me.m_intPrintPageTotal Then
-                bl = True
+            If Me.m_intPrintPageIndex = Me.m_intPrintPageTotal Then
+                blnPrinted = True
             Else
-                e = StringCodec.Format("打印中止", New String() {})
+                strError = StringCodec.Format("打印中止", New String() {})
             End If
-            AppUtilities.LogCode(AppUtilities.ErrorCode.ConPrintLogModule, "打印完成，共完成 " & Me.m_intPrintChIndex & " 页，打印机 " & Me.m_oPrintSetting.PrinterName)
+            AppUtilities.LogCode(AppUtilities.ErrorCode.ConPrintLogModule, "打印完成，共完成 " & Me.m_intPrintPageIndex & " 页，打印机 " & Me.m_oPrintSetting.PrinterName)
         Catch ex As Exception
             AppUtilities.LogException(ex, "", "")
-            e = ex.Message
+            strError = ex.Message
         End Try
 
-        Return bl
+        Return blnPrinted
     End Function
 
 #End Region
@@ -644,7 +644,7 @@ Friend Class PrintLayout
     ''' </summary>
     Private NotInheritable Class ConFieldNameGlobal
         Public Const ConPicZoom As String = "PicZoom"
-        Public Const ConCh2PageNum As String = "Ch2PageNum"
+        Public Const ConCurrentPage As String = "Ch2PageNum"
         Public Const ConPrinterName As String = "PrinterName"
         Public Const ConPrinterSettings As String = "PrinterSettings"
     End Class
@@ -653,7 +653,7 @@ Friend Class PrintLayout
     ''' 加载文件中上次修改的信息。
     ''' </summary>
     Private Function LoadSettings() As Boolean
-        Dim intChRet As Boolean = False
+        Dim blnLoaded As Boolean = False
 
         Try
             ' 如果用户希望始终使用原始状态打开
@@ -676,8 +676,8 @@ Friend Class PrintLayout
                 Dim oRowInfo As DataRow
                 oRowInfo = oSet.Tables(0).Rows(0)
 
-                Me.m_sngChZoom = CSng(oRowInfo(ConFieldNameGlobal.ConPicZoom))
-                Me.Copies = CInt(oRowInfo(ConFieldNameGlobal.ConCh2PageNum))
+                Me.m_sngZoom = CSng(oRowInfo(ConFieldNameGlobal.ConPicZoom))
+                Me.CurrentPage = CInt(oRowInfo(ConFieldNameGlobal.ConCurrentPage))
 
                 If oRowInfo.Table.Columns.Contains(ConFieldNameGlobal.ConPrinterName) Then
                     Try
@@ -685,16 +685,16 @@ Friend Class PrintLayout
                         tmpPrinterSetting.PrinterName = CStr(oRowInfo(ConFieldNameGlobal.ConPrinterName))
                         ' 打印机还在。
                         If tmpPrinterSetting.IsValid Then
-                            Dim bSettings As Byte() = AppUtilities.ReadDevModeBytes(tmpPrinterSetting)
+                            Dim binCurrentDevMode As Byte() = AppUtilities.ReadDevModeBytes(tmpPrinterSetting)
 
-                            Dim bLast() As Byte = CType(oRowInfo(ConFieldNameGlobal.ConPrinterSettings), Byte())
+                            Dim binSavedDevMode() As Byte = CType(oRowInfo(ConFieldNameGlobal.ConPrinterSettings), Byte())
 
                             ' 新旧设置具有相同大小才重复设置。
-                            If bSettings.Length = bLast.Length Then
-                                AppUtilities.ApplyDevModeBytes(tmpPrinterSetting, bLast)
+                            If binCurrentDevMode.Length = binSavedDevMode.Length Then
+                                AppUtilities.ApplyDevModeBytes(tmpPrinterSetting, binSavedDevMode)
                             End If
 
-                            bLast = Nothing
+                            binSavedDevMode = Nothing
                             Me.m_oPrintSetting = tmpPrinterSetting
                         End If
                     Catch
@@ -703,12 +703,12 @@ Friend Class PrintLayout
                 End If
             End Using
 
-            intChRet = True
+            blnLoaded = True
         Catch ex As Exception
             AppUtilities.LogException(ex, "", "")
         End Try
 
-        Return intChRet
+        Return blnLoaded
     End Function
 
     ''' <summary>
@@ -726,15 +726,15 @@ Friend Class PrintLayout
 
             ' 2 创建新内存文本并写入文件
             Using oSet As New DataSet(Me.Info.Summary)
-                Using oTabl As New DataTable(Me.Info.Summary)
-                    oTabl.Columns.Add(ConFieldNameGlobal.ConPicZoom, GetType(Single))
-                    oTabl.Columns.Add(ConFieldNameGlobal.ConCh2PageNum, GetType(Integer))
-                    oTabl.Columns.Add(ConFieldNameGlobal.ConPrinterName, GetType(String))
-                    oTabl.Columns.Add(ConFieldNameGlobal.ConPrinterSettings, GetType(Byte()))
+                Using oTable As New DataTable(Me.Info.Summary)
+                    oTable.Columns.Add(ConFieldNameGlobal.ConPicZoom, GetType(Single))
+                    oTable.Columns.Add(ConFieldNameGlobal.ConCurrentPage, GetType(Integer))
+                    oTable.Columns.Add(ConFieldNameGlobal.ConPrinterName, GetType(String))
+                    oTable.Columns.Add(ConFieldNameGlobal.ConPrinterSettings, GetType(Byte()))
 
-                    Dim oRowInfo As DataRow = oTabl.NewRow
+                    Dim oRowInfo As DataRow = oTable.NewRow
                     oRowInfo(ConFieldNameGlobal.ConPicZoom) = Me.Zoom
-                    oRowInfo(ConFieldNameGlobal.ConCh2PageNum) = Me.Copies
+                    oRowInfo(ConFieldNameGlobal.ConCurrentPage) = Me.CurrentPage
 
                     If Me.m_oPrintSetting IsNot Nothing Then
                         oRowInfo(ConFieldNameGlobal.ConPrinterName) = Me.m_oPrintSetting.PrinterName
@@ -745,8 +745,8 @@ Friend Class PrintLayout
                         End Try
                     End If
 
-                    oTabl.Rows.Add(oRowInfo)
-                    oSet.Tables.Add(oTabl)
+                    oTable.Rows.Add(oRowInfo)
+                    oSet.Tables.Add(oTable)
 
                     ' 写入一个带架构的完整Xml文件。
                     oSet.WriteXml(strSettingFile, XmlWriteMode.WriteSchema)
@@ -769,7 +769,7 @@ Friend Class PrintLayout
             If disposing Then
                 Me.SaveSettings()
 
-                For Each v As PageEntry In Me.m_olstChip
+                For Each v As PageEntry In Me.m_olstPages
                     AppUtilities.DisposeAndNull(v)
                 Next
                 AppUtilities.DisposeAndNull(Me.m_oStream)
@@ -797,12 +797,12 @@ Friend Class PrintLayout
 
 #Region "私有变量"
         ' 在原数据流中的位置。
-        Private ReadOnly m_lngChipPosition As Long
+        Private ReadOnly m_lngChunkPosition As Long
         ' 所占数据长度。
-        Private ReadOnly m_lngChipLength As Long
+        Private ReadOnly m_lngChunkLength As Long
         Private m_oStream As FileStream
         Private m_binMetafileBuffer As Byte() = Nothing
-        Private m_binNarmalBuffer As Byte() = Nothing
+        Private m_binNormalBuffer As Byte() = Nothing
         Private m_binMiniatureBuffer As Byte() = Nothing
 #End Region
 
@@ -823,11 +823,11 @@ Friend Class PrintLayout
         ''' 创建PageEntry对象。
         ''' </summary>
         ''' <remarks></remarks>
-        Public Sub New(p As Long, l As Long, o As FileStream)
+        Public Sub New(position As Long, length As Long, stream As FileStream)
             MyBase.New()
-            Me.m_lngChipPosition = p
-            Me.m_lngChipLength = l
-            Me.m_oStream = o
+            Me.m_lngChunkPosition = position
+            Me.m_lngChunkLength = length
+            Me.m_oStream = stream
         End Sub
 #End Region
 
@@ -848,9 +848,9 @@ Friend Class PrintLayout
                             Return oPic
                         End If
                         SyncLock Me.m_oStream
-                            Me.m_oStream.Position = Me.m_lngChipPosition
-                            Dim binBuffer As Byte() = New Byte(CInt(Me.m_lngChipLength - 1)) {}
-                            Me.m_oStream.Read(binBuffer, 0, CInt(Me.m_lngChipLength))
+                            Me.m_oStream.Position = Me.m_lngChunkPosition
+                            Dim binBuffer As Byte() = New Byte(CInt(Me.m_lngChunkLength - 1)) {}
+                            Me.m_oStream.Read(binBuffer, 0, CInt(Me.m_lngChunkLength))
                             RecordHelpers.ApplyXorKey(binBuffer)
                             Me.m_binMetafileBuffer = binBuffer
                         End SyncLock
@@ -887,11 +887,11 @@ Friend Class PrintLayout
                             If iGraph IsNot Nothing Then
                                 iGraph.DrawImage(oPic, rect, New Rectangle(Point.Empty, oPic.Size), GraphicsUnit.Pixel)
                             End If
-                            If (Me.m_binNarmalBuffer Is Nothing) OrElse (Me.m_binNarmalBuffer.Length = 0) Then
-                                Me.m_binNarmalBuffer = doZoomImageMem(oPic, 600)
+                            If (Me.m_binNormalBuffer Is Nothing) OrElse (Me.m_binNormalBuffer.Length = 0) Then
+                                Me.m_binNormalBuffer = ScaleToPngBytes(oPic, 600)
                             End If
                             If (Me.m_binMiniatureBuffer Is Nothing) OrElse (Me.m_binMiniatureBuffer.Length = 0) Then
-                                Me.m_binMiniatureBuffer = doZoomImageMem(oPic, 200)
+                                Me.m_binMiniatureBuffer = ScaleToPngBytes(oPic, 200)
                             End If
                         End If
                     End Using
@@ -905,12 +905,12 @@ Friend Class PrintLayout
         ''' 保存图片，保存分辨率和指定分辨率一致，不考虑原数据。
         ''' </summary>
         ''' <remarks></remarks>
-        Public Function SaveAs(ByVal filename As String, ByVal pbfm As RecordHelpers.Tier, ByVal dpi As Single, ByVal sz As SizeF) As Boolean
+        Public Function SaveAs(ByVal filename As String, ByVal fileFormat As RecordHelpers.Tier, ByVal dpi As Single, ByVal sizMm As SizeF) As Boolean
             Dim isOk As Boolean = False
 
             Try
                 Dim fmt As ImageFormat = Nothing
-                Select Case pbfm
+                Select Case fileFormat
                     Case RecordHelpers.Tier.Bmp
                         fmt = ImageFormat.Bmp
                     Case RecordHelpers.Tier.Jpeg
@@ -928,14 +928,14 @@ Friend Class PrintLayout
                 End If
 
                 Using oPic As Image = Me.UMetafile
-                    Dim orgSz As New Size(CInt(AppUtilities.ConvertMillimetersToPixels(oPic.HorizontalResolution, sz.Width) / oPic.HorizontalResolution * dpi), CInt(AppUtilities.ConvertMillimetersToPixels(oPic.VerticalResolution, sz.Height) / oPic.VerticalResolution * dpi))
+                    Dim sizPixels As New Size(CInt(AppUtilities.ConvertMillimetersToPixels(oPic.HorizontalResolution, sizMm.Width) / oPic.HorizontalResolution * dpi), CInt(AppUtilities.ConvertMillimetersToPixels(oPic.VerticalResolution, sizMm.Height) / oPic.VerticalResolution * dpi))
 
-                    Using oBmp As New Bitmap(orgSz.Width, orgSz.Height)
+                    Using oBmp As New Bitmap(sizPixels.Width, sizPixels.Height)
                         oBmp.SetResolution(dpi, dpi)
 
                         Using oGraphic As Graphics = Graphics.FromImage(oBmp)
                             oGraphic.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-                            If pbfm <> RecordHelpers.Tier.Png Then
+                            If fileFormat <> RecordHelpers.Tier.Png Then
                                 oGraphic.Clear(Color.White)
                             End If
                             oGraphic.DrawImage(oPic, New Rectangle(Point.Empty, oBmp.Size), New Rectangle(Point.Empty, oPic.Size), GraphicsUnit.Pixel)
@@ -986,8 +986,8 @@ Friend Class PrintLayout
 
                     Dim intMaxSide As Integer = Math.Max(rect.Width, rect.Height)
                     If intMaxSide >= 600 Then
-                        If Me.m_binNarmalBuffer IsNot Nothing AndAlso Me.m_binNarmalBuffer.Length > 0 Then
-                            Using oPic As Image = ImageHelpers.ImageFromBytes(Me.m_binNarmalBuffer)
+                        If Me.m_binNormalBuffer IsNot Nothing AndAlso Me.m_binNormalBuffer.Length > 0 Then
+                            Using oPic As Image = ImageHelpers.ImageFromBytes(Me.m_binNormalBuffer)
                                 If oPic IsNot Nothing Then
                                     iGraph.DrawImage(oPic, rect, New Rectangle(Point.Empty, oPic.Size), GraphicsUnit.Pixel)
                                 End If
@@ -1010,32 +1010,32 @@ Friend Class PrintLayout
 #End Region
 
 #Region "重新生成中等大小和缩略图"
-        Private Function doZoomImageMem(ByVal pic As Image, ByVal maxWidthHeight As Integer) As Byte()
-            Dim bits As Byte() = Nothing
+        Private Function ScaleToPngBytes(ByVal pic As Image, ByVal maxSide As Integer) As Byte()
+            Dim pngBytes As Byte() = Nothing
             Try
                 If pic Is Nothing Then
-                    Return bits
+                    Return pngBytes
                 End If
-                Dim maxSz As Size = pic.Size
-                If pic.Width > maxWidthHeight OrElse pic.Height > maxWidthHeight Then
-                    If maxSz.Width > maxSz.Height Then
-                        maxSz.Height = CInt(maxSz.Height * maxWidthHeight / maxSz.Width)
-                        maxSz.Width = maxWidthHeight
+                Dim scaledSize As Size = pic.Size
+                If pic.Width > maxSide OrElse pic.Height > maxSide Then
+                    If scaledSize.Width > scaledSize.Height Then
+                        scaledSize.Height = CInt(scaledSize.Height * maxSide / scaledSize.Width)
+                        scaledSize.Width = maxSide
                     Else
-                        maxSz.Width = CInt(maxSz.Width * maxWidthHeight / maxSz.Height)
-                        maxSz.Height = maxWidthHeight
+                        scaledSize.Width = CInt(scaledSize.Width * maxSide / scaledSize.Height)
+                        scaledSize.Height = maxSide
                     End If
                 End If
-                Using bmp As New Bitmap(maxSz.Width, maxSz.Height)
+                Using bmp As New Bitmap(scaledSize.Width, scaledSize.Height)
                     Using iGraph As Graphics = Graphics.FromImage(bmp)
-                        iGraph.DrawImage(pic, New Rectangle(Point.Empty, maxSz), New Rectangle(Point.Empty, pic.Size), GraphicsUnit.Pixel)
+                        iGraph.DrawImage(pic, New Rectangle(Point.Empty, scaledSize), New Rectangle(Point.Empty, pic.Size), GraphicsUnit.Pixel)
                     End Using
-                    bits = ImageHelpers.ToPngBytes(bmp)
+                    pngBytes = ImageHelpers.ToPngBytes(bmp)
                 End Using
             Catch ex As Exception
                 AppUtilities.LogException(ex, "", "")
             End Try
-            Return bits
+            Return pngBytes
         End Function
 #End Region
 
@@ -1050,8 +1050,8 @@ Friend Class PrintLayout
                 If Me.m_binMetafileBuffer IsNot Nothing Then
                     Me.m_binMetafileBuffer = Nothing
                 End If
-                If Me.m_binNarmalBuffer IsNot Nothing Then
-                    Me.m_binNarmalBuffer = Nothing
+                If Me.m_binNormalBuffer IsNot Nothing Then
+                    Me.m_binNormalBuffer = Nothing
                 End If
                 If Me.m_binMiniatureBuffer IsNot Nothing Then
                     Me.m_binMiniatureBuffer = Nothing
@@ -1073,8 +1073,8 @@ Friend Class PrintLayout
 
 #Region "播放EMF,WMF"
         Public Sub PlayMetafile(ByVal iGraph As Graphics)
-            Using bfs As Metafile = CType(Me.UMetafile, Metafile)
-                iGraph.EnumerateMetafile(bfs, Point.Empty, Me.m_oMetafileCallback)
+            Using oMetafile As Metafile = CType(Me.UMetafile, Metafile)
+                iGraph.EnumerateMetafile(oMetafile, Point.Empty, Me.m_oMetafileCallback)
             End Using
         End Sub
 
@@ -1097,11 +1097,11 @@ Friend Class PrintLayout
     ''' <remarks></remarks>
     Public Structure PageArea
         Public Area As Rectangle
-        Public Order As Integer
+        Public PageNumber As Integer
 
         Public Sub New(ByVal rect As Rectangle, ByVal index As Integer)
             Me.Area = rect
-            Me.Order = index
+            Me.PageNumber = index
         End Sub
     End Structure
 
@@ -1112,55 +1112,55 @@ Friend Class PrintLayout
         ' 是否取消该页的打印。
         Public Property Cancel As Boolean = False
 
-        ' 每行的图片数量。
-        Public ReadOnly Property ColumnCount As Integer
+        ' 打印范围内的页数。
+        Public ReadOnly Property RangePageCount As Integer
             Get
-                Return Me.m_intChColumnCount
+                Return Me.m_intRangePageCount
             End Get
         End Property
-        Private m_intChColumnCount As Integer = 0
+        Private m_intRangePageCount As Integer = 0
 
         ' 当前页的序号，从1开始。
         Public ReadOnly Property PageNumber As Integer
             Get
-                Return Me.m_intChPageNumber
+                Return Me.m_intPageNumber
             End Get
         End Property
-        Private m_intChPageNumber As Integer = 0
+        Private m_intPageNumber As Integer = 0
 
-        ' 每项包含的页数。
-        Public ReadOnly Property RowCount As Integer
+        ' 打印份数。
+        Public ReadOnly Property CopyCount As Integer
             Get
-                Return Me.m_intChRowCount
+                Return Me.m_intCopyCount
             End Get
         End Property
-        Private m_intChRowCount As Integer = 0
+        Private m_intCopyCount As Integer = 0
 
-        ' 当前页在项中的排号，从1开始。
-        Public ReadOnly Property RowNumber As Integer
+        ' 当前页所在的份数序号，从1开始。
+        Public ReadOnly Property CopyNumber As Integer
             Get
-                Return Me.m_intChRowNumber
+                Return Me.m_intCopyNumber
             End Get
         End Property
-        Private m_intChRowNumber As Integer = 0
+        Private m_intCopyNumber As Integer = 0
 
         ' 打印进度。
         Public ReadOnly Property Progress As Single
             Get
-                Return Me.m_sngChProgress
+                Return Me.m_sngProgress
             End Get
         End Property
-        Private m_sngChProgress As Single = 0
+        Private m_sngProgress As Single = 0
 #End Region
 
 #Region "公共代码"
-        Public Sub New(ByVal intColumns As Integer, ByVal intPage As Integer, ByVal intRows As Integer, ByVal intRow As Integer, ByVal sngPercent As Single)
+        Public Sub New(ByVal intRangePages As Integer, ByVal intPage As Integer, ByVal intCopies As Integer, ByVal intCopy As Integer, ByVal sngPercent As Single)
             MyBase.New()
-            Me.m_intChColumnCount = intColumns
-            Me.m_intChPageNumber = intPage
-            Me.m_intChRowCount = intRows
-            Me.m_intChRowNumber = intRow
-            Me.m_sngChProgress = sngPercent
+            Me.m_intRangePageCount = intRangePages
+            Me.m_intPageNumber = intPage
+            Me.m_intCopyCount = intCopies
+            Me.m_intCopyNumber = intCopy
+            Me.m_sngProgress = sngPercent
         End Sub
 #End Region
 
@@ -1173,7 +1173,7 @@ Friend Class PrintLayout
 
     Private Structure PageSlot
         Public ImageIndex As Integer
-        Public Row As Integer
+        Public Copy As Integer
         Public PageNumber As Integer
     End Structure
 

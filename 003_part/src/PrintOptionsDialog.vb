@@ -27,11 +27,11 @@ Partial Friend Class PrintOptionsDialog
             PrinterBox.SelectedIndex = 0
         End If
 
-        ' FirstColumn 和 LastColumn 从0开始，界面显示从1开始。
-        FromBox.Value = m_oFile.FirstColumn + 1
-        ToBox.Value = m_oFile.LastColumn + 1
-        CopiesBox.Value = m_oFile.RowCount
-        CollateBox.Checked = m_oFile.RowMajor
+        ' FirstPrintPage 和 LastPrintPage 从0开始，界面显示从1开始。
+        FromBox.Value = m_oFile.FirstPrintPage + 1
+        ToBox.Value = m_oFile.LastPrintPage + 1
+        CopiesBox.Value = m_oFile.CopyCount
+        CollateBox.Checked = m_oFile.Collate
     End Sub
 
     Private Sub Form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -71,10 +71,10 @@ Partial Friend Class PrintOptionsDialog
         If PrinterBox.SelectedItem IsNot Nothing AndAlso CStr(PrinterBox.SelectedItem) <> m_oFile.Printer.PrinterName Then
             m_oFile.Printer.PrinterName = CStr(PrinterBox.SelectedItem)
         End If
-        m_oFile.FirstColumn = CInt(FromBox.Value) - 1
-        m_oFile.LastColumn = CInt(ToBox.Value) - 1
-        m_oFile.RowCount = CInt(CopiesBox.Value)
-        m_oFile.RowMajor = CollateBox.Checked
+        m_oFile.FirstPrintPage = CInt(FromBox.Value) - 1
+        m_oFile.LastPrintPage = CInt(ToBox.Value) - 1
+        m_oFile.CopyCount = CInt(CopiesBox.Value)
+        m_oFile.Collate = CollateBox.Checked
     End Sub
 
     Private Sub BtnOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnOk.Click

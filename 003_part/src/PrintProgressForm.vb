@@ -46,9 +46,9 @@ Partial Friend Class PrintProgressForm
                 e.Cancel = True
                 strInfo += StringCodec.Format("", New String() {})
             Else
-                strInfo += StringCodec.Format("", New String() {CStr(e.PageNumber), CStr(e.ColumnCount)})
-                If e.RowCount > 1 Then
-                    strInfo = strInfo & vbCr & StringCodec.Format("", New String() {CStr(e.RowNumber), CStr(e.RowCount)})
+                strInfo += StringCodec.Format("", New String() {CStr(e.PageNumber), CStr(e.RangePageCount)})
+                If e.CopyCount > 1 Then
+                    strInfo = strInfo & vbCr & StringCodec.Format("", New String() {CStr(e.CopyNumber), CStr(e.CopyCount)})
                 End If
             End If
             ' text

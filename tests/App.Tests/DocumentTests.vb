@@ -48,12 +48,12 @@ Public Class DocumentTests
         Using document As New PrintLayout(path)
             Assert.False(document.IsLoaded)
             document.UserZoom = 2.5F
-            document.Copies = 3
+            document.CurrentPage = 3
         End Using
         Using document As New PrintLayout(path)
             Assert.True(document.IsLoaded)
             Assert.Equal(2.5F, document.Zoom)
-            Assert.Equal(3, document.Copies)
+            Assert.Equal(3, document.CurrentPage)
         End Using
     End Sub
 

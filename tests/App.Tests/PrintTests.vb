@@ -63,17 +63,17 @@ Public Class PrintTests
     Public Sub TryPrintPrintsThePageRangeInCopiesCollatedOrPageByPage()
         Dim path As String = TestDocuments.Make(TestDocuments.NewFolder(), "three.bimc", New TestDocuments.Header With {.Pages = 3})
         Using document As New PrintLayout(path)
-            document.FirstColumn = 1
-            document.LastColumn = 2
-            document.RowCount = 2
+            document.FirstPrintPage = 1
+            document.LastPrintPage = 2
+            document.CopyCount = 2
 
-            document.RowMajor = True
+            document.Collate = True
             Dim collated As New BitmapPrinter(document)
             Dim problem As String = String.Empty
             Assert.True(document.TryPrint(problem), problem)
             Assert.Equal(New Integer() {2, 3, 2, 3}, collated.Pages)
 
-            document.RowMajor = False
+            document.Collate = False
             Dim grouped As New BitmapPrinter(document)
             Assert.True(document.TryPrint(problem), problem)
             Assert.Equal(New Integer() {2, 2, 3, 3}, grouped.Pages)
@@ -110,8 +110,8 @@ Public Class PrintTests
             Application.DoEvents()
             form.OpenDocuments(New String() {path})
             Dim document As PrintLayout = CType(GetType(MainForm).GetProperty("ActiveDocument", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(form), PrintLayout)
-            document.RowCount = 3
-            document.RowMajor = True
+            document.CopyCount = 3
+            document.Collate = True
 
             For Each id As Integer In {32202, 32203}
                 Dim message As MessageDialog = StartTests.CloseDialogDuring(Of MessageDialog)(Sub() StartTests.ClickRibbonControl(form, id))
@@ -119,7 +119,7 @@ Public Class PrintTests
                 Assert.Equal(New NotImplementedException().Message, message.MessageLabel.Text)
                 Assert.Equal(1, CInt(document.Printer.Copies))
                 Assert.False(document.Printer.Collate)
-                Assert.Equal(3, document.RowCount)
+                Assert.Equal(3, document.CopyCount)
             Next
             form.Close()
         End Using

@@ -56,7 +56,7 @@ Public Class ViewTests
             form.OpenDocuments({paths(2)})
             ' the close icon of the first tab, left of the selected one: the mouse moves onto it and clicks it
             Dim documents As Dictionary(Of String, PrintLayout) = CType(GetType(MainForm).GetField("_documents", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form), Dictionary(Of String, PrintLayout))
-            Dim icon As Rectangle = documents(paths(0)).Bounds
+            Dim icon As Rectangle = documents(paths(0)).CloseIconBounds
             Dim onIcon As New MouseEventArgs(MouseButtons.Left, 1, icon.X + icon.Width \ 2, icon.Y + icon.Height \ 2, 0)
             Call_(form, "UpdateHoverCursor", form._tabDocuments, onIcon)
             Call_(form, "CloseEntryOnClick", form._tabDocuments, onIcon)
@@ -118,16 +118,16 @@ Public Class ViewTests
         Using form As MainForm = OpenForm(TestDocuments.Make(TestDocuments.NewFolder(), "pages.bimc", New TestDocuments.Header With {.Pages = 3}))
             Dim document As PrintLayout = Active(form)
             Call_(form, "NavigatePage", MainFormNavigation("Last"), 0)
-            Assert.Equal(3, document.Copies)
+            Assert.Equal(3, document.CurrentPage)
             Call_(form, "NavigatePage", MainFormNavigation("Next"), 0)
-            Assert.Equal(3, document.Copies)
+            Assert.Equal(3, document.CurrentPage)
             Call_(form, "NavigatePage", MainFormNavigation("Number"), 2)
-            Assert.Equal(2, document.Copies)
+            Assert.Equal(2, document.CurrentPage)
             Call_(form, "NavigatePage", MainFormNavigation("Number"), 4)
-            Assert.Equal(2, document.Copies)
+            Assert.Equal(2, document.CurrentPage)
             Call_(form, "NavigatePage", MainFormNavigation("First"), 0)
             Call_(form, "NavigatePage", MainFormNavigation("Previous"), 0)
-            Assert.Equal(1, document.Copies)
+            Assert.Equal(1, document.CurrentPage)
             form.Close()
         End Using
     End Sub
