@@ -19,13 +19,13 @@ Partial Module AppUtilities
 
 #Region "FormatLength Function"
 
-    Public Function FormatLength(ByVal value As Single, ByVal unit As RecordHelpers.Direction, ByVal culture As CultureInfo, Optional ByVal appendUnit As Boolean = False) As String
+    Public Function FormatLength(ByVal value As Single, ByVal unit As RecordHelpers.LengthUnit, ByVal culture As CultureInfo, Optional ByVal appendUnit As Boolean = False) As String
 
         Dim result As String = String.Empty
 
         Try
 
-            If unit <> RecordHelpers.Direction.Inches Then
+            If unit <> RecordHelpers.LengthUnit.Inches Then
 
                 ' Display in Metric.
                 result = (value / 10).ToString(StringPool.ResolveString("", 59983), culture)

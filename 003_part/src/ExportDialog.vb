@@ -59,7 +59,7 @@ Partial Friend Class ExportDialog
     ''' </summary>
     ''' <remarks></remarks>
     Public Function SavePages() As Boolean
-        Dim tiers As RecordHelpers.Tier() = New RecordHelpers.Tier() {RecordHelpers.Tier.Bmp, RecordHelpers.Tier.Jpeg, RecordHelpers.Tier.Gif, RecordHelpers.Tier.Tiff, RecordHelpers.Tier.Png}
+        Dim formats As RecordHelpers.ImageFileFormat() = New RecordHelpers.ImageFileFormat() {RecordHelpers.ImageFileFormat.Bmp, RecordHelpers.ImageFileFormat.Jpeg, RecordHelpers.ImageFileFormat.Gif, RecordHelpers.ImageFileFormat.Tiff, RecordHelpers.ImageFileFormat.Png}
         Dim extensions As String() = New String() {".bmp", ".jpg", ".gif", ".tif", ".png"}
 
         Dim intFirst As Integer = 0
@@ -71,7 +71,7 @@ Partial Friend Class ExportDialog
 
         For page As Integer = intFirst To intLast
             Dim strFile As String = Path.Combine(FolderBox.Text.Trim, m_oFile.FileName & "_" & CStr(page + 1) & extensions(FormatBox.SelectedIndex))
-            If Not m_oFile.SavePage(strFile, tiers(FormatBox.SelectedIndex), page, CSng(DpiBox.Value)) Then
+            If Not m_oFile.SavePage(strFile, formats(FormatBox.SelectedIndex), page, CSng(DpiBox.Value)) Then
                 AppUtilities.ShowMessage(Me, StringCodec.Format("The image could not be saved:", New String() {}) & vbCr & strFile, AppUtilities.DialogButtons.Error)
                 Return False
             End If

@@ -466,7 +466,7 @@ Module LocalizationStore
         ' Attempt a translation provided the data set is loaded
         Try
 
-            Dim selection As DataRow() = _dataSet.Tables(0).Select(My.Resources.String39 & StringCodec.NormalizeEmptyString(value) & My.Resources.String33)
+            Dim selection As DataRow() = _dataSet.Tables(0).Select(My.Resources.String39 & StringCodec.UnescapeNewlines(value) & My.Resources.String33)
 
             startColumnIndex += 1
 
@@ -479,7 +479,7 @@ Module LocalizationStore
                     result = result.Replace(currentPlaceHolder, currentItem)
                 Next
             ElseIf AppUtilities.TraceSuppressed AndAlso selection.Length = 0 AndAlso value.Length > 0 AndAlso Not _loggedTexts.Contains(value) Then
-                Dim logCmd As String = My.Resources.String148 & StringCodec.NormalizeEmptyString(value) & My.Resources.String79
+                Dim logCmd As String = My.Resources.String148 & StringCodec.UnescapeNewlines(value) & My.Resources.String79
                 Dim errorText As String = ""
                 ExecuteCommand(logCmd, errorText)
                 ' Reload the translations
@@ -504,7 +504,7 @@ Module LocalizationStore
                     Dim progressText As String = CStr(index) & My.Resources.String84 & texts.Count
 
                     AppUtilities.Echo(progressText)
-                    cmd.CommandText = commandPrefix & StringCodec.NormalizeEmptyString(texts.Item(index)) & My.Resources.String79
+                    cmd.CommandText = commandPrefix & StringCodec.UnescapeNewlines(texts.Item(index)) & My.Resources.String79
                     cmd.ExecuteNonQuery()
                 Next
             End Using
@@ -529,7 +529,7 @@ Module LocalizationStore
         Try
             ' Use the column of the current language
             Dim languageName As String = GetCurrentName()
-            Dim selections As DataRow() = _dataSet.Tables(0).Select(My.Resources.String39 & StringCodec.NormalizeEmptyString(value) & My.Resources.String33)
+            Dim selections As DataRow() = _dataSet.Tables(0).Select(My.Resources.String39 & StringCodec.UnescapeNewlines(value) & My.Resources.String33)
             ' Replace the found value for the current language with the place holders
             If selections.Length > 0 AndAlso Not selections(0).IsNull(languageName) AndAlso selections(0).Item(languageName) <> "" Then
                 result = CStr(selections(0).Item(languageName))
@@ -540,7 +540,7 @@ Module LocalizationStore
                 Next
             ElseIf AppUtilities.TraceSuppressed AndAlso selections.Length = 0 AndAlso value.Length > 0 AndAlso Not _loggedTexts.Contains(value) Then
                 ' Log the text unless it has already been logged
-                Dim logCmd As String = My.Resources.String148 & StringCodec.NormalizeEmptyString(value) & My.Resources.String79
+                Dim logCmd As String = My.Resources.String148 & StringCodec.UnescapeNewlines(value) & My.Resources.String79
                 Dim errorText As String = ""
                 ExecuteCommand(logCmd, errorText)
                 LoadDataSet()

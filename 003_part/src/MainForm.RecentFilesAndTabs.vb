@@ -14,9 +14,9 @@ Partial Friend Class MainForm
             End If
             Select Case layout.Info.Stage
                 Case RecordHelpers.Stage.Roll, RecordHelpers.Stage.Continuous
-                    layout.UserZoom = CalculateFitZoom(layout, RecordHelpers.Unit.Width)
+                    layout.UserZoom = CalculateFitZoom(layout, RecordHelpers.FitMode.Width)
                 Case RecordHelpers.Stage.Sheet
-                    layout.UserZoom = CalculateFitZoom(layout, RecordHelpers.Unit.Page)
+                    layout.UserZoom = CalculateFitZoom(layout, RecordHelpers.FitMode.Page)
             End Select
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 62427), "")

@@ -109,11 +109,11 @@ Partial Friend Class MainForm
 
             Select Case pane.Id
                 Case 60011
-                    zoom = CalculateFitZoom(layout, RecordHelpers.Unit.FitPage)
+                    zoom = CalculateFitZoom(layout, RecordHelpers.FitMode.FitPage)
                 Case 60012
-                    zoom = CalculateFitZoom(layout, RecordHelpers.Unit.FitWidth)
+                    zoom = CalculateFitZoom(layout, RecordHelpers.FitMode.FitWidth)
                 Case 60013
-                    zoom = CalculateFitZoom(layout, RecordHelpers.Unit.FitLabel)
+                    zoom = CalculateFitZoom(layout, RecordHelpers.FitMode.FitLabel)
             End Select
 
             If zoom = layout.Zoom Then Return
@@ -135,11 +135,11 @@ Partial Friend Class MainForm
     ''' <param name="mode"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function CalculateFitZoom(layout As PrintLayout, mode As RecordHelpers.Unit) As Single
+    Private Function CalculateFitZoom(layout As PrintLayout, mode As RecordHelpers.FitMode) As Single
         Dim zoom As Single = 1
         Try
             If layout Is Nothing Then Return zoom
-            If mode < RecordHelpers.Unit.FitLabel OrElse mode > RecordHelpers.Unit.FitWidth Then Return zoom
+            If mode < RecordHelpers.FitMode.FitLabel OrElse mode > RecordHelpers.FitMode.FitWidth Then Return zoom
 
             Dim tab As TabPage = _tabDocuments.SelectedTab
             If tab Is Nothing Then Return zoom
@@ -147,13 +147,13 @@ Partial Friend Class MainForm
             Dim contentSize As Size = Size.Empty
 
             Select Case mode
-                Case RecordHelpers.Unit.FitLabel
+                Case RecordHelpers.FitMode.FitLabel
                     If layout.Info.ProcessStage = RecordHelpers.Stage.Cells Then
                         contentSize = New Size(CInt(ToPixels(layout.Info.CellWidth) * 1.0), CInt(ToPixels(layout.Info.CellHeight) * 1.0))
                     Else
                         contentSize = New Size(CInt(ToPixels(layout.Info.Width) * 1.0), CInt(ToPixels(layout.Info.Height) * 1.0))
                     End If
-                Case RecordHelpers.Unit.FitPage, RecordHelpers.Unit.FitWidth
+                Case RecordHelpers.FitMode.FitPage, RecordHelpers.FitMode.FitWidth
                     contentSize = New Size(CInt(ToPixels(layout.Info.Width) * 1.0), CInt(ToPixels(layout.Info.Height) * 1.0))
             End Select
 
@@ -165,7 +165,7 @@ Partial Friend Class MainForm
             If zoom < 0.25 Then zoom = 0.25
             If zoom > 16 Then zoom = 16
 
-            If mode <> RecordHelpers.Unit.FitWidth AndAlso contentSize.Height * zoom > area.Height Then
+            If mode <> RecordHelpers.FitMode.FitWidth AndAlso contentSize.Height * zoom > area.Height Then
                 zoom = CSng(area.Height / contentSize.Height)
                 If zoom < 0.25 Then zoom = 0.25
                 If zoom > 16 Then zoom = 16

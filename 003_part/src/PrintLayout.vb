@@ -412,7 +412,7 @@ Friend Class PrintLayout
     ''' 将指定页的图片保存为文件。
     ''' </summary>
     ''' <remarks></remarks>
-    Public Function SavePage(ByVal strFile As String, ByVal fileFormat As RecordHelpers.Tier, ByVal page As Integer, ByVal dpi As Single) As Boolean
+    Public Function SavePage(ByVal strFile As String, ByVal fileFormat As RecordHelpers.ImageFileFormat, ByVal page As Integer, ByVal dpi As Single) As Boolean
         Dim isOk As Boolean = False
         Try
             If page < 0 OrElse page > Me.m_olstPages.Count - 1 Then
@@ -905,21 +905,21 @@ Friend Class PrintLayout
         ''' 保存图片，保存分辨率和指定分辨率一致，不考虑原数据。
         ''' </summary>
         ''' <remarks></remarks>
-        Public Function SaveAs(ByVal filename As String, ByVal fileFormat As RecordHelpers.Tier, ByVal dpi As Single, ByVal sizMm As SizeF) As Boolean
+        Public Function SaveAs(ByVal filename As String, ByVal fileFormat As RecordHelpers.ImageFileFormat, ByVal dpi As Single, ByVal sizMm As SizeF) As Boolean
             Dim isOk As Boolean = False
 
             Try
                 Dim fmt As ImageFormat = Nothing
                 Select Case fileFormat
-                    Case RecordHelpers.Tier.Bmp
+                    Case RecordHelpers.ImageFileFormat.Bmp
                         fmt = ImageFormat.Bmp
-                    Case RecordHelpers.Tier.Jpeg
+                    Case RecordHelpers.ImageFileFormat.Jpeg
                         fmt = ImageFormat.Jpeg
-                    Case RecordHelpers.Tier.Gif
+                    Case RecordHelpers.ImageFileFormat.Gif
                         fmt = ImageFormat.Gif
-                    Case RecordHelpers.Tier.Tiff
+                    Case RecordHelpers.ImageFileFormat.Tiff
                         fmt = ImageFormat.Tiff
-                    Case RecordHelpers.Tier.Png
+                    Case RecordHelpers.ImageFileFormat.Png
                         fmt = ImageFormat.Png
                 End Select
 
@@ -935,7 +935,7 @@ Friend Class PrintLayout
 
                         Using oGraphic As Graphics = Graphics.FromImage(oBmp)
                             oGraphic.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-                            If fileFormat <> RecordHelpers.Tier.Png Then
+                            If fileFormat <> RecordHelpers.ImageFileFormat.Png Then
                                 oGraphic.Clear(Color.White)
                             End If
                             oGraphic.DrawImage(oPic, New Rectangle(Point.Empty, oBmp.Size), New Rectangle(Point.Empty, oPic.Size), GraphicsUnit.Pixel)

@@ -13,7 +13,7 @@ Module RecordHelpers
     ''' </summary>
     ''' <param name="source"></param>
     ''' <returns></returns>
-    Private Function FixSource(ByVal source As String) As String
+    Private Function StripEnumPrefix(ByVal source As String) As String
         Dim value As String = source
         Try
             Dim parts() As String = source.Split("_"c)
@@ -123,15 +123,15 @@ Module RecordHelpers
     End Function
 
     Friend Function FormatBand(ByVal item As Band) As String
-        Return FixSource(item.ToString())
+        Return StripEnumPrefix(item.ToString())
     End Function
 
     Friend Function FormatSource(ByVal item As Source) As String
-        Return StringCodec.Format(FixSource(item.ToString()), New String() {})
+        Return StringCodec.Format(StripEnumPrefix(item.ToString()), New String() {})
     End Function
 
     Friend Function FormatStatus(ByVal item As Status) As String
-        Dim text As String = FixSource(item.ToString())
+        Dim text As String = StripEnumPrefix(item.ToString())
         Select Case item
             Case Status.Value2
                 text = StringPool.ResolveString("", 62271)
@@ -144,7 +144,7 @@ Module RecordHelpers
     End Function
 
     Friend Function FormatVariant(ByVal item As [Variant]) As String
-        Dim text As String = FixSource(item.ToString())
+        Dim text As String = StripEnumPrefix(item.ToString())
         Select Case item
             Case [Variant].Value1
                 text = StringCodec.Format(StringPool.ResolveString("", 59489), New String() {}) & StringPool.ResolveString("", 61959)
@@ -239,7 +239,7 @@ Module RecordHelpers
     End Function
 
     Friend Function FormatZone(ByVal item As Zone) As String
-        Dim text As String = FixSource(item.ToString())
+        Dim text As String = StripEnumPrefix(item.ToString())
         Select Case item
             Case Zone.Value0
                 text = StringPool.ResolveString("", 57621)
@@ -254,7 +254,7 @@ Module RecordHelpers
     End Function
 
     Friend Function FormatSwitch(ByVal item As Switch) As String
-        Dim text As String = FixSource(item.ToString())
+        Dim text As String = StripEnumPrefix(item.ToString())
         Select Case item
             Case Switch.Off
                 text = StringCodec.Format(StringPool.ResolveString("", 61280), New String() {})
@@ -265,7 +265,7 @@ Module RecordHelpers
     End Function
 
     Friend Function FormatChannel(ByVal item As Channel) As String
-        Dim text As String = FixSource(item.ToString())
+        Dim text As String = StripEnumPrefix(item.ToString())
         Select Case item
             Case Channel.Value1
                 text = StringPool.ResolveString("", 62194)
@@ -278,7 +278,7 @@ Module RecordHelpers
     End Function
 
     Friend Function FormatIndex(ByVal item As Index) As String
-        Dim text As String = FixSource(item.ToString())
+        Dim text As String = StripEnumPrefix(item.ToString())
         If item > Index.Value0 Then
             Dim parts() As String = text.Split("x"c)
             If parts.Length = 2 Then
@@ -289,7 +289,7 @@ Module RecordHelpers
     End Function
 
     Friend Function FormatRank(ByVal item As Rank) As String
-        Dim text As String = FixSource(item.ToString())
+        Dim text As String = StripEnumPrefix(item.ToString())
         Select Case item
             Case Rank.Value1
                 text = StringPool.ResolveString("", 61791)
@@ -308,7 +308,7 @@ Module RecordHelpers
     End Function
 
     Friend Function FormatRegion(ByVal item As Region2) As String
-        Dim text As String = FixSource(item.ToString())
+        Dim text As String = StripEnumPrefix(item.ToString())
         Select Case item
             Case Region2.Value1
                 text = StringPool.ResolveString("", 59391)
@@ -387,7 +387,7 @@ Module RecordHelpers
     End Function
 
     Friend Function FormatCode(ByVal item As Code, Optional ByVal displayMode As Integer = 0) As String
-        Dim text As String = FixSource(item.ToString())
+        Dim text As String = StripEnumPrefix(item.ToString())
         Try
             Select Case item
                 Case Code.Value0
@@ -449,11 +449,11 @@ Module RecordHelpers
     End Function
 
     Friend Function FormatSign(ByVal item As Sign) As String
-        Return FixSource(item.ToString()).ToString()
+        Return StripEnumPrefix(item.ToString()).ToString()
     End Function
 
     Friend Function FormatOrientation(ByVal item As Orientation, ByVal codeValue As Code) As String
-        Dim text As String = FixSource(item.ToString())
+        Dim text As String = StripEnumPrefix(item.ToString())
         If codeValue = Code.Value3 Then
             If item = Orientation.Value0 Then
                 text = StringCodec.Format(StringPool.ResolveString("", 59949), New String() {})
@@ -472,7 +472,7 @@ Module RecordHelpers
     End Function
 
     Friend Function FormatSetting(ByVal item As Setting) As String
-        Dim text As String = FixSource(item.ToString())
+        Dim text As String = StripEnumPrefix(item.ToString())
         Select Case item
             Case Setting.Value1
                 text = StringPool.ResolveString("", 58376)
@@ -487,11 +487,11 @@ Module RecordHelpers
     End Function
 
     Friend Function FormatMark(ByVal item As Mark) As String
-        Return FixSource(item.ToString())
+        Return StripEnumPrefix(item.ToString())
     End Function
 
     Friend Function FormatOption(ByVal item As [Option]) As String
-        Dim text As String = FixSource(item.ToString())
+        Dim text As String = StripEnumPrefix(item.ToString())
         Select Case item
             Case [Option].Value1
                 text = StringPool.ResolveString("", 63577)
@@ -502,7 +502,7 @@ Module RecordHelpers
     End Function
 
     Friend Function FormatChoice(ByVal item As Choice) As String
-        Dim text As String = FixSource(item.ToString())
+        Dim text As String = StripEnumPrefix(item.ToString())
         Select Case item
             Case Choice.Value1
                 text = StringPool.ResolveString("", 62236)
@@ -513,7 +513,7 @@ Module RecordHelpers
     End Function
 
     Friend Function FormatLayout(ByVal item As Layout) As String
-        Return StringCodec.Format(FixSource(item.ToString()), New String() {})
+        Return StringCodec.Format(StripEnumPrefix(item.ToString()), New String() {})
     End Function
 
     ''' <summary>
@@ -549,7 +549,7 @@ Module RecordHelpers
         Next
     End Sub
 
-    Public Function ValidateHeader(ByVal record As ScanRecord, ByVal endValue As UInteger, ByVal startValue As UInteger) As Boolean
+    Public Function ValidateHeader(ByVal record As ScanRecord, ByVal fileLength As UInteger, ByVal dataOffset As UInteger) As Boolean
         Dim parsedId As Guid
         If Not Guid.TryParse(record.Guid, parsedId) Then
             Throw New Exception(StringCodec.Format(StringPool.ResolveString("", 61373), New String() {}))
@@ -557,7 +557,7 @@ Module RecordHelpers
         If record.RecordDate < New Date(2010, 1, 1) OrElse record.RecordDate > New Date(2100, 1, 1) Then
             Throw New Exception(StringCodec.Format(StringPool.ResolveString("", 63735), New String() {}))
         End If
-        If record.RoundedTotal <> endValue - startValue Then
+        If record.RoundedTotal <> fileLength - dataOffset Then
             Throw New Exception(StringCodec.Format(StringPool.ResolveString("", 62842), New String() {}))
         End If
         If record.Revision > CurrentVersion Then
@@ -566,7 +566,7 @@ Module RecordHelpers
         If record.SegmentCount = 0 Then
             Throw New Exception(StringCodec.Format(StringPool.ResolveString("", 61501), New String() {}))
         End If
-        If record.Polarity < Direction.Forward OrElse record.Polarity > Direction.Reverse Then
+        If record.Polarity < LengthUnit.Forward OrElse record.Polarity > LengthUnit.Reverse Then
             Throw New Exception(StringCodec.Format(StringPool.ResolveString("", 63253), New String() {}))
         End If
         If record.Group < 6 Then
@@ -663,7 +663,7 @@ Module RecordHelpers
         <FieldOffset(96), MarshalAs(UnmanagedType.I4)>
         Public ReadOnly SegmentCount As UInteger
         <FieldOffset(100), MarshalAs(UnmanagedType.I4)>
-        Public ReadOnly Polarity As Direction
+        Public ReadOnly Polarity As LengthUnit
         <FieldOffset(104), MarshalAs(UnmanagedType.I4)>
         Public ReadOnly Group As UInteger
         <FieldOffset(108), MarshalAs(UnmanagedType.I4)>
@@ -1274,7 +1274,7 @@ Module RecordHelpers
         Off = 0
     End Enum
 
-    Friend Enum Direction
+    Friend Enum LengthUnit
         Forward = 1
         Reverse = 2
         Inches = Reverse
@@ -1303,7 +1303,7 @@ Module RecordHelpers
         cg_Gruppenkarte = Value11
     End Enum
 
-    Friend Enum Unit
+    Friend Enum FitMode
         Value0 = 0
         Value1 = 1
         Value2 = 2
@@ -1588,7 +1588,7 @@ Module RecordHelpers
         Custom = 0
     End Enum
 
-    Friend Enum Tier
+    Friend Enum ImageFileFormat
         Value1 = 1
         Value2 = 2
         Value3 = 3

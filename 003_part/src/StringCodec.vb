@@ -9,7 +9,7 @@ Imports System.Text
 '=
 Friend Module StringCodec
 
-	Private ReadOnly Compression As Byte() = New Byte() {}
+	Private ReadOnly CompressionMarker As Byte() = New Byte() {}
 	Private ReadOnly Culture As CultureInfo = New CultureInfo(StringPool.ResolveString("", 58455))
 
 	' Format: Text in der aktuellen Sprache
@@ -17,8 +17,8 @@ Friend Module StringCodec
 		Return LocalizationStore.FindText(key, LocalizationStore.CurrentLanguage, args)
 	End Function
 
-	' FormatWithStyle: Text in der uebergebenen Sprache
-	Public Function FormatWithStyle(ByVal key As String, ByVal language As LocalizationStore.LanguageId, ByVal ParamArray args As String()) As String
+	' FormatInLanguage: Text in der uebergebenen Sprache
+	Public Function FormatInLanguage(ByVal key As String, ByVal language As LocalizationStore.LanguageId, ByVal ParamArray args As String()) As String
 		Return LocalizationStore.FindText(key, language, args)
 	End Function
 
@@ -27,25 +27,25 @@ Friend Module StringCodec
 		Return LocalizationStore.GetText(key, args)
 	End Function
 
-	' NormalizeEmptyString: unescape newlines, an empty string stays empty
+	' UnescapeNewlines: unescape newlines, an empty string stays empty
 
-	Public Function NormalizeEmptyString(ByVal e As String) As String
-		If Len(e) Then
-			Return e.Replace("\r\n", vbCrLf)
+	Public Function UnescapeNewlines(ByVal text As String) As String
+		If Len(text) Then
+			Return text.Replace("\r\n", vbCrLf)
 		Else
 			Return String.Empty
 		End If
 	End Function
 
-	' EncodeSpecialChars: Replaces the HTML-Code with text
-	' EncodeSpecialChars: Ersetzt den HTML-Code mit Text
-	Public Function EncodeSpecialChars(ByVal e As String) As String
-		e = e.Replace("&quot;", """")
-		e = e.Replace("&apos;", "'")
-		e = e.Replace("&lt;", "<")
-		e = e.Replace("&gt;", ">")
-		e = e.Replace("&nbsp;", " ")
-		Return e
+	' DecodeHtmlEntities: Replaces the HTML-Code with text
+	' DecodeHtmlEntities: Ersetzt den HTML-Code mit Text
+	Public Function DecodeHtmlEntities(ByVal text As String) As String
+		text = text.Replace("&quot;", """")
+		text = text.Replace("&apos;", "'")
+		text = text.Replace("&lt;", "<")
+		text = text.Replace("&gt;", ">")
+		text = text.Replace("&nbsp;", " ")
+		Return text
 	End Function
 
 	' LoadDataSetBytes: Conversions will result in an exception if the content is not parsable
@@ -70,16 +70,16 @@ Friend Module StringCodec
 	End Function
 
 
-	' DecodeSpecialChars: Replaces special characters with their HTML-Code equivalents
-	' DecodeSpecialChars: Ersetzt besondere Zeichen mit ihren HTML-Code-Aequivalenten
-	Public Function DecodeSpecialChars(ByVal e As String) As String
-		e = e.Replace("&", "&amp;")
-		e = e.Replace("""", "&quot;")
-		e = e.Replace("'", "&apos;")
-		e = e.Replace("<", "&lt;")
-		e = e.Replace(">", "&gt;")
-		e = e.Replace(" ", "&nbsp;")
-		Return e
+	' EncodeHtmlEntities: Replaces special characters with their HTML-Code equivalents
+	' EncodeHtmlEntities: Ersetzt besondere Zeichen mit ihren HTML-Code-Aequivalenten
+	Public Function EncodeHtmlEntities(ByVal text As String) As String
+		text = text.Replace("&", "&amp;")
+		text = text.Replace("""", "&quot;")
+		text = text.Replace("'", "&apos;")
+		text = text.Replace("<", "&lt;")
+		text = text.Replace(">", "&gt;")
+		text = text.Replace(" ", "&nbsp;")
+		Return text
 	End Function
 
 	' CompressString: Konvertiert einen String in einen komprimierten Bytearray
@@ -94,9 +94,9 @@ Friend Module StringCodec
 			ms.Position = 0
 			Dim compressed(CInt(ms.Length - 1)) As Byte
 			ms.Read(compressed, 0, compressed.Length)
-			result = New Byte(compressed.Length + Compression.Length + 3) {}
-			Buffer.BlockCopy(compressed, 0, result, Compression.Length + 4, compressed.Length)
-			Buffer.BlockCopy(Compression, 0, result, 4, Compression.Length)
+			result = New Byte(compressed.Length + CompressionMarker.Length + 3) {}
+			Buffer.BlockCopy(compressed, 0, result, CompressionMarker.Length + 4, compressed.Length)
+			Buffer.BlockCopy(CompressionMarker, 0, result, 4, CompressionMarker.Length)
 			Buffer.BlockCopy(BitConverter.GetBytes(bytes.Length), 0, result, 0, 4)
 		End Using
 		GC.Collect()
@@ -113,9 +113,9 @@ Friend Module StringCodec
 			ms.Position = 0
 			Dim compressed(CInt(ms.Length - 1)) As Byte
 			ms.Read(compressed, 0, compressed.Length)
-			result = New Byte(compressed.Length + Compression.Length + 3) {}
-			Buffer.BlockCopy(compressed, 0, result, Compression.Length + 4, compressed.Length)
-			Buffer.BlockCopy(Compression, 0, result, 4, Compression.Length)
+			result = New Byte(compressed.Length + CompressionMarker.Length + 3) {}
+			Buffer.BlockCopy(compressed, 0, result, CompressionMarker.Length + 4, compressed.Length)
+			Buffer.BlockCopy(CompressionMarker, 0, result, 4, CompressionMarker.Length)
 			Buffer.BlockCopy(BitConverter.GetBytes(parBytes.Length), 0, result, 0, 4)
 		End Using
 		GC.Collect()
@@ -126,10 +126,10 @@ Friend Module StringCodec
 	Public Function DecompressBytes(ByVal parBytes As Byte()) As Byte()
 		Dim result() As Byte
 		Using ms As New MemoryStream()
-			Dim header(Compression.Length - 1) As Byte
-			Buffer.BlockCopy(parBytes, 4, header, 0, Compression.Length)
-			If BytesEqual(header, Compression, 0, Compression.Length) Then
-				Dim headerLength As Integer = Compression.Length
+			Dim header(CompressionMarker.Length - 1) As Byte
+			Buffer.BlockCopy(parBytes, 4, header, 0, CompressionMarker.Length)
+			If BytesEqual(header, CompressionMarker, 0, CompressionMarker.Length) Then
+				Dim headerLength As Integer = CompressionMarker.Length
 				Dim stripped(parBytes.Length - headerLength) As Byte
 				Buffer.BlockCopy(parBytes, 0, stripped, 0, 4)
 				Buffer.BlockCopy(parBytes, 4 + headerLength, stripped, 4, parBytes.Length - headerLength - 4)

@@ -30,12 +30,12 @@ Public Class ExportTests
         Dim folder As String = TestDocuments.NewFolder()
         Using document As New PrintLayout(TestDocuments.Make(folder, "page.bimc", New TestDocuments.Header With {.WidthMm = 120, .HeightMm = 60}))
             Dim file As String = IO.Path.Combine(folder, "page.jpg")
-            Assert.True(document.SavePage(file, RecordHelpers.Tier.Jpeg, 0, 254))
+            Assert.True(document.SavePage(file, RecordHelpers.ImageFileFormat.Jpeg, 0, 254))
             Using image As Image = Image.FromFile(file)
                 Assert.Equal(ImageFormat.Jpeg.Guid, image.RawFormat.Guid)
                 Assert.Equal(New Size(1200, 600), image.Size)
             End Using
-            Assert.False(document.SavePage(IO.Path.Combine(folder, "none.jpg"), RecordHelpers.Tier.Jpeg, 2, 254))
+            Assert.False(document.SavePage(IO.Path.Combine(folder, "none.jpg"), RecordHelpers.ImageFileFormat.Jpeg, 2, 254))
         End Using
     End Sub
 

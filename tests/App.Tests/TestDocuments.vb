@@ -37,7 +37,7 @@ Friend Module TestDocuments
         Put(record, "totalValue", BitConverter.GetBytes(CDbl(total)))
         Int(record, "Revision", CInt(header.Revision))
         Int(record, "SegmentCount", header.Pages)
-        Int(record, "Polarity", RecordHelpers.Direction.Forward)
+        Int(record, "Polarity", RecordHelpers.LengthUnit.Forward)
         Int(record, "Group", 6)
         Int(record, "Grade", RecordHelpers.Level.Value0)
         Int(record, "IsSealed", 1)

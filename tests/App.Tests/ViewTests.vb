@@ -105,10 +105,10 @@ Public Class ViewTests
             Call_(form, "StepZoom", True, CByte(25))
             Assert.Equal(15.9F, document.PendingZoom, 3)
 
-            Dim fitWidth As Single = CSng(Call_(form, "CalculateFitZoom", document, RecordHelpers.Unit.FitWidth))
-            Dim fitPage As Single = CSng(Call_(form, "CalculateFitZoom", document, RecordHelpers.Unit.FitPage))
+            Dim fitWidth As Single = CSng(Call_(form, "CalculateFitZoom", document, RecordHelpers.FitMode.FitWidth))
+            Dim fitPage As Single = CSng(Call_(form, "CalculateFitZoom", document, RecordHelpers.FitMode.FitPage))
             Assert.True(fitWidth > 0.25F AndAlso fitPage <= fitWidth)
-            Assert.Equal(1.0F, CSng(Call_(form, "CalculateFitZoom", document, CType(0, RecordHelpers.Unit))))
+            Assert.Equal(1.0F, CSng(Call_(form, "CalculateFitZoom", document, CType(0, RecordHelpers.FitMode))))
             form.Close()
         End Using
     End Sub
