@@ -2,8 +2,8 @@ Imports System.Drawing.Imaging
 
 Partial Module AppUtilities
 
-    Private ReadOnly _knownPaths As List(Of String)
-    Private ReadOnly _pendingLines As List(Of String)
+    Private ReadOnly _tempFiles As List(Of String)
+    Private ReadOnly _pendingPaths As List(Of String)
 
     Public Sub DrawConnector(ByVal g As Graphics, ByVal startXControl As Control, ByVal startYControl As Control, ByVal endXControl As Control, ByVal endYControl As Control)
         Try
@@ -26,7 +26,7 @@ Partial Module AppUtilities
         Dim fileInfo As System.IO.FileInfo = New System.IO.FileInfo(fileName)
         Select Case StringCodec.ToLowerCulture(fileInfo.Extension)
             Case ".wmf"
-                If (skipConfirmation OrElse ConfirmConversion(owner)) = False Then Return Nothing
+                If (skipConfirmation OrElse ConfirmWmfConversion(owner)) = False Then Return Nothing
                 Dim pngPath = String.Empty
                 Using sourceImage As Image = System.Drawing.Image.FromFile(fileName)
                     ImageHelpers.FixImageOrientation(sourceImage)
@@ -43,7 +43,7 @@ Partial Module AppUtilities
                 GC.Collect()
                 fileName = pngPath
             Case ".heic", ".heif"
-                If (skipConfirmation OrElse ConfirmBackup(owner)) = False Then Return Nothing
+                If (skipConfirmation OrElse ConfirmHeicConversion(owner)) = False Then Return Nothing
                 Dim jpegPath = String.Empty
                 Using sourceImage As Image = System.Drawing.Image.FromFile(fileName)
                     ImageHelpers.FixImageOrientation(sourceImage)
@@ -81,7 +81,7 @@ Partial Module AppUtilities
         Return result
     End Function
 
-    Private Function ConfirmConversion(owner As Form) As Boolean
+    Private Function ConfirmWmfConversion(owner As Form) As Boolean
         If (ReadRegistryValue("ImportWMFasPNG", False)) = False Then
             Dim message = StringCodec.Format("ImportWMFasPNG0") + vbNewLine + StringCodec.Format("ImportWMFasPNG2") + vbNewLine + StringCodec.Format(StringPool.ResolveString("", 63636))
             Dim dontAskAgain As Boolean = False
@@ -94,7 +94,7 @@ Partial Module AppUtilities
         Return True
     End Function
 
-    Private Function ConfirmBackup(owner As Form) As Boolean
+    Private Function ConfirmHeicConversion(owner As Form) As Boolean
         If (ReadRegistryValue("ImportHEICasJPEG", False)) = False Then
             Dim message = StringCodec.Format("ImportHEICasJPEG0") + vbNewLine + StringCodec.Format("ImportHEICasJPEG2") + vbNewLine + StringCodec.Format(StringPool.ResolveString("", 63636))
             Dim dontAskAgain As Boolean = False
@@ -252,23 +252,23 @@ Partial Module AppUtilities
         Return CSng(millimeters * (dpi / 25.4))
     End Function
 
-    Public Function IsKnownPath(path As String) As Boolean
+    Public Function IsTempFile(path As String) As Boolean
         Dim result As Boolean = False
         Try
-            If _knownPaths Is Nothing Then Exit Try
-            If _knownPaths.Count = 0 Then Exit Try
-            result = _knownPaths.Contains(path)
+            If _tempFiles Is Nothing Then Exit Try
+            If _tempFiles.Count = 0 Then Exit Try
+            result = _tempFiles.Contains(path)
         Catch ex As Exception
             LogException(ex, StringPool.ResolveString("", 62292), "")
         End Try
         Return result
     End Function
 
-    Public Sub AddKnownPath(path As String)
+    Public Sub AddTempFile(path As String)
         Try
             If path.Length = 0 Then Exit Try
-            If _knownPaths.Contains(path) Then Exit Try
-            _knownPaths.Add(path)
+            If _tempFiles.Contains(path) Then Exit Try
+            _tempFiles.Add(path)
         Catch ex As Exception
             LogException(ex, StringPool.ResolveString("", 61777), "")
         End Try
@@ -277,8 +277,8 @@ Partial Module AppUtilities
     Public Sub AddPendingPath(path As String)
         Try
             If path.Length = 0 Then Exit Try
-            If _pendingLines.Contains(path) Then Exit Try
-            _pendingLines.Add(path)
+            If _pendingPaths.Contains(path) Then Exit Try
+            _pendingPaths.Add(path)
         Catch ex As Exception
             LogException(ex, StringPool.ResolveString("", 58277), "")
         End Try

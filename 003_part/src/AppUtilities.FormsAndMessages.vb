@@ -2,8 +2,8 @@ Imports System.IO
 Imports Microsoft.Win32
 
 Partial Module AppUtilities
-    Private _isSuspended As Boolean
-    Private _isRunning As Boolean
+    Private _startupFileExists As Boolean
+    Private _startupFileChecked As Boolean
     Private ReadOnly _desIv As Byte()
     Private ReadOnly _desKey As String
 
@@ -40,11 +40,11 @@ Partial Module AppUtilities
             Return folderPath
         End Get
     End Property
-    Public Function EllipsizeText(ByVal str As String, ByVal w As Integer, ByVal font As Drawing.Font, Optional ByVal worldEllipsis As Boolean = False) As String
+    Public Function EllipsizeText(ByVal str As String, ByVal w As Integer, ByVal font As Drawing.Font, Optional ByVal wordEllipsis As Boolean = False) As String
         Dim s As String = String.Copy(str)
-        Dim flag As TextFormatFlags = TextFormatFlags.PathEllipsis
-        If worldEllipsis Then flag = TextFormatFlags.WordEllipsis
-        TextRenderer.MeasureText(s, font, New Size(w, 0), flag Or TextFormatFlags.ModifyString)
+        Dim formatFlags As TextFormatFlags = TextFormatFlags.PathEllipsis
+        If wordEllipsis Then formatFlags = TextFormatFlags.WordEllipsis
+        TextRenderer.MeasureText(s, font, New Size(w, 0), formatFlags Or TextFormatFlags.ModifyString)
         Return s.Split(vbNullChar)(0)
     End Function
     Public Function IsValidFileName(ByVal fileName As String) As Boolean
@@ -61,16 +61,16 @@ Partial Module AppUtilities
         My.Computer.FileSystem.DeleteFile(tmpFile)
         Return f
     End Function
-    Public Function ExtractExistingFilePaths(ByVal sss As IReadOnlyCollection(Of String)) As List(Of String)
-        Dim fal As New List(Of String)
+    Public Function ExtractExistingFilePaths(ByVal texts As IReadOnlyCollection(Of String)) As List(Of String)
+        Dim filePaths As New List(Of String)
         Try
-            If sss.Count <> 0 Then
-                For Each s As String In sss
-                    Dim ss = s.Split(""""c)
-                    For Each sitem In ss
-                        If sitem <> String.Empty Then
-                            If IO.File.Exists(sitem) Then
-                                If Not fal.Contains(sitem) Then fal.Add(sitem)
+            If texts.Count <> 0 Then
+                For Each s As String In texts
+                    Dim parts = s.Split(""""c)
+                    For Each part In parts
+                        If part <> String.Empty Then
+                            If IO.File.Exists(part) Then
+                                If Not filePaths.Contains(part) Then filePaths.Add(part)
                             End If
                         End If
                     Next
@@ -79,30 +79,30 @@ Partial Module AppUtilities
         Catch ex As Exception
             LogException(ex, "", "")
         End Try
-        Return fal
+        Return filePaths
     End Function
-    Public Sub ScaleFormToScreen(ByVal frm As Form, ByRef fontScale As Single, baseScreen As Boolean) '#426 #545
-        Dim sc = DpiScale / fontScale '#396
-        fontScale = DpiScale
+    Public Sub ScaleFormToScreen(ByVal frm As Form, ByRef formDpi As Single, fitToScreen As Boolean) '#426 #545
+        Dim scaleFactor = CurrentDpi / formDpi '#396
+        formDpi = CurrentDpi
         ApplyControlFonts(frm, frm.Controls)
         frm.Font = CreateUiFont(9) '#396 基準をメイリオ 9pt にする。
-        If sc = 0 OrElse sc = 1 Then Exit Sub
-        Dim sz_save = frm.Size '#544
-        frm.Scale(New SizeF(sc, sc))
-        If Not baseScreen Then Exit Sub
+        If scaleFactor = 0 OrElse scaleFactor = 1 Then Exit Sub
+        Dim savedSize = frm.Size '#544
+        frm.Scale(New SizeF(scaleFactor, scaleFactor))
+        If Not fitToScreen Then Exit Sub
         Dim screenIndex = FindScreenIndex(New DpiContext(frm)) '#544
         If screenIndex >= 0 Then
-            If sz_save.Width > Screen.AllScreens(screenIndex).WorkingArea.Width Then
-                sz_save.Width = Screen.AllScreens(screenIndex).WorkingArea.Width
+            If savedSize.Width > Screen.AllScreens(screenIndex).WorkingArea.Width Then
+                savedSize.Width = Screen.AllScreens(screenIndex).WorkingArea.Width
             End If
-            If sz_save.Height > Screen.AllScreens(screenIndex).WorkingArea.Height Then
-                sz_save.Height = Screen.AllScreens(screenIndex).WorkingArea.Height
+            If savedSize.Height > Screen.AllScreens(screenIndex).WorkingArea.Height Then
+                savedSize.Height = Screen.AllScreens(screenIndex).WorkingArea.Height
             End If
         End If
-        frm.Size = sz_save '#544
+        frm.Size = savedSize '#544
     End Sub
-    Public Sub ScaleForm(ByVal frm As Form, ByRef fontScale As Single) '#426
-        ScaleFormToScreen(frm, fontScale, False) '#557
+    Public Sub ScaleForm(ByVal frm As Form, ByRef formDpi As Single) '#426
+        ScaleFormToScreen(frm, formDpi, False) '#557
     End Sub
     Private Sub ApplyControlFonts(ByVal frm As Form, ByVal controls As Control.ControlCollection)
         For Each ctrl As Control In controls
@@ -116,28 +116,28 @@ Partial Module AppUtilities
     End Sub
     Public Function CreateUiFont(size As Single, Optional style As FontStyle = FontStyle.Regular) As Font
         Dim scale As Single = 1 'size 基準がメイリオ 9pt である。#396
-        If _baseDpi <> 0 Then scale = _baseDpi
+        If _monitorDpiRatio <> 0 Then scale = _monitorDpiRatio
         size *= scale
-        Dim s = SystemFonts.MessageBoxFont.Name
+        Dim fallbackFontName = SystemFonts.MessageBoxFont.Name
         Select Case LocalizationStore.CurrentLanguage '#310 #134
             Case LocalizationStore.LanguageId.JAJP, LocalizationStore.LanguageId.KOKR, LocalizationStore.LanguageId.ZHCN, LocalizationStore.LanguageId.ZHHK, LocalizationStore.LanguageId.ZHTW '#134
-                Dim nn1 = "メイリオ"
-                Dim fnt1 = New Font(nn1, size, style) '#33
-                If fnt1.Name = nn1 Then Return fnt1
-                fnt1.Dispose()
-                Return New Font(s, size, style)
+                Dim fontName = "メイリオ"
+                Dim candidateFont = New Font(fontName, size, style) '#33
+                If candidateFont.Name = fontName Then Return candidateFont
+                candidateFont.Dispose()
+                Return New Font(fallbackFontName, size, style)
             Case Else
                 '日本語以外は Lucida Unicode font 
-                Dim nn1 = "Lucida Sans Unicode"
-                Dim fnt1 = New Font(nn1, size, style) '#33
-                If fnt1.Name = nn1 Then Return fnt1
-                fnt1.Dispose()
+                Dim fontName = "Lucida Sans Unicode"
+                Dim candidateFont = New Font(fontName, size, style) '#33
+                If candidateFont.Name = fontName Then Return candidateFont
+                candidateFont.Dispose()
                 'alternate font if called font isn't found
-                nn1 = "メイリオ"
-                fnt1 = New Font(nn1, size, style)
-                If fnt1.Name = nn1 Then Return fnt1
-                fnt1.Dispose()
-                Return New Font(s, size, style)
+                fontName = "メイリオ"
+                candidateFont = New Font(fontName, size, style)
+                If candidateFont.Name = fontName Then Return candidateFont
+                candidateFont.Dispose()
+                Return New Font(fallbackFontName, size, style)
         End Select
     End Function
     Public Function IsNavigationAllowed(ByVal frm As Form) As Boolean
@@ -161,30 +161,30 @@ Partial Module AppUtilities
         Return result
     End Function
 
-    Friend Function HasExStyleBit21(ByVal control As Control) As Boolean
+    Friend Function HasVerticalScrollBar(ByVal control As Control) As Boolean
         Return CBool(GetWindowLong(control.Handle, -16) And &H200000)
     End Function
 
-    Friend Function HasExStyleBit20(ByVal control As Control) As Boolean
+    Friend Function HasHorizontalScrollBar(ByVal control As Control) As Boolean
         Return CBool(GetWindowLong(control.Handle, -16) And &H100000)
     End Function
 
     Private Sub CheckStartupFile()
-        _isSuspended = File.Exists(My.Computer.FileSystem.CombinePath(Application.StartupPath, ""))
-        _isRunning = True
+        _startupFileExists = File.Exists(My.Computer.FileSystem.CombinePath(Application.StartupPath, ""))
+        _startupFileChecked = True
     End Sub
     Public ReadOnly Property StartupFileExists() As Boolean
         Get
-            If Not _isRunning Then CheckStartupFile()
-            Return _isSuspended
+            If Not _startupFileChecked Then CheckStartupFile()
+            Return _startupFileExists
         End Get
     End Property
 
     Private Function TrimAtNullChar(ByVal SourceString As String) As String
         '文字列に \0 が含まれている場合、これまでの文字列しか返さない
         SourceString = SourceString.Trim()
-        Dim C As Integer = SourceString.IndexOf(vbNullChar)
-        If C >= 0 Then SourceString = SourceString.Substring(0, C)
+        Dim nullIndex As Integer = SourceString.IndexOf(vbNullChar)
+        If nullIndex >= 0 Then SourceString = SourceString.Substring(0, nullIndex)
 
         Return SourceString
     End Function
@@ -193,8 +193,8 @@ Partial Module AppUtilities
 
         Try
             Parameter = Parameter.Trim()
-            Dim c As Integer = Parameter.IndexOf(vbNullChar)
-            If c >= 0 Then Parameter = Parameter.Substring(0, c)
+            Dim nullIndex As Integer = Parameter.IndexOf(vbNullChar)
+            If nullIndex >= 0 Then Parameter = Parameter.Substring(0, nullIndex)
             Dim regPath As String = String.Empty
             If OperatingSystemInfo.Edition > 7 Then
                 regPath = ""
@@ -245,11 +245,11 @@ Partial Module AppUtilities
         Return Result
     End Function
     Private Function ReadLocalMachineRegistry(ByVal root As String, ByVal valueName As String) As String
-        Dim mianHkey As RegistryKey = Registry.LocalMachine
+        Dim localMachine As RegistryKey = Registry.LocalMachine
         Dim Result As String = String.Empty
 
         Try
-            Dim rkeys As RegistryKey = mianHkey.OpenSubKey(root)
+            Dim rkeys As RegistryKey = localMachine.OpenSubKey(root)
 
             Dim rGotKey As RegistryKey = rkeys
             If (rGotKey IsNot Nothing) Then
@@ -282,18 +282,18 @@ Partial Module AppUtilities
         End Using
         Return result
     End Function
-    Public Function ShowMessageWithDetails(ByVal owner As Form, ByVal message As String, ByVal buttons As DialogButtons, ByRef helpRequested As Boolean, ByVal detailText As String) As MsgBoxResult
+    Public Function ShowMessageWithLink(ByVal owner As Form, ByVal message As String, ByVal buttons As DialogButtons, ByRef helpRequested As Boolean, ByVal linkText As String) As MsgBoxResult
         Dim result As MsgBoxResult
-        Using dlg As New MessageDialog(message, buttons, String.Empty, False, String.Empty, detailText, String.Empty)
+        Using dlg As New MessageDialog(message, buttons, String.Empty, False, String.Empty, linkText, String.Empty)
             dlg.ShowDialog(owner)
             helpRequested = dlg.HelpRequested
             result = CType(dlg.DialogResult, MsgBoxResult)
         End Using
         Return result
     End Function
-    Public Function ShowMessageWithTwoChecks(ByVal owner As Form, ByVal message As String, ByVal buttons As DialogButtons, ByVal checkText As String, ByRef isChecked As Boolean, ByVal detailText As String, ByRef helpRequested As Boolean) As MsgBoxResult
+    Public Function ShowMessageWithCheckAndLink(ByVal owner As Form, ByVal message As String, ByVal buttons As DialogButtons, ByVal checkText As String, ByRef isChecked As Boolean, ByVal linkText As String, ByRef helpRequested As Boolean) As MsgBoxResult
         Dim result As MsgBoxResult
-        Using dlg As New MessageDialog(message, buttons, checkText, isChecked, String.Empty, detailText, String.Empty)
+        Using dlg As New MessageDialog(message, buttons, checkText, isChecked, String.Empty, linkText, String.Empty)
             dlg.ShowDialog(owner)
             isChecked = dlg.ShowAgainChecked
             helpRequested = dlg.HelpRequested
@@ -301,9 +301,9 @@ Partial Module AppUtilities
         End Using
         Return result
     End Function
-    Public Function ShowMessageWithText(ByVal owner As Form, ByVal message As String, ByVal buttons As DialogButtons, ByVal checkText As String, ByRef isChecked As Boolean, ByRef detailText As String, ByVal extraText As String) As MsgBoxResult
+    Public Function ShowMessageWithText(ByVal owner As Form, ByVal message As String, ByVal buttons As DialogButtons, ByVal checkText As String, ByRef isChecked As Boolean, ByRef linkText As String, ByVal linkAddress As String) As MsgBoxResult
         Dim result As MsgBoxResult
-        Using dlg As New MessageDialog(message, buttons, checkText, isChecked, "", detailText, extraText)
+        Using dlg As New MessageDialog(message, buttons, checkText, isChecked, "", linkText, linkAddress)
             dlg.ShowDialog(owner)
             isChecked = dlg.ShowAgainChecked
             result = CType(dlg.DialogResult, MsgBoxResult)
@@ -311,14 +311,14 @@ Partial Module AppUtilities
         Return result
     End Function
 
-    Public Function GenerateRandomString(ByRef rnd As Integer) As String
-        Dim rndo = New Random()
-        Dim text As Char() = "0123456789".ToCharArray()
-        Dim builder As String = ""
-        For index As Integer = 0 To rnd - 1
-            builder &= text(rndo.Next(text.Length))
+    Public Function GenerateRandomDigits(ByRef length As Integer) As String
+        Dim generator = New Random()
+        Dim digits As Char() = "0123456789".ToCharArray()
+        Dim result As String = ""
+        For index As Integer = 0 To length - 1
+            result &= digits(generator.Next(digits.Length))
         Next
-        Return builder
+        Return result
     End Function
     Public Function DecryptToString(ByVal buf() As Byte) As String
         Try

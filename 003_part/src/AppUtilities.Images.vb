@@ -5,7 +5,7 @@ Imports Svg
 
 Partial Friend Module AppUtilities
 
-    Private ReadOnly _defaultLabel As String
+    Private ReadOnly _svgSignature As String
     Private Const SvgPathId As String = "path"
 
     '===SVG image
@@ -23,10 +23,10 @@ Partial Friend Module AppUtilities
             '20180404
             Dim bytes(4) As Byte
             System.Array.Copy(imgBytes, bytes, 5)
-            Dim ss As String = Encoding.UTF8.GetString(bytes)
+            Dim signature As String = Encoding.UTF8.GetString(bytes)
             bytes = Nothing
 
-            result = (ss = _defaultLabel)
+            result = (signature = _svgSignature)
         Catch ex As Exception
             LogException(ex, StringPool.ResolveString("", 62131), "")
         End Try
@@ -200,16 +200,16 @@ Partial Friend Module AppUtilities
     ''' </summary>
     Public Sub ApplyColourToMatching(element As SvgElement, newFill As SvgColourServer, strId As String)
         Try
-            Dim forceStroke As Boolean = True
+            Dim isMatch As Boolean = True
 
             If strId <> String.Empty Then
-                forceStroke = (element.ID = strId)
-                If Not forceStroke Then
-                    forceStroke = (strId.ToLower() = SvgPathId)
+                isMatch = (element.ID = strId)
+                If Not isMatch Then
+                    isMatch = (strId.ToLower() = SvgPathId)
                 End If
             End If
 
-            If forceStroke Then
+            If isMatch Then
                 Dim fill As String = String.Empty
                 If element.TryGetAttribute("fill", fill) Then
                     If fill <> String.Empty AndAlso StringCodec.ToLowerCulture(fill) <> "none" Then
@@ -280,7 +280,7 @@ Partial Friend Module AppUtilities
             'RotateFlip image
             source.RotateFlip(flipType)
         End If
-        If (DpiScale = 96) OrElse Not needScaleImage Then
+        If (CurrentDpi = 96) OrElse Not needScaleImage Then
             Return source
         Else
             Dim targetSize = New Size(CInt(ScaleToCurrentDpi(source.Width)), CInt(ScaleToCurrentDpi(source.Height)))
@@ -437,7 +437,7 @@ Partial Friend Module AppUtilities
 #End Region
 
 #Region "--get image type from string base64 text---"
-    Public Function GetDataUriMimeType(s As String) As String
+    Public Function GetDataUriImageType(s As String) As String
         Dim sub_text As String = String.Empty
         Dim sub_end_index As Integer
         Dim img_type As String
@@ -458,14 +458,14 @@ Partial Friend Module AppUtilities
 
 #Region "--Get memory stream from a string with tmp text base64---"
 
-    Private Const InputStreamIdentifier = "base64,"
+    Private Const Base64Marker = "base64,"
 
     Public Function DecodeDataUriStream(s As String) As Stream
         'find start index of tmp text
-        Dim start_index = s.IndexOf(InputStreamIdentifier, StringComparison.InvariantCultureIgnoreCase)
+        Dim start_index = s.IndexOf(Base64Marker, StringComparison.InvariantCultureIgnoreCase)
         If start_index >= 0 Then
             'has tmp text, remove string tmptext, substring from start_index + tmptext.Length
-            s = s.Substring(start_index + InputStreamIdentifier.Length)
+            s = s.Substring(start_index + Base64Marker.Length)
         End If
         Return New MemoryStream(Convert.FromBase64String(s))
     End Function
@@ -474,10 +474,10 @@ Partial Friend Module AppUtilities
 
 #Region "--Capture Window to Bitmap--"
 
-    Public Function CaptureWindowImage(ptr As IntPtr) As Image
-        Dim hdc As IntPtr = GetWindowDC(ptr)
+    Public Function CaptureWindowImage(hWnd As IntPtr) As Image
+        Dim hdc As IntPtr = GetWindowDC(hWnd)
         Dim windowRect As NativeRect = New NativeRect()
-        GetWindowRect(ptr, windowRect)
+        GetWindowRect(hWnd, windowRect)
         Dim width As Integer = windowRect.Right - windowRect.Left
         Dim height As Integer = windowRect.Bottom - windowRect.Top
         Dim dc As IntPtr = CreateCompatibleDC(hdc)
@@ -486,7 +486,7 @@ Partial Friend Module AppUtilities
         BitBlt(dc, 0, 0, width, height, hdc, 0, 0, &HCC0020)
         SelectObject(dc, old)
         DeleteDC(dc)
-        ReleaseDC(ptr, hdc)
+        ReleaseDC(hWnd, hdc)
         Dim windowBitmap As Bitmap = Image.FromHbitmap(bmp)
         DeleteObject(bmp)
         Return windowBitmap

@@ -171,11 +171,11 @@ Partial Module AppUtilities
     <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Unicode)>
     Public Structure DeviceModeHeader
         <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=32)>
-        Public Slot01 As String ' dmDeviceName
-        Public Slot02 As Short ' dmSpecVersion
-        Public Slot03 As Short ' dmDriverVersion
-        Public Slot04 As Short ' dmSize
-        Public Slot05 As Short ' dmDriverExtra
+        Public DeviceName As String ' dmDeviceName
+        Public SpecVersion As Short ' dmSpecVersion
+        Public DriverVersion As Short ' dmDriverVersion
+        Public Size As Short ' dmSize
+        Public DriverExtra As Short ' dmDriverExtra
     End Structure
 
     Public Function ReadDevModeBytes(ByVal settings As PrinterSettings) As Byte()
@@ -196,7 +196,7 @@ Partial Module AppUtilities
 
             Dim dm As DeviceModeHeader = CType(x, DeviceModeHeader)
 
-            Dim sizeDevmode As Int16 = dm.Slot04 + dm.Slot05
+            Dim sizeDevmode As Int16 = dm.Size + dm.DriverExtra
 
             ReDim byData(0 To sizeDevmode - 1)
 
@@ -215,29 +215,29 @@ Partial Module AppUtilities
     ' Resets handle and object in printset pointing to the current default printer.
     Public Sub ApplyDevModeBytes(ByVal settings As PrinterSettings, ByVal data As Byte())
 
-        Dim byHandle As IntPtr
-        Dim dDevmode As DeviceModeHeader
+        Dim devModeHandle As IntPtr
+        Dim devMode As DeviceModeHeader
 
         RuntimeHelpers.PrepareConstrainedRegions()
 
         Try
         Finally
 
-            byHandle = Marshal.AllocHGlobal(data.Length)
+            devModeHandle = Marshal.AllocHGlobal(data.Length)
 
             Try
 
-                Marshal.Copy(data, 0, byHandle, data.Length)
+                Marshal.Copy(data, 0, devModeHandle, data.Length)
 
-                Dim x As Object = Marshal.PtrToStructure(byHandle, GetType(DeviceModeHeader))
+                Dim x As Object = Marshal.PtrToStructure(devModeHandle, GetType(DeviceModeHeader))
 
-                dDevmode = CType(x, DeviceModeHeader)
-                settings.PrinterName = dDevmode.Slot01
+                devMode = CType(x, DeviceModeHeader)
+                settings.PrinterName = devMode.DeviceName
 
-                settings.SetHdevmode(byHandle)
+                settings.SetHdevmode(devModeHandle)
 
             Finally
-                Marshal.FreeHGlobal(byHandle)
+                Marshal.FreeHGlobal(devModeHandle)
             End Try
 
         End Try
@@ -250,9 +250,9 @@ Partial Module AppUtilities
 
     Private _printerObjects As ManagementObjectCollection
 
-    Public Function FindPrinterInfo(ByVal settings As PrinterSettings) As OptionItem
+    Public Function FindPrinterInfo(ByVal settings As PrinterSettings) As PrinterInfo
 
-        Dim eResult As New OptionItem
+        Dim eResult As New PrinterInfo
 
         Try
 
@@ -273,11 +273,11 @@ Partial Module AppUtilities
                         If ps(StringPool.ResolveString("", 61453)).ToString.ToLower = settings.PrinterName.ToLower Then
                             For Each y As PropertyData In ps.Properties
                                 If y.Name.ToLower = StringPool.ResolveString("", 62162) Then
-                                    eResult.Kind = CType(y.Value, PrinterStatus)
+                                    eResult.Status = CType(y.Value, PrinterStatus)
                                     iCount += 1
                                 End If
                                 If y.Name.ToLower = StringPool.ResolveString("", 57466) Then
-                                    eResult.Key = y.Value.ToString
+                                    eResult.PortName = y.Value.ToString
                                     iCount += 1
                                 End If
                                 If y.Name.ToLower = StringPool.ResolveString("", 57684) Then
@@ -303,7 +303,7 @@ Partial Module AppUtilities
 
     End Function
 
-    Public Function SupportsDuplex(ByVal settings As PrinterSettings) As Boolean
+    Public Function SupportsCollate(ByVal settings As PrinterSettings) As Boolean
 
         Dim bResult As Boolean = False
 
@@ -311,14 +311,14 @@ Partial Module AppUtilities
 
             If settings IsNot Nothing Then
 
-                Dim ps As OptionItem = FindPrinterInfo(settings)
+                Dim ps As PrinterInfo = FindPrinterInfo(settings)
 
                 ' Get the devmode for the specified printer.
                 Dim h As IntPtr = settings.GetHdevmode()
                 Dim d As IntPtr = GlobalLock(h)
 
                 ' Verify if collating is supported
-                bResult = DeviceCapabilitiesA(settings.PrinterName, ps.Key, 22, String.Empty, d) > 0
+                bResult = DeviceCapabilitiesA(settings.PrinterName, ps.PortName, 22, String.Empty, d) > 0
 
                 GlobalUnlock(h)
                 GlobalFree(h)
@@ -333,7 +333,7 @@ Partial Module AppUtilities
 
     End Function
 
-    Public Function SupportsCapability(ByVal settings As PrinterSettings) As Boolean
+    Public Function SupportsColor(ByVal settings As PrinterSettings) As Boolean
 
         Dim bResult As Boolean = False
 
@@ -341,14 +341,14 @@ Partial Module AppUtilities
 
             If settings IsNot Nothing Then
 
-                Dim ps As OptionItem = FindPrinterInfo(settings)
+                Dim ps As PrinterInfo = FindPrinterInfo(settings)
 
                 ' Get the devmode for the specified printer.
                 Dim h As IntPtr = settings.GetHdevmode()
                 Dim d As IntPtr = GlobalLock(h)
 
                 ' Verify if color printing is supported
-                bResult = DeviceCapabilitiesA(settings.PrinterName, ps.Key, 32, String.Empty, d) > 0
+                bResult = DeviceCapabilitiesA(settings.PrinterName, ps.PortName, 32, String.Empty, d) > 0
 
                 GlobalUnlock(h)
                 GlobalFree(h)

@@ -102,14 +102,14 @@ Partial Module AppUtilities
                         If toolTipControl.ToolTipTitle.Length <> 0 Then
                             Using boldFont As New Font(baseFont.FontFamily, baseFont.Size + 2, FontStyle.Bold)
                                 ' title
-                                Dim rect As Rectangle = Rectangle.Empty
+                                Dim titleRect As Rectangle = Rectangle.Empty
                                 If toolTipControl.ToolTipIcon = ToolTipIcon.None Then
-                                    rect = New Rectangle(0, yIcon, e.Bounds.Width, e.Bounds.Height)
+                                    titleRect = New Rectangle(0, yIcon, e.Bounds.Width, e.Bounds.Height)
                                 Else
-                                    rect = New Rectangle(0, yIcon, e.Bounds.Width - iconAreaWidth, e.Bounds.Height)
+                                    titleRect = New Rectangle(0, yIcon, e.Bounds.Width - iconAreaWidth, e.Bounds.Height)
                                 End If
 
-                                ImageHelpers.DrawFormattedText(e.Graphics, toolTipControl.ToolTipTitle, boldFont, Color.White, rect, sf, Drawing.Text.TextRenderingHint.SystemDefault, Color.Empty)
+                                ImageHelpers.DrawFormattedText(e.Graphics, toolTipControl.ToolTipTitle, boldFont, Color.White, titleRect, sf, Drawing.Text.TextRenderingHint.SystemDefault, Color.Empty)
                                 titleSize = e.Graphics.MeasureString(toolTipControl.ToolTipTitle, boldFont)
                             End Using
                         End If
@@ -117,15 +117,15 @@ Partial Module AppUtilities
                         titleSize.Height += yIcon
 
                         ' text
-                        Dim rect2 As Rectangle = Rectangle.Empty
+                        Dim textRect As Rectangle = Rectangle.Empty
                         Dim yText As Integer = CInt(titleSize.Height)
                         If toolTipControl.ToolTipIcon = ToolTipIcon.None Then
-                            rect2 = New Rectangle(0, yText, e.Bounds.Width, e.Bounds.Height - yText)
+                            textRect = New Rectangle(0, yText, e.Bounds.Width, e.Bounds.Height - yText)
                         Else
-                            rect2 = New Rectangle(0, yText, e.Bounds.Width - iconAreaWidth, e.Bounds.Height - yText)
+                            textRect = New Rectangle(0, yText, e.Bounds.Width - iconAreaWidth, e.Bounds.Height - yText)
                         End If
 
-                        ImageHelpers.DrawFormattedText(e.Graphics, toolTipControl.GetToolTip(e.AssociatedControl), baseFont, Color.White, rect2, sf, Drawing.Text.TextRenderingHint.SystemDefault, Color.Empty)
+                        ImageHelpers.DrawFormattedText(e.Graphics, toolTipControl.GetToolTip(e.AssociatedControl), baseFont, Color.White, textRect, sf, Drawing.Text.TextRenderingHint.SystemDefault, Color.Empty)
                     Else
                         If iconImage IsNot Nothing Then
                             e.Graphics.DrawImage(iconImage, New Rectangle(CInt(ScaleToCurrentDpi(4.0F)), yIcon, CInt(ScaleToCurrentDpi(16.0F)), CInt(ScaleToCurrentDpi(16.0F))), New Rectangle(0, 0, iconImage.Width, iconImage.Height), GraphicsUnit.Pixel)
@@ -133,14 +133,14 @@ Partial Module AppUtilities
                         If toolTipControl.ToolTipTitle.Length <> 0 Then
                             Using boldFont As New Font(baseFont.FontFamily, baseFont.Size + 2, FontStyle.Bold)
                                 ' title
-                                Dim rect As Rectangle = Rectangle.Empty
+                                Dim titleRect As Rectangle = Rectangle.Empty
                                 If toolTipControl.ToolTipIcon = ToolTipIcon.None Then
-                                    rect = New Rectangle(0, yIcon, e.Bounds.Width, e.Bounds.Height)
+                                    titleRect = New Rectangle(0, yIcon, e.Bounds.Width, e.Bounds.Height)
                                 Else
-                                    rect = New Rectangle(iconAreaWidth, yIcon, e.Bounds.Width - iconAreaWidth, e.Bounds.Height)
+                                    titleRect = New Rectangle(iconAreaWidth, yIcon, e.Bounds.Width - iconAreaWidth, e.Bounds.Height)
                                 End If
 
-                                ImageHelpers.DrawFormattedText(e.Graphics, toolTipControl.ToolTipTitle, boldFont, Color.White, rect, sf, Drawing.Text.TextRenderingHint.SystemDefault, Color.Empty)
+                                ImageHelpers.DrawFormattedText(e.Graphics, toolTipControl.ToolTipTitle, boldFont, Color.White, titleRect, sf, Drawing.Text.TextRenderingHint.SystemDefault, Color.Empty)
                                 titleSize = e.Graphics.MeasureString(toolTipControl.ToolTipTitle, boldFont)
                             End Using
                         End If
@@ -148,15 +148,15 @@ Partial Module AppUtilities
                         titleSize.Height += yIcon
 
                         ' text
-                        Dim rect2 As Rectangle = Rectangle.Empty
+                        Dim textRect As Rectangle = Rectangle.Empty
                         Dim yText As Integer = CInt(titleSize.Height)
                         If toolTipControl.ToolTipIcon = ToolTipIcon.None Then
-                            rect2 = New Rectangle(0, yText, e.Bounds.Width, e.Bounds.Height - yText)
+                            textRect = New Rectangle(0, yText, e.Bounds.Width, e.Bounds.Height - yText)
                         Else
-                            rect2 = New Rectangle(iconAreaWidth, yText, e.Bounds.Width - iconAreaWidth, e.Bounds.Height - yText)
+                            textRect = New Rectangle(iconAreaWidth, yText, e.Bounds.Width - iconAreaWidth, e.Bounds.Height - yText)
                         End If
 
-                        ImageHelpers.DrawFormattedText(e.Graphics, toolTipControl.GetToolTip(e.AssociatedControl), baseFont, Color.White, rect2, sf, Drawing.Text.TextRenderingHint.SystemDefault, Color.Empty)
+                        ImageHelpers.DrawFormattedText(e.Graphics, toolTipControl.GetToolTip(e.AssociatedControl), baseFont, Color.White, textRect, sf, Drawing.Text.TextRenderingHint.SystemDefault, Color.Empty)
                     End If
                     DisposeAndNull(iconImage)
                 End Using
@@ -389,7 +389,7 @@ Partial Module AppUtilities
                         Dim dpiX As UInteger = 0
                         Dim dpiY As UInteger = 0
                         If GetDpiForMonitor(monitor, DpiType.Effective, dpiX, dpiY) = 0 Then
-                            _baseDpi = CSng(dpiX) / dpi
+                            _monitorDpiRatio = CSng(dpiX) / dpi
                             dpi = CSng(dpiX)
                         End If
                         monitor = IntPtr.Zero
@@ -414,7 +414,7 @@ Partial Module AppUtilities
     Public Sub LaunchSetupProcess(ByVal isUpdate As Boolean, ByVal silent As Boolean, ByVal checkVersion As Boolean, Optional owner As Form = Nothing)
         Try
             Dim actVersion As String = My.Application.Info.Version.ToString
-            Dim origVersion As String = CStr(ReadRegistryValueWithFallback(StringPool.ResolveString("", 62231), String.Empty, True))
+            Dim origVersion As String = CStr(ReadMachineOrUserRegistryValue(StringPool.ResolveString("", 62231), String.Empty, True))
 
             If checkVersion Then
                 If actVersion = origVersion Then
@@ -422,22 +422,22 @@ Partial Module AppUtilities
                 End If
             End If
 
-            Dim appDataFolder As String = String.Empty & Environment.GetEnvironmentVariable(StringPool.ResolveString("", 59625))
-            If appDataFolder = String.Empty Then
+            Dim setupPath As String = String.Empty & Environment.GetEnvironmentVariable(StringPool.ResolveString("", 59625))
+            If setupPath = String.Empty Then
                 Return
             End If
 
-            appDataFolder = Path.Combine(appDataFolder, StringPool.ResolveString("", 61287))
-            If Not My.Computer.FileSystem.DirectoryExists(appDataFolder) Then
+            setupPath = Path.Combine(setupPath, StringPool.ResolveString("", 61287))
+            If Not My.Computer.FileSystem.DirectoryExists(setupPath) Then
                 Return
             End If
 
-            appDataFolder = Path.Combine(appDataFolder, StringPool.ResolveString("", 57659))
-            If Not My.Computer.FileSystem.FileExists(appDataFolder) Then
+            setupPath = Path.Combine(setupPath, StringPool.ResolveString("", 57659))
+            If Not My.Computer.FileSystem.FileExists(setupPath) Then
                 Return
             End If
 
-            Dim uninstallFile As String = My.Computer.FileSystem.CombinePath(My.Application.Info.DirectoryPath, My.Application.Info.AssemblyName & StringPool.ResolveString("", 58295))
+            Dim appExecutablePath As String = My.Computer.FileSystem.CombinePath(My.Application.Info.DirectoryPath, My.Application.Info.AssemblyName & StringPool.ResolveString("", 58295))
             Dim parameter As String = String.Empty
             If isUpdate Then
                 If origVersion = String.Empty Then
@@ -450,13 +450,13 @@ Partial Module AppUtilities
                 actVersion = String.Empty
             End If
 
-            parameter = parameter & StringPool.ResolveString("", 57621) & uninstallFile & StringPool.ResolveString("", 57621)
+            parameter = parameter & StringPool.ResolveString("", 57621) & appExecutablePath & StringPool.ResolveString("", 57621)
 
             If silent Then
                 parameter &= StringPool.ResolveString("", 62955)
             End If
 
-            Dim psSettings As New ProcessStartInfo(appDataFolder, parameter)
+            Dim psSettings As New ProcessStartInfo(setupPath, parameter)
             If silent Then
                 psSettings.WindowStyle = ProcessWindowStyle.Hidden
                 psSettings.CreateNoWindow = True

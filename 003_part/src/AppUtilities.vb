@@ -3,26 +3,24 @@ Imports System.IO
 
 Partial Module AppUtilities
 #Region "Variables"
-    Private ReadOnly _companyProductName As String = "Software\" & My.Application.Info.CompanyName & "\" & My.Application.Info.ProductName
+    Private ReadOnly _registryKeyPath As String = "Software\" & My.Application.Info.CompanyName & "\" & My.Application.Info.ProductName
 #Region "DPI scaling"
-    Private _cachedDpiScale As Single
-    Private _baseDpi As Single
+    Private _cachedDpi As Single
+    Private _monitorDpiRatio As Single
     Private _activeDpiContext As DpiContext
 #End Region
 #Region "Log"
     Private ReadOnly _logLock As New Object
     ' Set to True to record texts that have no translation yet.
-    Public TraceSuppressed As Boolean = False
+    Public LogUntranslatedTexts As Boolean = False
 #End Region
 #End Region
 #Region "Types"
     <Flags()>
     Public Enum DialogButtons
-        inf = 0
-        infOk = 1
+        OkOnly = 0
         OkCancel = 1
-        inf_YNC = 3
-        inf_YN = 4
+        YesNoCancel = 3
         YesNo = 4
         Critical = &H10
         [Error] = &H10
@@ -42,22 +40,22 @@ Partial Module AppUtilities
         Offline = 7
     End Enum
 
-    Public Structure OptionItem
-        Public Kind As PrinterStatus
-        Public Key As String
+    Public Structure PrinterInfo
+        Public Status As PrinterStatus
+        Public PortName As String
         Public Value As String
     End Structure
 
     Public Structure FileIconInfo
-        Public Name As String
-        Public Path As String
+        Public AppName As String
+        Public ExecutablePath As String
         Public Icon As Image
-        Public Description As String
+        Public Extension As String
     End Structure
 
-    Public Enum ErrorCode
+    Public Enum LogCategory
         None = 0
-        ConPrintLogModule = 1
+        Printing = 1
     End Enum
 #End Region
 #Region "Functions"
@@ -67,7 +65,7 @@ Partial Module AppUtilities
         Dim key As RegistryKey = Nothing
 
         Try
-            Dim openedKey As RegistryKey = Registry.CurrentUser.OpenSubKey(_companyProductName)
+            Dim openedKey As RegistryKey = Registry.CurrentUser.OpenSubKey(_registryKeyPath)
             key = openedKey
 
             If key IsNot Nothing Then
@@ -87,16 +85,16 @@ Partial Module AppUtilities
         End Try
         Return result
     End Function
-    Public Function ReadRegistryValueWithFallback(valueName As String, Optional defaultValue As Object = Nothing, Optional ByVal localMachine As Boolean = False) As Object
+    Public Function ReadMachineOrUserRegistryValue(valueName As String, Optional defaultValue As Object = Nothing, Optional ByVal localMachine As Boolean = False) As Object
         Dim result As Object = defaultValue
         Dim key As RegistryKey = Nothing
 
         Try
 
             If localMachine = True Then
-                key = Registry.LocalMachine.OpenSubKey(_companyProductName)
+                key = Registry.LocalMachine.OpenSubKey(_registryKeyPath)
             Else
-                Dim userKey As RegistryKey = Registry.CurrentUser.OpenSubKey(_companyProductName)
+                Dim userKey As RegistryKey = Registry.CurrentUser.OpenSubKey(_registryKeyPath)
                 key = userKey
             End If
 
@@ -117,7 +115,7 @@ Partial Module AppUtilities
         Dim key As RegistryKey = Nothing
 
         Try
-            key = Registry.CurrentUser.CreateSubKey(_companyProductName)
+            key = Registry.CurrentUser.CreateSubKey(_registryKeyPath)
             'expecting Boolean value
             If value.GetType.ToString = StringPool.ResolveString("", 59498) Then key.SetValue(valueName, CType(value, Object), RegistryValueKind.DWord) Else key.SetValue(valueName, CType(value, Object))
         Catch ex As Exception
@@ -132,7 +130,7 @@ Partial Module AppUtilities
         Try
 
             If localMachine = True Then
-                key = Registry.LocalMachine.CreateSubKey(_companyProductName)
+                key = Registry.LocalMachine.CreateSubKey(_registryKeyPath)
                 Try
                     Dim keySecurity As New System.Security.AccessControl.RegistrySecurity
                     Dim identity As String = StringPool.ResolveString("", 58265)
@@ -143,7 +141,7 @@ Partial Module AppUtilities
                 End Try
 
             Else
-                key = Registry.CurrentUser.CreateSubKey(_companyProductName) 'currentUser
+                key = Registry.CurrentUser.CreateSubKey(_registryKeyPath) 'currentUser
             End If
 
             'expecting Boolean value
@@ -154,7 +152,7 @@ Partial Module AppUtilities
             If Not key Is Nothing Then key.Close()
         End Try
     End Sub
-    Public Function IsFeatureDisabled() As Boolean
+    Public Function AreFileExtensionsShown() As Boolean
         Try
             Using key As RegistryKey = Registry.CurrentUser.OpenSubKey(StringPool.ResolveString("", 61851))
                 If key.GetValue(StringPool.ResolveString("", 61201), 0, RegistryValueOptions.DoNotExpandEnvironmentNames) Then Return False Else Return True
@@ -199,7 +197,7 @@ Partial Module AppUtilities
     Public Sub LogException(ex As Exception, text As String, detail As String)
         WriteLogEntry(TraceEventType.Error, Trim(text & " " & detail) & Environment.NewLine & ex.ToString)
     End Sub
-    Public Sub LogCode(code As ErrorCode, text As String)
+    Public Sub LogCode(code As LogCategory, text As String)
         WriteLogEntry(TraceEventType.Information, code.ToString & " " & text)
     End Sub
     Public Sub WriteLines(lines As String())
@@ -243,7 +241,7 @@ Partial Module AppUtilities
 
             If Dir(tempFile, FileAttribute.Hidden) = "" Then
                 File.Create(tempFile).Dispose()
-                AddKnownPath(tempFile)
+                AddTempFile(tempFile)
             End If
 
             Dim length As UInt32 = 0
@@ -251,7 +249,7 @@ Partial Module AppUtilities
             If length > 0 Then
                 Dim nameBuilder As New System.Text.StringBuilder(CInt(length))
                 AssocQueryString(64, 4, tempFile, Nothing, nameBuilder, length)
-                info.Name = "" + nameBuilder.ToString
+                info.AppName = "" + nameBuilder.ToString
             End If
 
             length = 0
@@ -259,35 +257,35 @@ Partial Module AppUtilities
             If length > 0 Then
                 Dim pathBuilder As New System.Text.StringBuilder(CInt(length))
                 AssocQueryString(64, 2, tempFile, Nothing, pathBuilder, length)
-                info.Path = "" + pathBuilder.ToString
+                info.ExecutablePath = "" + pathBuilder.ToString
             End If
 
 
-            If File.Exists(info.Path) Then
+            If File.Exists(info.ExecutablePath) Then
                 Dim iconHandles(0) As IntPtr
-                Dim iconCount As Integer = ExtractIconEx(info.Path, 0, iconHandles, Nothing, 1)
+                Dim iconCount As Integer = ExtractIconEx(info.ExecutablePath, 0, iconHandles, Nothing, 1)
 
                 If iconCount > 0 Then
-                    Using HICON As Icon = Icon.FromHandle(iconHandles(0))
-                        If HICON Is Nothing = False Then info.Icon = HICON.ToBitmap()
+                    Using fileIcon As Icon = Icon.FromHandle(iconHandles(0))
+                        If fileIcon Is Nothing = False Then info.Icon = fileIcon.ToBitmap()
                     End Using
                     DestroyIcon(iconHandles(0))
                 End If
             End If
 
             If info.Icon Is Nothing Then
-                Using HICON As Icon = FindAssociatedIcon(extension)
-                    If HICON Is Nothing = False Then info.Icon = HICON.ToBitmap()
+                Using fileIcon As Icon = FindAssociatedIcon(extension)
+                    If fileIcon Is Nothing = False Then info.Icon = fileIcon.ToBitmap()
                 End Using
             End If
 
             If info.Icon Is Nothing Then
-                Using HICON As Icon = Icon.ExtractAssociatedIcon(tempFile)
-                    If HICON Is Nothing = False Then info.Icon = HICON.ToBitmap()
+                Using fileIcon As Icon = Icon.ExtractAssociatedIcon(tempFile)
+                    If fileIcon Is Nothing = False Then info.Icon = fileIcon.ToBitmap()
                 End Using
             End If
 
-            info.Description = extension
+            info.Extension = extension
 
         Catch ex As Exception
             LogException(ex, StringPool.ResolveString("", 62310), "")
@@ -394,17 +392,17 @@ Partial Module AppUtilities
     End Function
     Public Function GetAppVersion() As String
         'App Version
-        Dim versionText As String = String.Empty
+        Dim result As String = String.Empty
 
         Try
             Dim appVersion As Version = My.Application.Info.Version
-            versionText = appVersion.Major.ToString(StringPool.ResolveString("", 63700)) + StringPool.ResolveString("", 60747) + appVersion.Minor.ToString(StringPool.ResolveString("", 60988)) + StringPool.ResolveString("", 60747) + appVersion.Build.ToString(StringPool.ResolveString("", 60988)) + StringPool.ResolveString("", 60710) + StringPool.ResolveString("", 58028).ToString + StringPool.ResolveString("", 60710) + appVersion.Revision.ToString(StringPool.ResolveString("", 62971))
+            result = appVersion.Major.ToString(StringPool.ResolveString("", 63700)) + StringPool.ResolveString("", 60747) + appVersion.Minor.ToString(StringPool.ResolveString("", 60988)) + StringPool.ResolveString("", 60747) + appVersion.Build.ToString(StringPool.ResolveString("", 60988)) + StringPool.ResolveString("", 60710) + StringPool.ResolveString("", 58028).ToString + StringPool.ResolveString("", 60710) + appVersion.Revision.ToString(StringPool.ResolveString("", 62971))
             appVersion = Nothing
         Catch ex As Exception
             LogException(ex, StringPool.ResolveString("", 63380), "")
         End Try
 
-        Return versionText
+        Return result
     End Function
     Public Function GetControlUnderMouse(mouseCursor As System.Windows.Forms.Cursor) As System.Windows.Forms.Control
         Dim found As Control = Nothing
@@ -414,24 +412,24 @@ Partial Module AppUtilities
 
         Return found
     End Function
-    Friend ReadOnly Property BaseDpi() As Single
+    Friend ReadOnly Property MonitorDpiRatio() As Single
         Get
-            Return _baseDpi
+            Return _monitorDpiRatio
         End Get
     End Property
     Public Function ScaleToCurrentDpi(value As Single) As Single
-        Return (value / 96) * DpiScale
+        Return (value / 96) * CurrentDpi
     End Function
     Public WriteOnly Property CurrentDpiContext() As DpiContext
         Set(ByVal value As DpiContext)
             _activeDpiContext = value
-            _cachedDpiScale = 0
-            Dim scale As Single = DpiScale
+            _cachedDpi = 0
+            Dim scale As Single = CurrentDpi
         End Set
     End Property
-    Public ReadOnly Property DpiScale() As Single
+    Public ReadOnly Property CurrentDpi() As Single
         Get
-            Dim scale As Single = _cachedDpiScale
+            Dim scale As Single = _cachedDpi
             Dim zero As New Single
 
             If scale = zero Then
@@ -439,8 +437,8 @@ Partial Module AppUtilities
                 scale = 96
 
                 If Not context Is Nothing Then
-                    _cachedDpiScale = GetDpi(_activeDpiContext)
-                    scale = _cachedDpiScale
+                    _cachedDpi = GetDpi(_activeDpiContext)
+                    scale = _cachedDpi
                 End If
             End If
 

@@ -478,7 +478,7 @@ Module LocalizationStore
                     ' Insert the item
                     result = result.Replace(currentPlaceHolder, currentItem)
                 Next
-            ElseIf AppUtilities.TraceSuppressed AndAlso selection.Length = 0 AndAlso value.Length > 0 AndAlso Not _loggedTexts.Contains(value) Then
+            ElseIf AppUtilities.LogUntranslatedTexts AndAlso selection.Length = 0 AndAlso value.Length > 0 AndAlso Not _loggedTexts.Contains(value) Then
                 Dim logCmd As String = My.Resources.String148 & StringCodec.UnescapeNewlines(value) & My.Resources.String79
                 Dim errorText As String = ""
                 ExecuteCommand(logCmd, errorText)
@@ -538,7 +538,7 @@ Module LocalizationStore
                     Dim currentPlaceHolder As String = My.Resources.String38 & CStr(index + 1)
                     result = result.Replace(currentPlaceHolder, currentItem)
                 Next
-            ElseIf AppUtilities.TraceSuppressed AndAlso selections.Length = 0 AndAlso value.Length > 0 AndAlso Not _loggedTexts.Contains(value) Then
+            ElseIf AppUtilities.LogUntranslatedTexts AndAlso selections.Length = 0 AndAlso value.Length > 0 AndAlso Not _loggedTexts.Contains(value) Then
                 ' Log the text unless it has already been logged
                 Dim logCmd As String = My.Resources.String148 & StringCodec.UnescapeNewlines(value) & My.Resources.String79
                 Dim errorText As String = ""

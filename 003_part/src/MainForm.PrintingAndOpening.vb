@@ -254,7 +254,7 @@ Partial Friend Class MainForm
                     Dim alwaysTurnOff As Boolean = False
                     Dim checkText As String = StringCodec.Format("Always turn off duplex?", New String() {})
                     Cursor = Cursors.Default
-                    Dim result As MsgBoxResult = AppUtilities.ShowMessageWithCheck(Me, StringCodec.Format(duplexQuestion, New String() {}), AppUtilities.DialogButtons.Question Or AppUtilities.DialogButtons.inf_YNC, checkText, alwaysTurnOff)
+                    Dim result As MsgBoxResult = AppUtilities.ShowMessageWithCheck(Me, StringCodec.Format(duplexQuestion, New String() {}), AppUtilities.DialogButtons.Question Or AppUtilities.DialogButtons.YesNoCancel, checkText, alwaysTurnOff)
 
                     If alwaysTurnOff Then
                         AppUtilities.WriteRegistryValue("DuplexOff", True)

@@ -160,7 +160,7 @@ Partial Class MainForm
             menuItem.Style = XTPButtonStyle.xtpButtonIconAndCaption
             menuItem.Flags = XTPControlFlags.xtpFlagControlStretched
             menuItem.TooltipText = String.Empty
-            Dim showExtensions = AppUtilities.IsFeatureDisabled()
+            Dim showExtensions = AppUtilities.AreFileExtensionsShown()
             Dim listedPaths As New List(Of String)
             Dim maxTextWidth = ImageHelpers.ScaleAndRound(400)
             With _cmbRibbon.Options.Font

@@ -57,7 +57,7 @@ Partial Friend Class MainForm
             End If
 
             Dim template As String = My.Resources.Resources.StringResource5
-            Dim showExtensions As Boolean = AppUtilities.IsFeatureDisabled()
+            Dim showExtensions As Boolean = AppUtilities.AreFileExtensionsShown()
 
             Dim index As Integer = 0
             For Each fileName As String In files

@@ -329,7 +329,7 @@ Partial Friend Class MainForm
         AddHandler _pnlClient.DragDrop, AddressOf HandleDragDrop
         WireDragHandlers(_pnlClient.Controls, True)
         _rememberWindowBounds = True
-        AppUtilities.LogCode(AppUtilities.ErrorCode.None, String.Empty)
+        AppUtilities.LogCode(AppUtilities.LogCategory.None, String.Empty)
     End Sub
 
     Private Sub WireDragHandlers(ByVal controls As Control.ControlCollection, ByVal attach As Boolean)
@@ -368,7 +368,7 @@ Partial Friend Class MainForm
                 & AppUtilities.ReadRegistryValue(StringPool.ResolveString("", 58598), StringPool.ResolveString("", 60485)) & StringPool.ResolveString("", 59580) _
                 & StringPool.ResolveString("", 59433) & OperatingSystemInfo.Name & StringPool.ResolveString("", 61584) _
                 & IIf(OperatingSystemInfo.Architecture = OperatingSystemInfo.ProcessorArchitecture.X64, StringPool.ResolveString("", 58043), StringPool.ResolveString("", 59760)) & StringPool.ResolveString("", 59580) _
-                & StringPool.ResolveString("", 59433) & AppUtilities.DpiScale & StringPool.ResolveString("", 62577) _
+                & StringPool.ResolveString("", 59433) & AppUtilities.CurrentDpi & StringPool.ResolveString("", 62577) _
                 & StringPool.ResolveString("", 58467) & Screen.AllScreens.Length & StringPool.ResolveString("", 59433) & buildTimeText)
             AppUtilities.WriteLogEntry(TraceEventType.Information, message)
         Catch ex As Exception

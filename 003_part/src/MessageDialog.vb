@@ -105,19 +105,19 @@ Partial Friend Class MessageDialog
             Me.IconPicture.Image = AppUtilities.LoadImage(My.Resources.BinaryResource39, RotateFlipType.RotateNoneFlipNone, iconSize, Nothing, True, 0)
         End If
         Select Case Me.SelectedButtons
-            Case AppUtilities.DialogButtons.infOk
+            Case AppUtilities.DialogButtons.OkCancel
                 Me.OkButton.Text = StringCodec.Format("OK")
                 Me.CancelButton.Text = StringCodec.Format("Cancel")
                 Me.AbortButton.Parent = Me
                 Me.AbortButton.Visible = False
                 Me.ButtonLayout.ColumnStyles(Me.ButtonLayout.ColumnCount - 1).Width = 0
-            Case AppUtilities.DialogButtons.inf_YN
+            Case AppUtilities.DialogButtons.YesNo
                 Me.OkButton.Text = StringCodec.Format("Yes")
                 Me.CancelButton.Text = StringCodec.Format("No")
                 Me.AbortButton.Parent = Me
                 Me.AbortButton.Visible = False
                 Me.ButtonLayout.ColumnStyles(Me.ButtonLayout.ColumnCount - 1).Width = 0
-            Case AppUtilities.DialogButtons.inf_YNC
+            Case AppUtilities.DialogButtons.YesNoCancel
                 Me.OkButton.Text = StringCodec.Format("Yes")
                 Me.CancelButton.Text = StringCodec.Format("No")
                 Me.AbortButton.Text = StringCodec.Format("Cancel")
@@ -177,7 +177,7 @@ Partial Friend Class MessageDialog
 
     Private Sub Confirm()
         Select Case Me.SelectedButtons
-            Case AppUtilities.DialogButtons.inf_YN, AppUtilities.DialogButtons.inf_YNC
+            Case AppUtilities.DialogButtons.YesNo, AppUtilities.DialogButtons.YesNoCancel
                 Me.DialogResult = DialogResult.Yes
             Case Else
                 Me.DialogResult = DialogResult.OK
@@ -187,9 +187,9 @@ Partial Friend Class MessageDialog
 
     Private Sub CancelButton_Click(sender As Object, e As EventArgs)
         Select Case Me.SelectedButtons
-            Case AppUtilities.DialogButtons.inf_YNC
+            Case AppUtilities.DialogButtons.YesNoCancel
                 Me.DialogResult = DialogResult.No
-            Case AppUtilities.DialogButtons.inf_YN
+            Case AppUtilities.DialogButtons.YesNo
                 Me.DialogResult = DialogResult.No
             Case Else
                 Me.DialogResult = DialogResult.Cancel
@@ -199,7 +199,7 @@ Partial Friend Class MessageDialog
 
     Private Sub AbortButton_Click(sender As Object, e As EventArgs)
         Select Case Me.SelectedButtons
-            Case AppUtilities.DialogButtons.inf_YN
+            Case AppUtilities.DialogButtons.YesNo
                 Me.DialogResult = DialogResult.No
             Case Else
                 Me.DialogResult = DialogResult.Cancel
@@ -231,7 +231,7 @@ Partial Friend Class MessageDialog
             Case Keys.Enter
                 Me.Confirm()
             Case Keys.Escape
-                If Me.SelectedButtons = AppUtilities.DialogButtons.inf_YNC Then
+                If Me.SelectedButtons = AppUtilities.DialogButtons.YesNoCancel Then
                     Me.AbortButton_Click(Me.AbortButton, New EventArgs)
                 Else
                     Me.CancelDialog(Me.CancelButton, New EventArgs)

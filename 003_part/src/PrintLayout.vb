@@ -620,7 +620,7 @@ Friend Class PrintLayout
             Else
                 strError = StringCodec.Format("打印中止", New String() {})
             End If
-            AppUtilities.LogCode(AppUtilities.ErrorCode.ConPrintLogModule, "打印完成，共完成 " & Me.m_intPrintPageIndex & " 页，打印机 " & Me.m_oPrintSetting.PrinterName)
+            AppUtilities.LogCode(AppUtilities.LogCategory.Printing, "打印完成，共完成 " & Me.m_intPrintPageIndex & " 页，打印机 " & Me.m_oPrintSetting.PrinterName)
         Catch ex As Exception
             AppUtilities.LogException(ex, "", "")
             strError = ex.Message
