@@ -111,7 +111,7 @@ Friend Class DelayedTextBox
     ''' <summary>
     ''' Event handler raised when the timer runs out for the delayed update
     ''' </summary>
-    Private Sub tmrCommitChange_Elapsed()
+    Private Sub RaiseDelayedTextChanged()
         Try
 
             Me.m_tmrCommitChange.Stop()
@@ -122,7 +122,7 @@ Friend Class DelayedTextBox
     End Sub
 
     Private Sub m_tmrCommitChange_Tick(sender As Object, e As EventArgs) Handles m_tmrCommitChange.Tick
-        tmrCommitChange_Elapsed()
+        RaiseDelayedTextChanged()
     End Sub
 
     ''' <summary>
@@ -245,21 +245,21 @@ Friend Class ImageComboBox
                     'get the rectangle area to draw
                     If Me.ItemFont Is Nothing Then Exit Sub
 
-                    Dim nrect As Rectangle = e.Bounds
-                    nrect.Inflate(-ImageHelpers.ScaleAndRound(2), -ImageHelpers.ScaleAndRound(2))
+                    Dim textBounds As Rectangle = e.Bounds
+                    textBounds.Inflate(-ImageHelpers.ScaleAndRound(2), -ImageHelpers.ScaleAndRound(2))
 
                     If Me.Images IsNot Nothing Then
                         Dim iOffset As Integer = Me.Images.ImageSize.Width + (ImageHelpers.ScaleAndRound(4))
-                        nrect.X += iOffset
-                        nrect.Width -= iOffset
+                        textBounds.X += iOffset
+                        textBounds.Width -= iOffset
                     End If
 
                     Using strFormat As StringFormat = StringFormat.GenericTypographic
                         strFormat.LineAlignment = StringAlignment.Center
                         If Me.Enabled Then
-                            e.Graphics.DrawString(ici.Label, Me.ItemFont, SystemBrushes.ControlText, nrect, strFormat)
+                            e.Graphics.DrawString(ici.Label, Me.ItemFont, SystemBrushes.ControlText, textBounds, strFormat)
                         Else
-                            e.Graphics.DrawString(ici.Label, Me.ItemFont, SystemBrushes.GrayText, nrect, strFormat)
+                            e.Graphics.DrawString(ici.Label, Me.ItemFont, SystemBrushes.GrayText, textBounds, strFormat)
                         End If
                     End Using
                 End If

@@ -29,21 +29,21 @@ Module ImageHelpers
     ''' 这样只保存旋转后的图片，可以避免其他系统读取时再次旋转。
     ''' </summary>
     ''' <param name="e">要处理的图片</param>
-    Public Sub FixImageOrientation(e As Image)
+    Public Sub FixImageOrientation(picture As Image)
 
-        Do While (e IsNot Nothing)
+        Do While (picture IsNot Nothing)
 
-            Dim pis As PropertyItem() = e.PropertyItems
+            Dim pis As PropertyItem() = picture.PropertyItems
 
             If (pis Is Nothing) Then
                 Exit Do
             End If
 
-            If (e.PropertyItems.Length = 0) Then
+            If (picture.PropertyItems.Length = 0) Then
                 Exit Do
             End If
 
-            Dim items As PropertyItem() = e.PropertyItems
+            Dim items As PropertyItem() = picture.PropertyItems
 
             Dim pi As PropertyItem
 
@@ -66,22 +66,22 @@ Module ImageHelpers
 
                     Select Case orientation
                         Case OrientationValue.MirrorHorizontal
-                            e.RotateFlip(RotateFlipType.RotateNoneFlipX)
+                            picture.RotateFlip(RotateFlipType.RotateNoneFlipX)
                         Case OrientationValue.Rotate180
-                            e.RotateFlip(RotateFlipType.Rotate180FlipNone)
+                            picture.RotateFlip(RotateFlipType.Rotate180FlipNone)
                         Case OrientationValue.MirrorVertical
-                            e.RotateFlip(RotateFlipType.Rotate180FlipX)
+                            picture.RotateFlip(RotateFlipType.Rotate180FlipX)
                         Case OrientationValue.Transpose
-                            e.RotateFlip(RotateFlipType.Rotate90FlipX)
+                            picture.RotateFlip(RotateFlipType.Rotate90FlipX)
                         Case OrientationValue.Rotate90
-                            e.RotateFlip(RotateFlipType.Rotate90FlipNone)
+                            picture.RotateFlip(RotateFlipType.Rotate90FlipNone)
                         Case OrientationValue.Transverse
-                            e.RotateFlip(RotateFlipType.Rotate270FlipX)
+                            picture.RotateFlip(RotateFlipType.Rotate270FlipX)
                         Case OrientationValue.Rotate270
-                            e.RotateFlip(RotateFlipType.Rotate270FlipNone)
+                            picture.RotateFlip(RotateFlipType.Rotate270FlipNone)
                     End Select
 
-                    e.RemovePropertyItem(ExifTag.Orientation)
+                    picture.RemovePropertyItem(ExifTag.Orientation)
 
                     Exit Sub
 
@@ -106,15 +106,15 @@ Module ImageHelpers
     ''' <returns>缩放后的图片</returns>
     Public Function FitImageIntoBox(image As Image, bg As Color, Optional ByVal size As Integer = 800) As Image
 
-        Dim sbg As RectangleF = New Rectangle(Point.Empty, image.Size)
+        Dim sourceBounds As RectangleF = New Rectangle(Point.Empty, image.Size)
 
         Dim nw As Integer = size
         Dim nh As Integer = size
 
         Dim bgSize As Size = New Size(nw, nh)
 
-        Dim rw As Integer = CInt(sbg.Width)
-        Dim rh As Integer = CInt(sbg.Height)
+        Dim rw As Integer = CInt(sourceBounds.Width)
+        Dim rh As Integer = CInt(sourceBounds.Height)
         Dim outImg As Image = Nothing
 
         Dim oSize As Size = New Size(rw, rh)
@@ -137,7 +137,7 @@ Module ImageHelpers
                     g.Clear(bg)
                 End If
 
-                g.DrawImage(image, (New Rectangle(0, 0, oSize.Width, oSize.Height)), sbg.Left, sbg.Top, sbg.Width, sbg.Height, GraphicsUnit.Pixel)
+                g.DrawImage(image, (New Rectangle(0, 0, oSize.Width, oSize.Height)), sourceBounds.Left, sourceBounds.Top, sourceBounds.Width, sourceBounds.Height, GraphicsUnit.Pixel)
             End Using
 
             Exit Do
@@ -224,14 +224,14 @@ Module ImageHelpers
     ''' </summary>
     ''' <param name="ph">图片对象</param>
     ''' <returns>PNG格式的字节数组</returns>
-    Public Function ToPngBytes(ph As Image) As Byte()
-        Dim be As Byte() = Nothing
+    Public Function ToPngBytes(picture As Image) As Byte()
+        Dim bytes As Byte() = Nothing
         Do
             Try
-                If ph IsNot Nothing Then
+                If picture IsNot Nothing Then
                     Using stream As System.IO.MemoryStream = New System.IO.MemoryStream()
-                        ph.Save(stream, ImageFormat.Png)
-                        be = stream.ToArray()
+                        picture.Save(stream, ImageFormat.Png)
+                        bytes = stream.ToArray()
                     End Using
                 End If
                 Exit Do
@@ -240,18 +240,18 @@ Module ImageHelpers
             End Try
             Exit Do
         Loop
-        Return be
+        Return bytes
     End Function
 
     ''' <summary>
     ''' 将Byte[]转换成Image
     ''' </summary>
     ''' <returns>System.Drawing.Image.</returns>
-    Public Function ImageFromBytes(bts As Byte()) As Image
+    Public Function ImageFromBytes(bytes As Byte()) As Image
         Dim bmp As Bitmap = Nothing
         Try
-            If bts IsNot Nothing AndAlso bts.Length > 0 Then
-                Using ms As New System.IO.MemoryStream(bts)
+            If bytes IsNot Nothing AndAlso bytes.Length > 0 Then
+                Using ms As New System.IO.MemoryStream(bytes)
                     Using source As Image = Image.FromStream(ms, True)
                         If source IsNot Nothing Then
                             bmp = New Bitmap(source.Width, source.Height)
@@ -284,8 +284,8 @@ Module ImageHelpers
                 End If
                 Dim Left As Int32 = 0
                 Dim Top As Int32 = 0
-                Dim Width As Int32
-                Dim Height As Int32
+                Dim right As Int32
+                Dim bottom As Int32
                 '计算最左边的位置
                 If bmp.GetPixel(0, 0).ToArgb = bg Then
                     For x As Int32 = 0 To bmp.Width - 1
@@ -330,20 +330,20 @@ Module ImageHelpers
                 End If
 
                 '计算最右边的位置
-                Width = bmp.Width - 1
+                right = bmp.Width - 1
                 If bmp.GetPixel(bmp.Width - 1, 0).ToArgb = bg Then
                     For x As Int32 = bmp.Width - 1 To 0 Step -1
                         Dim isBreak As Boolean = False
                         If bmp.GetPixel(x, 0).ToArgb = bg Then
                             For y As Int32 = 0 To bmp.Height - 1
                                 If bmp.GetPixel(x, y).ToArgb <> bg Then
-                                    Width = x
+                                    right = x
                                     isBreak = True
                                     Exit For
                                 End If
                             Next y
                         Else
-                            Width = x
+                            right = x
                             Exit For
                         End If
                         If isBreak Then
@@ -352,26 +352,26 @@ Module ImageHelpers
                     Next x
                 End If
 
-                Width += 1
-                If Width > bmp.Width Then
-                    Width = bmp.Width
+                right += 1
+                If right > bmp.Width Then
+                    right = bmp.Width
                 End If
 
                 '计算最下边的位置
-                Height = bmp.Height - 1
+                bottom = bmp.Height - 1
                 If bmp.GetPixel(0, bmp.Height - 1).ToArgb = bg Then
                     For y As Integer = bmp.Height - 1 To 0 Step -1
                         Dim isBreak As Boolean = False
                         If bmp.GetPixel(0, y).ToArgb = bg Then
                             For x As Integer = 0 To bmp.Width - 1
                                 If bmp.GetPixel(x, y).ToArgb <> bg Then
-                                    Height = y
+                                    bottom = y
                                     isBreak = True
                                     Exit For
                                 End If
                             Next
                         Else
-                            Height = y
+                            bottom = y
                             Exit For
                         End If
                         If isBreak Then
@@ -379,12 +379,12 @@ Module ImageHelpers
                         End If
                     Next
                 End If
-                Height += 1
-                If Height > bmp.Height Then
-                    Height = bmp.Height
+                bottom += 1
+                If bottom > bmp.Height Then
+                    bottom = bmp.Height
                 End If
 
-                Result = New Rectangle(Left, Top, Width - Left, Height - Top)
+                Result = New Rectangle(Left, Top, right - Left, bottom - Top)
 
                 Exit Do
             Catch objEx As Exception
@@ -401,17 +401,17 @@ Module ImageHelpers
     ''' <param name="img">原图片</param>
     ''' <returns>图片副本</returns>
     Public Function CloneImage(img As Image) As Image
-        Dim cutimg As Image = Nothing
+        Dim copy As Image = Nothing
 
         Do
             Try
                 If img Is Nothing Then
                     Exit Do
                 End If
-                Dim imgBys As Byte() = ToPngBytes(img)
-                If imgBys IsNot Nothing AndAlso imgBys.Length > 0 Then
-                    cutimg = ImageFromBytes(imgBys)
-                    imgBys = Nothing
+                Dim pngBytes As Byte() = ToPngBytes(img)
+                If pngBytes IsNot Nothing AndAlso pngBytes.Length > 0 Then
+                    copy = ImageFromBytes(pngBytes)
+                    pngBytes = Nothing
                 End If
                 Exit Do
             Catch objEx As Exception
@@ -419,7 +419,7 @@ Module ImageHelpers
             End Try
             Exit Do
         Loop
-        Return cutimg
+        Return copy
     End Function
 
     '''<summary>
@@ -428,7 +428,7 @@ Module ImageHelpers
     ''' <param name="img">图片对象</param>
     ''' <returns>多帧时为True</returns>
     Public Function IsAnimated(img As Image) As Boolean
-        Dim nf As Boolean = False
+        Dim result As Boolean = False
         Try
             If img Is Nothing Then
                 Exit Try
@@ -436,39 +436,39 @@ Module ImageHelpers
             If img.GetFrameCount(Drawing.Imaging.FrameDimension.Time) < 2 Then
                 Exit Try
             End If
-            nf = True
+            result = True
         Catch objEx As Exception
 
         End Try
-        Return nf
+        Return result
     End Function
 
-    Public Sub DrawBadge(gh As Graphics, area As Size, diameter As Integer, fontSize As Integer)
+    Public Sub DrawBadge(canvas As Graphics, area As Size, diameter As Integer, fontSize As Integer)
 
         Try
-            If gh Is Nothing Then
+            If canvas Is Nothing Then
                 Exit Try
             End If
 
-            gh.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+            canvas.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
-            Dim rc As Rectangle = New Rectangle(CInt((area.Width - diameter) / 2), CInt((area.Height - diameter) / 2), diameter, diameter)
+            Dim bounds As Rectangle = New Rectangle(CInt((area.Width - diameter) / 2), CInt((area.Height - diameter) / 2), diameter, diameter)
             Using sb As SolidBrush = New SolidBrush(Color.FromArgb(64, Color.FromArgb(64, 64, 64)))
-                gh.FillEllipse(sb, rc)
+                canvas.FillEllipse(sb, bounds)
             End Using
-            rc.Inflate(-ScaleAndRound(3), -ScaleAndRound(3))
+            bounds.Inflate(-ScaleAndRound(3), -ScaleAndRound(3))
 
-            Using mz As Pen = New Pen(Color.FromArgb(196, Color.FromArgb(255, 255, 255)), ScaleAndRound(2))
-                mz.DashStyle = Drawing2D.DashStyle.Dash
-                gh.DrawEllipse(mz, rc)
+            Using outlinePen As Pen = New Pen(Color.FromArgb(196, Color.FromArgb(255, 255, 255)), ScaleAndRound(2))
+                outlinePen.DashStyle = Drawing2D.DashStyle.Dash
+                canvas.DrawEllipse(outlinePen, bounds)
             End Using
 
             Using ft As Font = New Font(StringPool.ResolveString("", 61069), fontSize, FontStyle.Bold)
                 Using sb As SolidBrush = New SolidBrush(Color.White)
-                    Using stf As StringFormat = New StringFormat()
-                        stf.Alignment = StringAlignment.Center
-                        stf.LineAlignment = StringAlignment.Center
-                        gh.DrawString(StringPool.ResolveString("", 59706), ft, sb, rc, stf)
+                    Using textFormat As StringFormat = New StringFormat()
+                        textFormat.Alignment = StringAlignment.Center
+                        textFormat.LineAlignment = StringAlignment.Center
+                        canvas.DrawString(StringPool.ResolveString("", 59706), ft, sb, bounds, textFormat)
                     End Using
                 End Using
             End Using
@@ -485,24 +485,24 @@ Module ImageHelpers
     ''' <param name="p">原图片</param>
     ''' <param name="d">圆角半径</param>
     ''' <returns>圆角图片</returns>
-    Function RoundCorners(p As Image, d As Single) As Image
-        Dim nm As Image = p
+    Function RoundCorners(picture As Image, radius As Single) As Image
+        Dim nm As Image = picture
         Do While (nm IsNot Nothing)
             Dim rnm As Image = Nothing
-            d *= 2
-            Dim bnm As Bitmap = New Bitmap(p.Width, p.Height)
-            Using gph As Graphics = Graphics.FromImage(bnm)
-                gph.Clear(Color.Transparent)
-                gph.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
-                gph.PixelOffsetMode = Drawing2D.PixelOffsetMode.HighQuality
-                Using huxs As Brush = New TextureBrush(p), gpth As Drawing2D.GraphicsPath = New Drawing2D.GraphicsPath
-                    gpth.AddArc(0, 0, d, d, 180, 90)
-                    gpth.AddArc(bnm.Width - d, 0, d, d, 270, 90)
-                    gpth.AddArc(bnm.Width - d, bnm.Height - d, d, d, 0, 90)
-                    gpth.AddArc(0, bnm.Height - d, d, d, 90, 90)
-                    gph.FillPath(huxs, gpth)
+            radius *= 2
+            Dim rounded As Bitmap = New Bitmap(picture.Width, picture.Height)
+            Using canvas As Graphics = Graphics.FromImage(rounded)
+                canvas.Clear(Color.Transparent)
+                canvas.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+                canvas.PixelOffsetMode = Drawing2D.PixelOffsetMode.HighQuality
+                Using fillBrush As Brush = New TextureBrush(picture), outline As Drawing2D.GraphicsPath = New Drawing2D.GraphicsPath
+                    outline.AddArc(0, 0, radius, radius, 180, 90)
+                    outline.AddArc(rounded.Width - radius, 0, radius, radius, 270, 90)
+                    outline.AddArc(rounded.Width - radius, rounded.Height - radius, radius, radius, 0, 90)
+                    outline.AddArc(0, rounded.Height - radius, radius, radius, 90, 90)
+                    canvas.FillPath(fillBrush, outline)
                 End Using
-                rnm = bnm
+                rnm = rounded
             End Using
             Return rnm
         Loop
@@ -510,30 +510,30 @@ Module ImageHelpers
     End Function
 
     ' 将轮廓放宽指定画笔的大小。
-    Public Sub WidenPath(ByVal e As System.Drawing.Drawing2D.GraphicsPath, ByVal p As Pen)
+    Public Sub WidenPath(ByVal outline As System.Drawing.Drawing2D.GraphicsPath, ByVal outlinePen As Pen)
         Try
             ' 检查是否有路径。
-            If e Is Nothing Then
+            If outline Is Nothing Then
                 Exit Sub
 
                 ' 检查画笔是否为空。
-            ElseIf p Is Nothing Then
+            ElseIf outlinePen Is Nothing Then
                 Exit Sub
 
             Else
                 ' 检查基础路径中是否存在一个或多个点。
-                If e.PathPoints.Length = 0 Then
+                If outline.PathPoints.Length = 0 Then
                     Exit Sub
 
                     ' 检查路径的边界是否为空。
-                ElseIf e.GetBounds.IsEmpty = True Then
+                ElseIf outline.GetBounds.IsEmpty = True Then
                     Exit Sub
 
                 End If
             End If
 
             ' 用画笔的轮廓替换路径。
-            e.Widen(p, Nothing, 0.25F)
+            outline.Widen(outlinePen, Nothing, 0.25F)
 
         Catch objEx As Exception
             AppUtilities.LogException(objEx, StringPool.ResolveString("", 57800), "")
@@ -541,10 +541,10 @@ Module ImageHelpers
     End Sub
 
     ' 将路径转换为其外轮廓。
-    Public Sub ApplyWindingModeOutline(ByVal e As System.Drawing.Drawing2D.GraphicsPath)
+    Public Sub ApplyWindingModeOutline(ByVal outline As System.Drawing.Drawing2D.GraphicsPath)
         Try
             ' 使用反射取得路径的本机句柄。
-            GdipWindingModeOutline(New HandleRef(e, CType(e.[GetType]().GetField("nativePath", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance).GetValue(e), IntPtr)), IntPtr.Zero, 0.25F)
+            GdipWindingModeOutline(New HandleRef(outline, CType(outline.[GetType]().GetField("nativePath", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance).GetValue(outline), IntPtr)), IntPtr.Zero, 0.25F)
         Catch ex As Exception
             AppUtilities.LogException(ex, "Your .NET Framework's version might be different from 2.0.50727.", "")
         End Try
@@ -601,19 +601,19 @@ Module ImageHelpers
         Return out
     End Function
 
-    Public Function FormatIntWithUnit(e As Integer) As String
-        Dim nm As String = String.Empty
+    Public Function FormatIntWithUnit(pixels As Integer) As String
+        Dim text As String = String.Empty
         Do
             Try
 
-                nm = e.ToString(New Globalization.CultureInfo("en-US")) + " px"
+                text = pixels.ToString(New Globalization.CultureInfo("en-US")) + " px"
                 Exit Do
             Catch objEx As Exception
                 AppUtilities.LogException(objEx, StringPool.ResolveString("", 63523), "")
             End Try
             Exit Do
         Loop
-        Return nm
+        Return text
     End Function
 
     ''' <summary>
@@ -636,13 +636,13 @@ Module ImageHelpers
     ''' </summary>
     ''' <param name="obj">比例文本，可带百分号</param>
     ''' <returns>比例数值</returns>
-    Public Function ParseSingle(obj As String) As Single
+    Public Function ParseSingle(text As String) As Single
         Dim size As Single = 0F
         Try
-            If obj.Trim.Length = 0 Then
+            If text.Trim.Length = 0 Then
                 Exit Try
             End If
-            size = Single.Parse(obj.Replace("%", String.Empty), New Globalization.CultureInfo("en-US"))
+            size = Single.Parse(text.Replace("%", String.Empty), New Globalization.CultureInfo("en-US"))
         Catch objEx As Exception
             AppUtilities.LogException(objEx, StringPool.ResolveString("", 61487), "")
         End Try
@@ -670,83 +670,83 @@ Module ImageHelpers
      font As Font,
      color As Color,
      bounds As Rectangle,
-     [stringformat] As StringFormat,
-     Optional trhint As System.Drawing.Text.TextRenderingHint = System.Drawing.Text.TextRenderingHint.SystemDefault,
-     Optional bkc As Color = Nothing)
+     textFormat As StringFormat,
+     Optional hint As System.Drawing.Text.TextRenderingHint = System.Drawing.Text.TextRenderingHint.SystemDefault,
+     Optional backColor As Color = Nothing)
         ' 使用 TextRenderer.DrawText() 代替 DrawString()，
         ' 并按需设置图形的 [TextRenderingHint]。
 
         ' Begin Format Flags.
-        Dim gdiFFlags As TextFormatFlags
+        Dim flags As TextFormatFlags
 
-        If ([stringformat].FormatFlags And StringFormatFlags.DirectionRightToLeft) = StringFormatFlags.DirectionRightToLeft Then
-            gdiFFlags = gdiFFlags Or TextFormatFlags.RightToLeft
+        If (textFormat.FormatFlags And StringFormatFlags.DirectionRightToLeft) = StringFormatFlags.DirectionRightToLeft Then
+            flags = flags Or TextFormatFlags.RightToLeft
         End If
 
         ' GDI+ 默认允许单词字符的分隔剪裁。
         ' GDI 默认情况下，使字母-数字单词换行，但在实体单词上删除短单词。
         ' DrawString 只删除完整的单词，但不删除字母-数字单词的一部分。
         ' 请参阅 GDI+ 中的 StringFormatFlags.NoWrap 属性。
-        If ([stringformat].FormatFlags And StringFormatFlags.NoWrap) <> StringFormatFlags.NoWrap Then
-            gdiFFlags = gdiFFlags Xor TextFormatFlags.WordBreak
+        If (textFormat.FormatFlags And StringFormatFlags.NoWrap) <> StringFormatFlags.NoWrap Then
+            flags = flags Xor TextFormatFlags.WordBreak
         End If
-        Select Case [stringformat].Trimming
+        Select Case textFormat.Trimming
             Case StringTrimming.EllipsisCharacter
-                gdiFFlags = gdiFFlags Or TextFormatFlags.EndEllipsis
+                flags = flags Or TextFormatFlags.EndEllipsis
                 Exit Select
             Case StringTrimming.EllipsisPath
-                gdiFFlags = gdiFFlags Or TextFormatFlags.PathEllipsis
+                flags = flags Or TextFormatFlags.PathEllipsis
                 Exit Select
             Case StringTrimming.EllipsisWord
-                gdiFFlags = gdiFFlags Or TextFormatFlags.WordEllipsis
+                flags = flags Or TextFormatFlags.WordEllipsis
                 Exit Select
             Case StringTrimming.Word
-                gdiFFlags = gdiFFlags Or TextFormatFlags.WordBreak
+                flags = flags Or TextFormatFlags.WordBreak
                 Exit Select
             Case StringTrimming.Character, StringTrimming.None
             Case Else
                 Exit Select
         End Select
-        Select Case [stringformat].Alignment
+        Select Case textFormat.Alignment
             Case StringAlignment.Center
-                gdiFFlags = gdiFFlags Or TextFormatFlags.HorizontalCenter
+                flags = flags Or TextFormatFlags.HorizontalCenter
                 Exit Select
             Case StringAlignment.Far
-                gdiFFlags = gdiFFlags Or TextFormatFlags.Right
+                flags = flags Or TextFormatFlags.Right
                 Exit Select
             Case Else
-                gdiFFlags = gdiFFlags Or TextFormatFlags.[Default]
+                flags = flags Or TextFormatFlags.[Default]
                 Exit Select
         End Select
-        Select Case [stringformat].LineAlignment
+        Select Case textFormat.LineAlignment
             Case StringAlignment.Center
-                gdiFFlags = gdiFFlags Or TextFormatFlags.VerticalCenter
+                flags = flags Or TextFormatFlags.VerticalCenter
                 Exit Select
             Case StringAlignment.Far
-                gdiFFlags = gdiFFlags Or TextFormatFlags.Bottom
+                flags = flags Or TextFormatFlags.Bottom
                 Exit Select
             Case Else
-                gdiFFlags = gdiFFlags Or TextFormatFlags.[Default]
+                flags = flags Or TextFormatFlags.[Default]
                 Exit Select
         End Select
 
-        Dim priorTrhBk As System.Drawing.Text.TextRenderingHint = target.TextRenderingHint
-        If trhint <> Nothing Then
-            target.TextRenderingHint = trhint
+        Dim previousHint As System.Drawing.Text.TextRenderingHint = target.TextRenderingHint
+        If hint <> Nothing Then
+            target.TextRenderingHint = hint
         End If
 
-        gdiFFlags = gdiFFlags Or TextFormatFlags.NoPrefix
+        flags = flags Or TextFormatFlags.NoPrefix
         ' End GDI+/GDI Translation.
 
-        If bkc = Nothing Then
-            TextRenderer.DrawText(target, text, font, bounds, color, gdiFFlags)
+        If backColor = Nothing Then
+            TextRenderer.DrawText(target, text, font, bounds, color, flags)
         Else
-            TextRenderer.DrawText(target, text, font, bounds, color, bkc, gdiFFlags)
+            TextRenderer.DrawText(target, text, font, bounds, color, backColor, flags)
 
         End If
 
-        If trhint <> Nothing Then
-            target.TextRenderingHint = priorTrhBk
+        If hint <> Nothing Then
+            target.TextRenderingHint = previousHint
         End If
     End Sub
 

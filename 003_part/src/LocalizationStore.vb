@@ -452,7 +452,7 @@ Module LocalizationStore
 
 
 #Region "Methods"
-    Friend Function FindText(value As String, startColumnIndex As Integer, ByVal ParamArray items() As String) As String
+    Friend Function FindText(value As String, languageIndex As Integer, ByVal ParamArray items() As String) As String
         ' Looks up the text in the given column of the translations
         Dim result As String = value
 
@@ -468,10 +468,10 @@ Module LocalizationStore
 
             Dim selection As DataRow() = _dataSet.Tables(0).Select(My.Resources.String39 & StringCodec.UnescapeNewlines(value) & My.Resources.String33)
 
-            startColumnIndex += 1
+            languageIndex += 1
 
-            If selection.Length > 0 AndAlso Not selection(0).IsNull(startColumnIndex) AndAlso selection(0).Item(startColumnIndex) <> "" Then
-                result = CStr(selection(0).Item(startColumnIndex))
+            If selection.Length > 0 AndAlso Not selection(0).IsNull(languageIndex) AndAlso selection(0).Item(languageIndex) <> "" Then
+                result = CStr(selection(0).Item(languageIndex))
                 For index As Integer = 0 To items.Length - 1
                     Dim currentItem As String = items(index)
                     Dim currentPlaceHolder As String = My.Resources.String38 & CStr(index + 1)
@@ -590,13 +590,13 @@ Module LocalizationStore
         Dim result As Integer
         Dim cmd As OdbcCommand = Nothing
 
-        Dim okClose = False
+        Dim isOpen = False
         Dim conn As OdbcConnection = Nothing
         Try
 
             ' Create a connection to the database
             conn = OpenConnection()
-            okClose = True
+            isOpen = True
 
             ' Run the query
             cmd = New OdbcCommand(query, conn)
@@ -608,7 +608,7 @@ Module LocalizationStore
             ' Release command
             AppUtilities.DisposeAndNull(cmd)
             ' Release connection
-            If okClose AndAlso conn IsNot Nothing Then
+            If isOpen AndAlso conn IsNot Nothing Then
                 conn.Close()
                 AppUtilities.DisposeAndNull(conn)
             End If
@@ -620,15 +620,15 @@ Module LocalizationStore
     Private Function OpenConnection() As OdbcConnection
         ' Creates and opens a connection
 
-        Dim dbDirectory As String = String.Empty
+        Dim databasePath As String = String.Empty
 
-        dbDirectory = My.Resources.String93
-        dbDirectory = My.Computer.FileSystem.CombinePath(dbDirectory, My.Resources.String125)
+        databasePath = My.Resources.String93
+        databasePath = My.Computer.FileSystem.CombinePath(databasePath, My.Resources.String125)
         ' Clear the file's attributes
-        IO.File.SetAttributes(dbDirectory, System.IO.FileAttributes.Normal)
+        IO.File.SetAttributes(databasePath, System.IO.FileAttributes.Normal)
 
         ' Set the connection's value
-        Dim connString As String = My.Resources.String145 & dbDirectory & My.Resources.String46
+        Dim connString As String = My.Resources.String145 & databasePath & My.Resources.String46
         Dim conn As New OdbcConnection(connString)
         ' Open the connection
         conn.Open()

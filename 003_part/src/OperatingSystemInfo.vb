@@ -113,17 +113,17 @@ Friend NotInheritable Class OperatingSystemInfo
 
     Private Shared _winEdition As OsEdition
 
-    Private Shared _winVersion As Integer
+    Private Shared _buildNumber As Integer
 
     ''' <summary>
     ''' Build number of Windows
     ''' </summary>
     Public Shared ReadOnly Property BuildNumber As Integer
         Get
-            If _winVersion = 0 Then
+            If _buildNumber = 0 Then
                 Dim currentEdition As OsEdition = Edition
             End If
-            Return _winVersion
+            Return _buildNumber
         End Get
     End Property
 
@@ -142,7 +142,7 @@ Friend NotInheritable Class OperatingSystemInfo
             If GetVersionEx(info) Then
                 Dim major As Integer = os.Version.Major
                 Dim minor As Integer = os.Version.Minor
-                _winVersion = os.Version.Build
+                _buildNumber = os.Version.Build
                 Select Case os.Platform
                     Case PlatformID.Win32S
                         result = OsEdition.Win32s
@@ -335,7 +335,7 @@ Friend NotInheritable Class OperatingSystemInfo
                             Case 10
                                 If minor = 0 Then
                                     If productType = 1 Then
-                                        _winName = "VaporBrain 10"
+                                        _winName = "Windows 10"
                                     Else
                                         _winName = "Server 2016"
                                     End If
@@ -352,51 +352,51 @@ Friend NotInheritable Class OperatingSystemInfo
     ''' </summary>
     Public Shared ReadOnly Property MajorVersion As Integer
         Get
-            If _winPatch > 0 Then
-                Return _winPatch
+            If _kernelMajorVersion > 0 Then
+                Return _kernelMajorVersion
             End If
 
             Try
-                Dim dir As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.System)
-                dir = My.Computer.FileSystem.CombinePath(dir, "kernel32.dll")
-                Dim inf As System.Diagnostics.FileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(dir)
-                Dim versionString As String = inf.FileVersion
+                Dim kernelPath As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.System)
+                kernelPath = My.Computer.FileSystem.CombinePath(kernelPath, "kernel32.dll")
+                Dim versionInfo As System.Diagnostics.FileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(kernelPath)
+                Dim versionString As String = versionInfo.FileVersion
                 Dim number As String = versionString.Split("."c)(0)
-                _winPatch = CInt(Val(number))
+                _kernelMajorVersion = CInt(Val(number))
             Catch ex As Exception
                 AppUtilities.LogException(ex, "GetWinPatch", "")
             End Try
-            Return _winPatch
+            Return _kernelMajorVersion
         End Get
     End Property
 
-    Private Shared _winPatch As Integer = 0
+    Private Shared _kernelMajorVersion As Integer = 0
 
     ''' <summary>
     ''' Major and minor version of kernel32.dll
     ''' </summary>
     Public Shared ReadOnly Property Version As String
         Get
-            If _winPatchName = "" Then
+            If _kernelVersion = "" Then
 
                 Try
-                    Dim dir As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.System)
-                    Dim inf As System.Diagnostics.FileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(My.Computer.FileSystem.CombinePath(dir, "kernel32.dll"))
-                    Dim versionString As String = inf.FileVersion
+                    Dim systemFolder As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.System)
+                    Dim versionInfo As System.Diagnostics.FileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(My.Computer.FileSystem.CombinePath(systemFolder, "kernel32.dll"))
+                    Dim versionString As String = versionInfo.FileVersion
                     Dim numbers As String() = versionString.Split("."c)
-                    _winPatchName = numbers(0)
+                    _kernelVersion = numbers(0)
                     If numbers.Length > 1 Then
-                        _winPatchName += "." & numbers(1)
+                        _kernelVersion += "." & numbers(1)
                     End If
                 Catch ex As Exception
                     AppUtilities.LogException(ex, "GetWinPatchName", "")
                 End Try
             End If
-            Return _winPatchName
+            Return _kernelVersion
         End Get
     End Property
 
-    Private Shared _winPatchName As String = ""
+    Private Shared _kernelVersion As String = ""
 
 #End Region
 

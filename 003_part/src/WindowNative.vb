@@ -14,7 +14,7 @@ Friend Module WindowNative
 
 	' SaveMailMessage: Schreibt die uebergebene MailMessage ueber den internen Mail-Writer in eine Datei
 
-	Public Sub SaveMailMessage(ByVal sender As MailMessage, ByVal DestinationFile As String)
+	Public Sub SaveMailMessage(ByVal message As MailMessage, ByVal DestinationFile As String)
 		Dim generator As Type = GetType(SmtpClient).Assembly.GetType("System.Net.Mail.MailMultipartEncoder")
 		Dim multipartEncoder As Object
 		Dim encoded As String = ""
@@ -26,8 +26,8 @@ Friend Module WindowNative
 			Dim internalSend As MethodInfo = GetType(MailMessage).GetMethod("Send",
 																	BindingFlags.NonPublic Or
 																	BindingFlags.Instance)
-			If IsBrowserEmulationActive Then
-				internalSend.Invoke(sender,
+			If IsWcfVersionSet Then
+				internalSend.Invoke(message,
 									BindingFlags.NonPublic Or BindingFlags.Instance,
 					Nothing,
 					New Object() {
@@ -38,7 +38,7 @@ Friend Module WindowNative
 									Nothing)
 
 			Else
-				internalSend.Invoke(sender,
+				internalSend.Invoke(message,
 									BindingFlags.NonPublic Or BindingFlags.Instance,
 					Nothing,
 					New Object() {
@@ -62,11 +62,11 @@ Friend Module WindowNative
 	End Sub
 
 
-	' IsBrowserEmulationActive: Liest den Registry-Wert einmalig und merkt sich das Ergebnis in Earlier
-	Private Earlier As Integer = 0
-	Public ReadOnly Property IsBrowserEmulationActive() As Boolean
+	' IsWcfVersionSet: Liest den Registry-Wert einmalig und merkt sich das Ergebnis in _wcfVersionState
+	Private _wcfVersionState As Integer = 0
+	Public ReadOnly Property IsWcfVersionSet() As Boolean
 		Get
-			Select Case Earlier
+			Select Case _wcfVersionState
 				Case 1
 					Return False
 				Case 2
@@ -85,10 +85,10 @@ Friend Module WindowNative
 				Call AppUtilities.LogException(ex, "Read Current_User_License_Version", "")
 			End Try
 			If WCFVers = 0 Then
-				Earlier = 1
+				_wcfVersionState = 1
 				Return False
 			Else
-				Earlier = 2
+				_wcfVersionState = 2
 				Return True
 			End If
 		End Get
@@ -108,8 +108,8 @@ Friend Module WindowNative
 
 	Private Declare Function WindowFromDC Lib "user32.dll" (ByVal hDc As Integer) As Integer
 	Private Declare Function MoveWindow Lib "user32.dll" (ByVal hWnd As Integer, ByVal x As Integer,
-							ByVal y As Integer, ByVal nWidth As Integer, ByVal nHeigth As Integer,
-							ByVal bRepain As Integer) As Integer
+							ByVal y As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer,
+							ByVal bRepaint As Integer) As Integer
 
 	Private Declare Function GetWindowRect Lib "user32.dll" (ByVal hWnd As Integer, ByRef lpRect As NativeRect) As Integer
 	Public Sub PositionToolTip(ByVal e As DrawToolTipEventArgs, ByVal Parent As Form)
@@ -124,15 +124,15 @@ Friend Module WindowNative
 
 			' check tooltip location
 			Dim fOffRight As Boolean = False
-			Dim fOffLeft As Boolean = False
+			Dim fOffBottom As Boolean = False
 			Dim iScreenNum As Integer = AppUtilities.FindScreenIndex(New AppUtilities.DpiContext(Parent))
 			If iScreenNum < 0 Then
 				Exit Sub
 			End If
 			Dim rectScreen As Rectangle = Screen.AllScreens(iScreenNum).WorkingArea
 			fOffRight = rectTooltip.Right > rectScreen.Right
-			fOffLeft = rectTooltip.Bottom > rectScreen.Bottom
-			If Not fOffRight AndAlso Not fOffLeft Then
+			fOffBottom = rectTooltip.Bottom > rectScreen.Bottom
+			If Not fOffRight AndAlso Not fOffBottom Then
 				Exit Sub
 			End If
 
@@ -146,7 +146,7 @@ Friend Module WindowNative
 				iOffX = rectScreen.Left
 			End If
 			Dim iOffY As Integer = ptLoc.Y
-			If fOffLeft Then
+			If fOffBottom Then
 				iOffY -= e.Bounds.Height
 			End If
 			If iOffY < rectScreen.Top Then
@@ -166,13 +166,13 @@ Friend Module WindowNative
 	' http://stackoverflow.com/questions/7006163/how-to-set-webbrowser-to-be-readonly
 
 	Private Declare Function EnableWindow Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal bEnable As Integer) As Integer
-	Public Sub SetWebBrowserEnabled(ByVal sender As WebBrowser, ByVal parEnabled As Boolean)
+	Public Sub SetWebBrowserEnabled(ByVal browser As WebBrowser, ByVal parEnabled As Boolean)
 		Try
 			Dim iEnabled As Integer = 0
 			If parEnabled Then
 				iEnabled = 1
 			End If
-			Call EnableWindow(sender.Handle, iEnabled)
+			Call EnableWindow(browser.Handle, iEnabled)
 		Catch ex As Exception
 			Call AppUtilities.LogException(ex, "DisableInputForComponent", "")
 		End Try
@@ -205,14 +205,14 @@ Friend Module WindowNative
 								 <MarshalAs(UnmanagedType.LPTStr)> ByVal lParam As String) As Integer
 	End Function
 
-	Public Sub SetCueBanner(ByVal sender As TextBox, ByVal text As String, ByVal reset As Boolean)
+	Public Sub SetCueBanner(ByVal textBox As TextBox, ByVal text As String, ByVal reset As Boolean)
 
 		Dim iNum As Integer = 1
 		Dim wParam As UInteger = CType(iNum, UInteger)
 		If reset Then
 			wParam = 0
 		End If
-		Call SendMessage(sender.Handle, EM_SETCUEBANNER, wParam, text)
+		Call SendMessage(textBox.Handle, EM_SETCUEBANNER, wParam, text)
 
 	End Sub
 
