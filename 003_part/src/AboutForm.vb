@@ -20,7 +20,7 @@ Partial Class AboutForm
         WebsiteLink.Text = "官方网站"
     End Sub
 
-    Private Sub CloseButton_Click(sender As Object, e As MouseEventArgs) Handles Me.MouseClick, InfoLabel.MouseClick, CloseButton.MouseClick
+    Private Sub CloseOnClick(sender As Object, e As MouseEventArgs) Handles Me.MouseClick, InfoLabel.MouseClick, CloseButton.MouseClick
         Me.Close()
     End Sub
 
@@ -34,17 +34,17 @@ Partial Class AboutForm
     End Sub
 
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
-        Dim isHandle As Boolean = False
+        Dim handled As Boolean = False
         Try
             If keyData = Keys.Escape Then
                 Me.Close()
-                isHandle = True
+                handled = True
             End If
-            isHandle = isHandle OrElse MyBase.ProcessCmdKey(msg, keyData)
+            handled = handled OrElse MyBase.ProcessCmdKey(msg, keyData)
         Catch ex As Exception
             AppUtilities.LogException(ex, "软件快捷键失效！", "")
         End Try
-        Return isHandle
+        Return handled
     End Function
 
 End Class

@@ -277,26 +277,26 @@ Partial Module AppUtilities
         Dim result As MsgBoxResult
         Using dlg As New MessageDialog(message, buttons, checkText, isChecked, String.Empty, String.Empty, String.Empty)
             dlg.ShowDialog(owner)
-            isChecked = dlg.ShowAgainChecked
+            isChecked = dlg.DontAskAgainChecked
             result = CType(dlg.DialogResult, MsgBoxResult)
         End Using
         Return result
     End Function
-    Public Function ShowMessageWithLink(ByVal owner As Form, ByVal message As String, ByVal buttons As DialogButtons, ByRef helpRequested As Boolean, ByVal linkText As String) As MsgBoxResult
+    Public Function ShowMessageWithLink(ByVal owner As Form, ByVal message As String, ByVal buttons As DialogButtons, ByRef linkClicked As Boolean, ByVal linkText As String) As MsgBoxResult
         Dim result As MsgBoxResult
         Using dlg As New MessageDialog(message, buttons, String.Empty, False, String.Empty, linkText, String.Empty)
             dlg.ShowDialog(owner)
-            helpRequested = dlg.HelpRequested
+            linkClicked = dlg.IsLinkClicked
             result = CType(dlg.DialogResult, MsgBoxResult)
         End Using
         Return result
     End Function
-    Public Function ShowMessageWithCheckAndLink(ByVal owner As Form, ByVal message As String, ByVal buttons As DialogButtons, ByVal checkText As String, ByRef isChecked As Boolean, ByVal linkText As String, ByRef helpRequested As Boolean) As MsgBoxResult
+    Public Function ShowMessageWithCheckAndLink(ByVal owner As Form, ByVal message As String, ByVal buttons As DialogButtons, ByVal checkText As String, ByRef isChecked As Boolean, ByVal linkText As String, ByRef linkClicked As Boolean) As MsgBoxResult
         Dim result As MsgBoxResult
         Using dlg As New MessageDialog(message, buttons, checkText, isChecked, String.Empty, linkText, String.Empty)
             dlg.ShowDialog(owner)
-            isChecked = dlg.ShowAgainChecked
-            helpRequested = dlg.HelpRequested
+            isChecked = dlg.DontAskAgainChecked
+            linkClicked = dlg.IsLinkClicked
             result = CType(dlg.DialogResult, MsgBoxResult)
         End Using
         Return result
@@ -305,7 +305,7 @@ Partial Module AppUtilities
         Dim result As MsgBoxResult
         Using dlg As New MessageDialog(message, buttons, checkText, isChecked, "", linkText, linkAddress)
             dlg.ShowDialog(owner)
-            isChecked = dlg.ShowAgainChecked
+            isChecked = dlg.DontAskAgainChecked
             result = CType(dlg.DialogResult, MsgBoxResult)
         End Using
         Return result

@@ -21,7 +21,7 @@ Partial Class MessageDialog
     'Не изменяйте ее в редакторе исходного кода.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.ShowAgainBox = New System.Windows.Forms.CheckBox()
+        Me.DontAskAgainBox = New System.Windows.Forms.CheckBox()
         Me.IconPicture = New System.Windows.Forms.PictureBox()
         Me.HelpLink = New System.Windows.Forms.LinkLabel()
         Me.MainLayout = New System.Windows.Forms.TableLayoutPanel()
@@ -30,30 +30,30 @@ Partial Class MessageDialog
         Me.OkButton = New System.Windows.Forms.Button()
         Me.CancelButton = New System.Windows.Forms.Button()
         Me.AbortButton = New System.Windows.Forms.Button()
-        Me.AbortIconPicture = New System.Windows.Forms.PictureBox()
-        Me.AbortLabel = New System.Windows.Forms.Label()
-        Me.HelpHintLabel = New System.Windows.Forms.Label()
-        Me.CancelLabel = New System.Windows.Forms.Label()
-        Me.OkIconPicture = New System.Windows.Forms.PictureBox()
-        Me.IconLayout = New System.Windows.Forms.TableLayoutPanel()
+        Me.WarningIconPicture = New System.Windows.Forms.PictureBox()
+        Me.InfoLabel = New System.Windows.Forms.Label()
+        Me.CaptionLabel = New System.Windows.Forms.Label()
+        Me.CaptionDetailsLabel = New System.Windows.Forms.Label()
+        Me.InfoIconPicture = New System.Windows.Forms.PictureBox()
+        Me.CaptionLayout = New System.Windows.Forms.TableLayoutPanel()
         CType(Me.IconPicture, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.MainLayout.SuspendLayout()
         Me.ButtonLayout.SuspendLayout()
-        CType(Me.AbortIconPicture, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.OkIconPicture, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.IconLayout.SuspendLayout()
+        CType(Me.WarningIconPicture, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.InfoIconPicture, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.CaptionLayout.SuspendLayout()
         Me.SuspendLayout()
         '
-        'ShowAgainBox
+        'DontAskAgainBox
         '
-        Me.ShowAgainBox.AutoSize = True
-        Me.ShowAgainBox.Location = New System.Drawing.Point(12, 16)
-        Me.ShowAgainBox.Margin = New System.Windows.Forms.Padding(12, 16, 3, 0)
-        Me.ShowAgainBox.Name = "chkDontAskAgain"
-        Me.ShowAgainBox.Size = New System.Drawing.Size(35, 18)
-        Me.ShowAgainBox.TabIndex = 1
-        Me.ShowAgainBox.Text = ""
-        Me.ShowAgainBox.UseVisualStyleBackColor = True
+        Me.DontAskAgainBox.AutoSize = True
+        Me.DontAskAgainBox.Location = New System.Drawing.Point(12, 16)
+        Me.DontAskAgainBox.Margin = New System.Windows.Forms.Padding(12, 16, 3, 0)
+        Me.DontAskAgainBox.Name = "chkDontAskAgain"
+        Me.DontAskAgainBox.Size = New System.Drawing.Size(35, 18)
+        Me.DontAskAgainBox.TabIndex = 1
+        Me.DontAskAgainBox.Text = ""
+        Me.DontAskAgainBox.UseVisualStyleBackColor = True
         '
         'IconPicture
         '
@@ -124,7 +124,7 @@ Partial Class MessageDialog
         Me.ButtonLayout.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 92.0!))
         Me.ButtonLayout.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 92.0!))
         Me.ButtonLayout.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 96.0!))
-        Me.ButtonLayout.Controls.Add(Me.ShowAgainBox, 0, 0)
+        Me.ButtonLayout.Controls.Add(Me.DontAskAgainBox, 0, 0)
         Me.ButtonLayout.Controls.Add(Me.OkButton, 1, 0)
         Me.ButtonLayout.Controls.Add(Me.CancelButton, 2, 0)
         Me.ButtonLayout.Controls.Add(Me.AbortButton, 3, 0)
@@ -170,78 +170,78 @@ Partial Class MessageDialog
         Me.AbortButton.Text = ""
         Me.AbortButton.UseVisualStyleBackColor = True
         '
-        'AbortIconPicture
+        'WarningIconPicture
         '
-        Me.AbortIconPicture.Dock = System.Windows.Forms.DockStyle.Right
-        Me.AbortIconPicture.Location = New System.Drawing.Point(3, 27)
-        Me.AbortIconPicture.Name = "pibWarning"
-        Me.AbortIconPicture.Size = New System.Drawing.Size(18, 18)
-        Me.AbortIconPicture.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
-        Me.AbortIconPicture.TabIndex = 60
-        Me.AbortIconPicture.TabStop = False
+        Me.WarningIconPicture.Dock = System.Windows.Forms.DockStyle.Right
+        Me.WarningIconPicture.Location = New System.Drawing.Point(3, 27)
+        Me.WarningIconPicture.Name = "pibWarning"
+        Me.WarningIconPicture.Size = New System.Drawing.Size(18, 18)
+        Me.WarningIconPicture.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
+        Me.WarningIconPicture.TabIndex = 60
+        Me.WarningIconPicture.TabStop = False
         '
-        'AbortLabel
+        'InfoLabel
         '
-        Me.AbortLabel.AutoSize = True
-        Me.AbortLabel.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.AbortLabel.Location = New System.Drawing.Point(27, 0)
-        Me.AbortLabel.Name = "lblInfo"
-        Me.AbortLabel.Size = New System.Drawing.Size(28, 24)
-        Me.AbortLabel.TabIndex = 0
-        Me.AbortLabel.Text = ""
-        Me.AbortLabel.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.InfoLabel.AutoSize = True
+        Me.InfoLabel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.InfoLabel.Location = New System.Drawing.Point(27, 0)
+        Me.InfoLabel.Name = "lblInfo"
+        Me.InfoLabel.Size = New System.Drawing.Size(28, 24)
+        Me.InfoLabel.TabIndex = 0
+        Me.InfoLabel.Text = ""
+        Me.InfoLabel.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'HelpHintLabel
+        'CaptionLabel
         '
-        Me.HelpHintLabel.AutoSize = True
-        Me.IconLayout.SetColumnSpan(Me.HelpHintLabel, 2)
-        Me.HelpHintLabel.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.HelpHintLabel.Location = New System.Drawing.Point(3, 48)
-        Me.HelpHintLabel.Name = "lblCaption"
-        Me.HelpHintLabel.Size = New System.Drawing.Size(52, 32)
-        Me.HelpHintLabel.TabIndex = 2
-        Me.HelpHintLabel.Text = ""
-        Me.HelpHintLabel.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.CaptionLabel.AutoSize = True
+        Me.CaptionLayout.SetColumnSpan(Me.CaptionLabel, 2)
+        Me.CaptionLabel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.CaptionLabel.Location = New System.Drawing.Point(3, 48)
+        Me.CaptionLabel.Name = "lblCaption"
+        Me.CaptionLabel.Size = New System.Drawing.Size(52, 32)
+        Me.CaptionLabel.TabIndex = 2
+        Me.CaptionLabel.Text = ""
+        Me.CaptionLabel.TextAlign = System.Drawing.ContentAlignment.BottomCenter
         '
-        'CancelLabel
+        'CaptionDetailsLabel
         '
-        Me.CancelLabel.AutoSize = True
-        Me.CancelLabel.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.CancelLabel.Location = New System.Drawing.Point(27, 24)
-        Me.CancelLabel.Name = "lblCaptionDetails"
-        Me.CancelLabel.Size = New System.Drawing.Size(28, 24)
-        Me.CancelLabel.TabIndex = 1
-        Me.CancelLabel.Text = ""
-        Me.CancelLabel.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.CaptionDetailsLabel.AutoSize = True
+        Me.CaptionDetailsLabel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.CaptionDetailsLabel.Location = New System.Drawing.Point(27, 24)
+        Me.CaptionDetailsLabel.Name = "lblCaptionDetails"
+        Me.CaptionDetailsLabel.Size = New System.Drawing.Size(28, 24)
+        Me.CaptionDetailsLabel.TabIndex = 1
+        Me.CaptionDetailsLabel.Text = ""
+        Me.CaptionDetailsLabel.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'OkIconPicture
+        'InfoIconPicture
         '
-        Me.OkIconPicture.Dock = System.Windows.Forms.DockStyle.Right
-        Me.OkIconPicture.Location = New System.Drawing.Point(3, 3)
-        Me.OkIconPicture.Name = "pib2"
-        Me.OkIconPicture.Size = New System.Drawing.Size(18, 18)
-        Me.OkIconPicture.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
-        Me.OkIconPicture.TabIndex = 64
-        Me.OkIconPicture.TabStop = False
+        Me.InfoIconPicture.Dock = System.Windows.Forms.DockStyle.Right
+        Me.InfoIconPicture.Location = New System.Drawing.Point(3, 3)
+        Me.InfoIconPicture.Name = "pib2"
+        Me.InfoIconPicture.Size = New System.Drawing.Size(18, 18)
+        Me.InfoIconPicture.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
+        Me.InfoIconPicture.TabIndex = 64
+        Me.InfoIconPicture.TabStop = False
         '
-        'IconLayout
+        'CaptionLayout
         '
-        Me.IconLayout.ColumnCount = 2
-        Me.IconLayout.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 24.0!))
-        Me.IconLayout.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.IconLayout.Controls.Add(Me.OkIconPicture, 0, 0)
-        Me.IconLayout.Controls.Add(Me.AbortIconPicture, 0, 1)
-        Me.IconLayout.Controls.Add(Me.CancelLabel, 1, 1)
-        Me.IconLayout.Controls.Add(Me.AbortLabel, 1, 0)
-        Me.IconLayout.Controls.Add(Me.HelpHintLabel, 0, 2)
-        Me.IconLayout.Location = New System.Drawing.Point(0, 0)
-        Me.IconLayout.Name = "tlsCaption"
-        Me.IconLayout.RowCount = 3
-        Me.IconLayout.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 24.0!))
-        Me.IconLayout.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 24.0!))
-        Me.IconLayout.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 32.0!))
-        Me.IconLayout.Size = New System.Drawing.Size(58, 80)
-        Me.IconLayout.TabIndex = 1
+        Me.CaptionLayout.ColumnCount = 2
+        Me.CaptionLayout.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 24.0!))
+        Me.CaptionLayout.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.CaptionLayout.Controls.Add(Me.InfoIconPicture, 0, 0)
+        Me.CaptionLayout.Controls.Add(Me.WarningIconPicture, 0, 1)
+        Me.CaptionLayout.Controls.Add(Me.CaptionDetailsLabel, 1, 1)
+        Me.CaptionLayout.Controls.Add(Me.InfoLabel, 1, 0)
+        Me.CaptionLayout.Controls.Add(Me.CaptionLabel, 0, 2)
+        Me.CaptionLayout.Location = New System.Drawing.Point(0, 0)
+        Me.CaptionLayout.Name = "tlsCaption"
+        Me.CaptionLayout.RowCount = 3
+        Me.CaptionLayout.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 24.0!))
+        Me.CaptionLayout.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 24.0!))
+        Me.CaptionLayout.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 32.0!))
+        Me.CaptionLayout.Size = New System.Drawing.Size(58, 80)
+        Me.CaptionLayout.TabIndex = 1
         '
         'MessageDialog
         '
@@ -249,7 +249,7 @@ Partial Class MessageDialog
         Me.AutoSize = True
         Me.ClientSize = New System.Drawing.Size(341, 144)
         Me.Controls.Add(Me.MainLayout)
-        Me.Controls.Add(Me.IconLayout)
+        Me.Controls.Add(Me.CaptionLayout)
         Me.DoubleBuffered = True
         Me.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
@@ -266,25 +266,25 @@ Partial Class MessageDialog
         Me.MainLayout.PerformLayout()
         Me.ButtonLayout.ResumeLayout(False)
         Me.ButtonLayout.PerformLayout()
-        CType(Me.AbortIconPicture, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.OkIconPicture, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.IconLayout.ResumeLayout(False)
-        Me.IconLayout.PerformLayout()
+        CType(Me.WarningIconPicture, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.InfoIconPicture, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.CaptionLayout.ResumeLayout(False)
+        Me.CaptionLayout.PerformLayout()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
     End Sub
-    Friend ShowAgainBox As System.Windows.Forms.CheckBox
+    Friend DontAskAgainBox As System.Windows.Forms.CheckBox
     Friend IconPicture As System.Windows.Forms.PictureBox
     Friend WithEvents HelpLink As System.Windows.Forms.LinkLabel
     Friend MainLayout As System.Windows.Forms.TableLayoutPanel
     Friend ButtonLayout As System.Windows.Forms.TableLayoutPanel
-    Friend AbortIconPicture As System.Windows.Forms.PictureBox
-    Friend AbortLabel As System.Windows.Forms.Label
-    Friend CancelLabel As System.Windows.Forms.Label
-    Friend HelpHintLabel As System.Windows.Forms.Label
-    Friend OkIconPicture As System.Windows.Forms.PictureBox
-    Friend IconLayout As System.Windows.Forms.TableLayoutPanel
+    Friend WarningIconPicture As System.Windows.Forms.PictureBox
+    Friend InfoLabel As System.Windows.Forms.Label
+    Friend CaptionDetailsLabel As System.Windows.Forms.Label
+    Friend CaptionLabel As System.Windows.Forms.Label
+    Friend InfoIconPicture As System.Windows.Forms.PictureBox
+    Friend CaptionLayout As System.Windows.Forms.TableLayoutPanel
     Friend MessageLabel As System.Windows.Forms.Label
     Friend WithEvents OkButton As System.Windows.Forms.Button
     Friend Shadows WithEvents CancelButton As System.Windows.Forms.Button

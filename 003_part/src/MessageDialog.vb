@@ -6,10 +6,10 @@ Partial Friend Class MessageDialog
     Private ReadOnly messageText As String = String.Empty
     ''' <summary>Отображаемые кнопки и значок.</summary>
     Private ReadOnly shownButtons As AppUtilities.DialogButtons
-    ''' <summary>Текст для <see cref="ShowAgainBox"/>.</summary>
-    Private ReadOnly showAgainText As String = String.Empty
-    ''' <summary>Значение для <see cref="ShowAgainBox"/>.</summary>
-    Private ReadOnly showAgainValue As Boolean = False
+    ''' <summary>Текст для <see cref="DontAskAgainBox"/>.</summary>
+    Private ReadOnly dontAskAgainText As String = String.Empty
+    ''' <summary>Значение для <see cref="DontAskAgainBox"/>.</summary>
+    Private ReadOnly dontAskAgainValue As Boolean = False
     ''' <summary>Адрес справки, открываемой по F1.</summary>
     Private ReadOnly helpAddress As String = String.Empty
     ''' <summary>Текст для <see cref="HelpLink"/>.</summary>
@@ -36,8 +36,8 @@ Partial Friend Class MessageDialog
     ''' <summary>Конструктор.</summary>
     ''' <param name="text">Текст информационного окна.</param>
     ''' <param name="buttons">Отображаемые элементы управления.</param>
-    ''' <param name="skipText">Текст для <see cref="ShowAgainBox"/>.</param>
-    ''' <param name="skipValue">Значение для <see cref="ShowAgainBox"/>.</param>
+    ''' <param name="skipText">Текст для <see cref="DontAskAgainBox"/>.</param>
+    ''' <param name="skipValue">Значение для <see cref="DontAskAgainBox"/>.</param>
     ''' <param name="helpHref">Адрес справки, открываемой по F1.</param>
     ''' <param name="linkText">Текст для <see cref="HelpLink"/>.</param>
     ''' <param name="linkHref">Текст ссылки, которую надо открыть.</param>
@@ -46,8 +46,8 @@ Partial Friend Class MessageDialog
 
         Me.messageText = text
         Me.shownButtons = buttons
-        Me.showAgainText = skipText
-        Me.showAgainValue = skipValue
+        Me.dontAskAgainText = skipText
+        Me.dontAskAgainValue = skipValue
         Me.helpAddress = helpHref
         Me.linkCaption = linkText
         Me.linkAddress = linkHref
@@ -69,9 +69,9 @@ Partial Friend Class MessageDialog
 
         MessageLabel.Text = Me.messageText
 
-        Me.ShowAgainBox.Visible = If(Me.showAgainText.Length = 0, False, True)
-        Me.ShowAgainBox.Text = Me.showAgainText
-        Me.ShowAgainBox.Checked = Me.showAgainValue
+        Me.DontAskAgainBox.Visible = If(Me.dontAskAgainText.Length = 0, False, True)
+        Me.DontAskAgainBox.Text = Me.dontAskAgainText
+        Me.DontAskAgainBox.Checked = Me.dontAskAgainValue
 
         Me.HelpLink.Text = Me.linkCaption
         Me.HelpLink.Visible = If(Me.linkCaption.Length = 0, False, True)
@@ -134,10 +134,10 @@ Partial Friend Class MessageDialog
         End Select
     End Sub
 
-    ''' <summary>Состояние флажка <see cref="ShowAgainBox"/>.</summary>
-    Public ReadOnly Property ShowAgainChecked As Boolean
+    ''' <summary>Состояние флажка <see cref="DontAskAgainBox"/>.</summary>
+    Public ReadOnly Property DontAskAgainChecked As Boolean
         Get
-            Return Me.ShowAgainBox.Checked
+            Return Me.DontAskAgainBox.Checked
         End Get
     End Property
 
@@ -149,7 +149,7 @@ Partial Friend Class MessageDialog
     End Sub
 
     ''' <summary>Содержит True, если пользователь щёлкнул по <see cref="HelpLink"/>.</summary>
-    Public Shadows ReadOnly Property HelpRequested As Boolean
+    Public ReadOnly Property IsLinkClicked As Boolean
         Get
             Return Me.linkWasClicked
         End Get

@@ -7,7 +7,7 @@ Imports System.Drawing.Printing
 Partial Friend Class PrintOptionsDialog
     Private m_oFile As PrintLayout = Nothing
 
-    Dim m_oReaderThread As MainForm = Nothing
+    Dim m_oReader As MainForm = Nothing
 
     Public Sub New(ByVal oReader As MainForm, ByVal oFile As PrintLayout)
 
@@ -16,7 +16,7 @@ Partial Friend Class PrintOptionsDialog
 
         ' Add any initialization after the InitializeComponent() call.
         m_oFile = oFile
-        m_oReaderThread = oReader
+        m_oReader = oReader
 
         For Each strPrinter As String In PrinterSettings.InstalledPrinters
             PrinterBox.Items.Add(strPrinter)

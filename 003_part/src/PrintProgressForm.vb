@@ -1,10 +1,10 @@
 Partial Friend Class PrintProgressForm
     Private WithEvents m_oFile As PrintLayout = Nothing
 
-    Dim m_oReaderThread As MainForm = Nothing
+    Dim m_oReader As MainForm = Nothing
     Dim m_fProgress As Single = 0
-    Dim m_fConfirmCancel As Boolean = False
-    Dim m_strThreadError As String = String.Empty
+    Dim m_fCancelRequested As Boolean = False
+    Dim m_strPrintError As String = String.Empty
 
     Public Sub New(ByVal oReader As MainForm, ByVal oFile As PrintLayout)
 
@@ -13,7 +13,7 @@ Partial Friend Class PrintProgressForm
 
         ' Add any initialization after the InitializeComponent() call.
         m_oFile = oFile
-        m_oReaderThread = oReader
+        m_oReader = oReader
 
     End Sub
 
@@ -42,7 +42,7 @@ Partial Friend Class PrintProgressForm
     Private Sub m_oFile_PagePrinting(ByVal sender As Object, ByVal e As PrintLayout.PagePrintEventArgs) Handles m_oFile.PagePrinting
         Try
             Dim strInfo As String = StringCodec.Format("", New String() {}) & vbCr & m_oFile.Printer.PrinterName & vbCr
-            If m_fConfirmCancel Then
+            If m_fCancelRequested Then
                 e.Cancel = True
                 strInfo += StringCodec.Format("", New String() {})
             Else
@@ -68,7 +68,7 @@ Partial Friend Class PrintProgressForm
     End Sub
 
     ' print progress
-    Private Sub ProgressBar1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PicProgress.Paint
+    Private Sub PicProgress_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PicProgress.Paint
         Try
             ' background
             Dim clr As Color = SystemColors.Window
@@ -98,7 +98,7 @@ Partial Friend Class PrintProgressForm
 
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnCancel.Click
         Try
-            m_fConfirmCancel = True
+            m_fCancelRequested = True
             BtnCancel.Enabled = False
         Catch ex As Exception
             AppUtilities.LogException(ex, "", "")
@@ -107,7 +107,7 @@ Partial Friend Class PrintProgressForm
     End Sub
 
     Private Sub PrintProgressForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        m_fConfirmCancel = False
+        m_fCancelRequested = False
         m_oFile = Nothing
     End Sub
 
@@ -123,7 +123,7 @@ Partial Friend Class PrintProgressForm
         Catch ex As Exception
 
             AppUtilities.LogException(ex, "", "")
-            m_strThreadError = ex.Message
+            m_strPrintError = ex.Message
             ' a print that fails before its first page never ends (no PrintEnded): close here so that the error reaches the user
             Me.Close()
 
@@ -132,7 +132,7 @@ Partial Friend Class PrintProgressForm
 
     Public ReadOnly Property ErrorMessage As String
         Get
-            Return m_strThreadError
+            Return m_strPrintError
         End Get
     End Property
 

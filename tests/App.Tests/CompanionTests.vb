@@ -14,7 +14,7 @@ Public Class CompanionTests
                                            Dim dialog As MessageDialog = TryCast(open, MessageDialog)
                                            If dialog IsNot Nothing AndAlso dialog.Visible Then
                                                messages.Add(dialog.MessageLabel.Text)
-                                               dialog.ShowAgainBox.Checked = tick
+                                               dialog.DontAskAgainBox.Checked = tick
                                                dialog.Close()
                                                Exit For
                                            End If
