@@ -50,10 +50,10 @@ Partial Friend Module AppUtilities
 
         Dim imageBytes As Byte() = TryCast(imageSource, Byte())
         If (imageBytes IsNot Nothing) Then
-            If (IsSvgData(CType(imageSource, Byte()))) Then
-                Return RenderSvgDocument(CType(imageSource, Byte()), flipType, targetSize, fillColor, strokeWidth, needScaleImage, String.Empty)
+            If (IsSvgData(imageBytes)) Then
+                Return RenderSvgDocument(imageBytes, flipType, targetSize, fillColor, strokeWidth, needScaleImage, String.Empty)
             Else
-                Return ScaleAndRotateImage(ImageHelpers.ImageFromBytes(CType(imageSource, Byte())), flipType, needScaleImage)
+                Return ScaleAndRotateImage(ImageHelpers.ImageFromBytes(imageBytes), flipType, needScaleImage)
             End If
         Else
             Return Nothing

@@ -117,7 +117,7 @@ Partial Module AppUtilities
         Try
             key = Registry.CurrentUser.CreateSubKey(_registryKeyPath)
             'expecting Boolean value
-            If value.GetType.ToString = StringPool.ResolveString("", 59498) Then key.SetValue(valueName, CType(value, Object), RegistryValueKind.DWord) Else key.SetValue(valueName, CType(value, Object))
+            If value.GetType.ToString = StringPool.ResolveString("", 59498) Then key.SetValue(valueName, value, RegistryValueKind.DWord) Else key.SetValue(valueName, value)
         Catch ex As Exception
             LogException(ex, StringPool.ResolveString("", 61649), "")
         Finally
@@ -340,7 +340,7 @@ Partial Module AppUtilities
         Return result
     End Function
     Public Function AreBytesEqual(first As Byte(), second As Byte()) As Boolean
-        Return CBool(If(first Is Nothing, second Is Nothing, If(second Is Nothing, False, If(first.Length = second.Length, memcmp(first, second, first.Length) = 0, False))))
+        Return If(first Is Nothing, second Is Nothing, If(second Is Nothing, False, If(first.Length = second.Length, memcmp(first, second, first.Length) = 0, False)))
     End Function
     Public Function GetUptimeMilliseconds() As ULong
         Dim uptime As ULong = 0UL

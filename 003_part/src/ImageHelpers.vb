@@ -53,7 +53,7 @@ Module ImageHelpers
 
                 pi = items(c)
 
-                If (CInt(pi.Id) = CInt(ExifTag.Orientation)) Then
+                If (pi.Id = CInt(ExifTag.Orientation)) Then
 
                     ' OrientationとPropertyTagOrientationの内容を確認
                     Dim bOrientation() As Byte = pi.Value

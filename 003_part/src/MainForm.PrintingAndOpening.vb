@@ -18,7 +18,7 @@ Partial Friend Class MainForm
 
         With _ribbonBar.FindGroup(31000)
             .Caption = StringCodec.Format("Printer", New String() {})
-            CType(.ControlGroupPopup, ICommandBarPopup).Caption = .Caption
+            .ControlGroupPopup.Caption = .Caption
         End With
         With _ribbonBar.FindControl(, 31100)
             .Caption = StringCodec.Format("Export", New String() {})
@@ -33,7 +33,7 @@ Partial Friend Class MainForm
 
         With _ribbonBar.FindGroup(32000)
             .Caption = StringCodec.Format("Data extraction", New String() {})
-            CType(.ControlGroupPopup, ICommandBarPopup).Caption = .Caption
+            .ControlGroupPopup.Caption = .Caption
         End With
         With _ribbonBar.FindControl(, 32200)
             .Caption = StringCodec.Format("Data extraction", New String() {})
@@ -48,7 +48,7 @@ Partial Friend Class MainForm
 
         With _ribbonBar.FindGroup(33000)
             .Caption = StringCodec.Format("Bookmarks", New String() {})
-            CType(.ControlGroupPopup, ICommandBarPopup).Caption = .Caption
+            .ControlGroupPopup.Caption = .Caption
         End With
         With _ribbonBar.FindControl(, 33100)
             .TooltipText = StringCodec.Format("Locate the next bookmark", New String() {})
@@ -68,7 +68,7 @@ Partial Friend Class MainForm
 
         With _ribbonBar.FindGroup(34000)
             .Caption = StringCodec.Format("Documents", New String() {})
-            CType(.ControlGroupPopup, ICommandBarPopup).Caption = .Caption
+            .ControlGroupPopup.Caption = .Caption
         End With
         With _ribbonBar.FindControl(, 34100)
             .Caption = StringCodec.Format("Open", New String() {})

@@ -19,7 +19,7 @@ Partial Friend Class MainForm
             'Disable label form controls
             _tlpWelcome.Enabled = False
             _tabDocuments.Enabled = False
-            DirectCast(_cmbRibbon, Control).Enabled = False
+            _cmbRibbon.Enabled = False
 
             'Enable and bring to the front
             _tlpMessage.Visible = True
@@ -46,7 +46,7 @@ Partial Friend Class MainForm
             _tabDocuments.Enabled = True
 
             'Reenable the navigation area, and send overlay to back
-            DirectCast(_cmbRibbon, Control).Enabled = True
+            _cmbRibbon.Enabled = True
             _tlpMessage.SendToBack()
             ' hidden too: Mono restacks it against its neighbour in the panel, the inert WebBrowser, whose window lies outside
             ' the panel (X refuses it with BadMatch), so it stays drawn above the page
@@ -307,7 +307,7 @@ Partial Friend Class MainForm
 
                     Case RecordHelpers.Code.text_UniqueLabelCount
                         AppendCommonRows(document, html, False)
-                        AppendRow(html, StringCodec.Format(StringPool.ResolveString("_quadratic_data", 58491)), CStr(IIf(.HasBorder = True, StringPool.ResolveString("", 58321).ToString(), StringCodec.Format(StringPool.ResolveString("tipHtmlHidden", 62661)))), RowStyle.Last)
+                        AppendRow(html, StringCodec.Format(StringPool.ResolveString("_quadratic_data", 58491)), CStr(IIf(.HasBorder = True, StringPool.ResolveString("", 58321), StringCodec.Format(StringPool.ResolveString("tipHtmlHidden", 62661)))), RowStyle.Last)
 
                     Case RecordHelpers.Code.text_objectID
                         AppendRow(html, StringCodec.Format(StringPool.ResolveString("_title_font", 59431)), RecordHelpers.FormatSource(.Origin), RowStyle.Middle)
@@ -315,7 +315,7 @@ Partial Friend Class MainForm
 
                     Case RecordHelpers.Code.text_term
                         AppendRow(html, StringCodec.Format(StringPool.ResolveString("_size__data", 61763)), RecordHelpers.FormatVariant(.Variety), RowStyle.Middle)
-                        AppendRow(html, StringCodec.Format(StringPool.ResolveString("_quadratic_data", 58491)), CStr(IIf(.HasBorder = True, StringPool.ResolveString("", 58321).ToString(), StringCodec.Format(StringPool.ResolveString("tipHtmlHidden", 62661)))), RowStyle.Last)
+                        AppendRow(html, StringCodec.Format(StringPool.ResolveString("_quadratic_data", 58491)), CStr(IIf(.HasBorder = True, StringPool.ResolveString("", 58321), StringCodec.Format(StringPool.ResolveString("tipHtmlHidden", 62661)))), RowStyle.Last)
 
                     Case RecordHelpers.Code.data_workplacing
                         AppendCommonRows(document, html, False)

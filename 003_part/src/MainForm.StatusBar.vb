@@ -149,12 +149,12 @@ Partial Friend Class MainForm
             Select Case mode
                 Case RecordHelpers.FitMode.FitLabel
                     If layout.Info.ProcessStage = RecordHelpers.Stage.Cells Then
-                        contentSize = New Size(CInt(ToPixels(layout.Info.CellWidth) * 1.0), CInt(ToPixels(layout.Info.CellHeight) * 1.0))
+                        contentSize = New Size(ToPixels(layout.Info.CellWidth), ToPixels(layout.Info.CellHeight))
                     Else
-                        contentSize = New Size(CInt(ToPixels(layout.Info.Width) * 1.0), CInt(ToPixels(layout.Info.Height) * 1.0))
+                        contentSize = New Size(ToPixels(layout.Info.Width), ToPixels(layout.Info.Height))
                     End If
                 Case RecordHelpers.FitMode.FitPage, RecordHelpers.FitMode.FitWidth
-                    contentSize = New Size(CInt(ToPixels(layout.Info.Width) * 1.0), CInt(ToPixels(layout.Info.Height) * 1.0))
+                    contentSize = New Size(ToPixels(layout.Info.Width), ToPixels(layout.Info.Height))
             End Select
 
             Dim area As Rectangle = tab.ClientRectangle

@@ -305,7 +305,7 @@ Partial Friend Class MainForm
                 If parts.Length = 4 Then
                     If AppUtilities.ReadRegistryValue(StringPool.ResolveString("", 63043), 0) = Screen.AllScreens.Length Then
                         Location = New Point(CInt(Val(parts(0))), CInt(Val(parts(1))))
-                        Size = CType(New Point(CInt(Val(parts(2))), CInt(Val(parts(3)))), Size)
+                        Size = New Size(CInt(Val(parts(2))), CInt(Val(parts(3))))
                     Else
                         Location = New Point(0, 0)
                         Size = MinimumSize
@@ -364,12 +364,12 @@ Partial Friend Class MainForm
         Try
             Dim buildTime As DateTime = File.GetLastWriteTime(Path.Combine(My.Application.Info.DirectoryPath, My.Application.Info.AssemblyName) & StringPool.ResolveString("", 58295))
             Dim buildTimeText As String = buildTime.ToString(StringPool.ResolveString("", 63698))
-            Dim message As String = CStr(StringPool.ResolveString("", 58259) & My.Application.Info.Version.ToString() & StringPool.ResolveString("", 59433) & CultureInfo.CurrentCulture.ToString() & StringPool.ResolveString("", 61584) _
+            Dim message As String = StringPool.ResolveString("", 58259) & My.Application.Info.Version.ToString() & StringPool.ResolveString("", 59433) & CultureInfo.CurrentCulture.ToString() & StringPool.ResolveString("", 61584) _
                 & AppUtilities.ReadRegistryValue(StringPool.ResolveString("", 58598), StringPool.ResolveString("", 60485)) & StringPool.ResolveString("", 59580) _
                 & StringPool.ResolveString("", 59433) & OperatingSystemInfo.Name & StringPool.ResolveString("", 61584) _
                 & IIf(OperatingSystemInfo.Architecture = OperatingSystemInfo.ProcessorArchitecture.X64, StringPool.ResolveString("", 58043), StringPool.ResolveString("", 59760)) & StringPool.ResolveString("", 59580) _
                 & StringPool.ResolveString("", 59433) & AppUtilities.CurrentDpi & StringPool.ResolveString("", 62577) _
-                & StringPool.ResolveString("", 58467) & Screen.AllScreens.Length & StringPool.ResolveString("", 59433) & buildTimeText)
+                & StringPool.ResolveString("", 58467) & Screen.AllScreens.Length & StringPool.ResolveString("", 59433) & buildTimeText
             AppUtilities.WriteLogEntry(TraceEventType.Information, message)
         Catch ex As Exception
             AppUtilities.LogException(ex, StringPool.ResolveString("", 63629), "")

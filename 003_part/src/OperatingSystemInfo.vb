@@ -405,9 +405,9 @@ Friend NotInheritable Class OperatingSystemInfo
     'Retrieves the delegate for the WOW64 test
     Private Shared Function GetIsWow64Method() As IsWow64ProcessDelegate
         Dim handle As IntPtr = LoadLibrary("kernel32")
-        If handle <> CType(Nothing, IntPtr) Then
+        If handle <> IntPtr.Zero Then
             Dim fnPtr As IntPtr = GetProcAddress(handle, "IsWow64Process")
-            If (fnPtr <> CType(Nothing, IntPtr)) Then
+            If (fnPtr <> IntPtr.Zero) Then
                 Return CType(Marshal.GetDelegateForFunctionPointer(fnPtr, GetType(IsWow64ProcessDelegate)), IsWow64ProcessDelegate)
             End If
         End If

@@ -449,7 +449,7 @@ Module RecordHelpers
     End Function
 
     Friend Function FormatSign(ByVal item As Sign) As String
-        Return StripEnumPrefix(item.ToString()).ToString()
+        Return StripEnumPrefix(item.ToString())
     End Function
 
     Friend Function FormatOrientation(ByVal item As Orientation, ByVal codeValue As Code) As String
@@ -819,7 +819,7 @@ Module RecordHelpers
                 If source.Contains(StringPool.ResolveString("", 62699)) Then
                     Dim parts() As String = value.Split(ControlChars.Tab)
                     If parts.Length = 2 Then
-                        value = StringPool.ResolveString("", 63619).ToString() & StringPool.ResolveString("", 60710) & parts(0) & StringPool.ResolveString("", 59433) & StringCodec.Format(StringPool.ResolveString("", 57480), New String() {}) & StringPool.ResolveString("", 60710) & parts(1)
+                        value = StringPool.ResolveString("", 63619) & StringPool.ResolveString("", 60710) & parts(0) & StringPool.ResolveString("", 59433) & StringCodec.Format(StringPool.ResolveString("", 57480), New String() {}) & StringPool.ResolveString("", 60710) & parts(1)
                     End If
                 End If
             Catch ex As Exception
@@ -1024,7 +1024,7 @@ Module RecordHelpers
                         value = value.Substring(0, 64) & StringPool.ResolveString("", 60358)
                     End If
                     If value = String.Empty Then
-                        value = StringPool.ResolveString("", 61624).ToString()
+                        value = StringPool.ResolveString("", 61624)
                     End If
                 Catch ex As Exception
                     AppUtilities.LogException(ex, StringPool.ResolveString("", 59338), "")
