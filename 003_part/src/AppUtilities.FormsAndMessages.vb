@@ -196,7 +196,7 @@ Partial Module AppUtilities
             Dim nullIndex As Integer = Parameter.IndexOf(vbNullChar)
             If nullIndex >= 0 Then Parameter = Parameter.Substring(0, nullIndex)
             Dim regPath As String = String.Empty
-            If OperatingSystemInfo.Edition > 7 Then
+            If OperatingSystemInfo.Edition > OperatingSystemInfo.OsEdition.WindowsMe Then
                 regPath = ""
             Else
                 regPath = ""

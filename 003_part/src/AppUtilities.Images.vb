@@ -106,7 +106,7 @@ Partial Friend Module AppUtilities
             ImageBitmap = ImageSVG.Draw(w, h)
         End Using
         imageData = Nothing
-        If flipType > 0 Then
+        If flipType <> RotateFlipType.RotateNoneFlipNone Then
             ImageBitmap.RotateFlip(flipType)
         End If
 
@@ -276,7 +276,7 @@ Partial Friend Module AppUtilities
 
     Private Function ScaleAndRotateImage(source As Image, flipType As RotateFlipType, needScaleImage As Boolean) As Image
         If source Is Nothing Then Return Nothing
-        If flipType > 0 Then
+        If flipType <> RotateFlipType.RotateNoneFlipNone Then
             'RotateFlip image
             source.RotateFlip(flipType)
         End If
@@ -483,7 +483,7 @@ Partial Friend Module AppUtilities
         Dim dc As IntPtr = CreateCompatibleDC(hdc)
         Dim bmp As IntPtr = CreateCompatibleBitmap(hdc, width, height)
         Dim old As IntPtr = SelectObject(dc, bmp)
-        BitBlt(dc, 0, 0, width, height, hdc, 0, 0, &HCC0020)
+        BitBlt(dc, 0, 0, width, height, hdc, 0, 0, CopyPixelOperation.SourceCopy)
         SelectObject(dc, old)
         DeleteDC(dc)
         ReleaseDC(hWnd, hdc)

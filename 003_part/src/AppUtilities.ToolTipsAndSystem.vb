@@ -244,7 +244,7 @@ Partial Module AppUtilities
         bounds = context.Bounds
         pt = bounds.Location
         Dim y As Integer = pt.Y
-        If context.WindowState <> 0 Then
+        If context.WindowState <> FormWindowState.Normal Then
             x += 10
             y += 10
         End If
@@ -377,7 +377,7 @@ Partial Module AppUtilities
                 dpi = g.DpiX
             End Using
 
-            If OperatingSystemInfo.Edition >= 20 Then
+            If OperatingSystemInfo.Edition >= OperatingSystemInfo.OsEdition.Windows81 Then
                 Dim screenIndex As Integer = FindScreenIndex(context)
                 If screenIndex >= 0 Then
                     Dim location As Point = Screen.AllScreens(screenIndex).Bounds.Location

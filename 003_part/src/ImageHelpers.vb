@@ -624,7 +624,7 @@ Module ImageHelpers
     End Function
 
     Public Function ScaleForVersion(v As Integer, b As Boolean) As Integer
-        If b AndAlso (CInt(OperatingSystemInfo.Edition) < 20) Then
+        If b AndAlso (OperatingSystemInfo.Edition < OperatingSystemInfo.OsEdition.Windows81) Then
             Return v
         Else
             Return CInt(AppUtilities.ScaleToCurrentDpi(v))

@@ -24,7 +24,7 @@ Partial Friend Class MainForm
             If document IsNot Nothing AndAlso document.Info.SVGDataLoaded AndAlso document._extraData IsNot Nothing AndAlso document._extraData.Length > 0 Then
                 If CInt(document.CompanionWindowHandle) <> 0 AndAlso IsWindow(CInt(document.CompanionWindowHandle)) Then
                     'Already opened, bring in focus
-                    ShowWindow(CInt(document.CompanionWindowHandle), 9)
+                    ShowWindow(CInt(document.CompanionWindowHandle), SwRestore)
                     SetForegroundWindow(CInt(document.CompanionWindowHandle))
                     Exit Sub
                 Else

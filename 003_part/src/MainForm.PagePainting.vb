@@ -104,7 +104,7 @@ Partial Friend Class MainForm
                     With _layoutCache
                         Dim hdc As IntPtr = e.Graphics.GetHdc
                         If CInt(hdc) <> 0 Then
-                            Dim bitmapHandle As Integer = GetCurrentObject(CInt(hdc), 7)
+                            Dim bitmapHandle As Integer = GetCurrentObject(CInt(hdc), ObjBitmap)
                             If bitmapHandle <> 0 Then
                                 .Image = Image.FromHbitmap(bitmapHandle)
                                 .ClientSize = page.ClientRectangle.Size
@@ -216,9 +216,9 @@ Partial Friend Class MainForm
                 _lnkWelcomeBottom.ForeColor = Color.White
                 _lnkWelcomeBottom.LinkColor = Color.White
                 _lnkWelcomeBottom.ActiveLinkColor = RecordHelpers.BrushPalette.Mist.Color
-                _lnkWelcomeBottom.Font = New Font(_lnkWelcomeBottom.Font.FontFamily, ImageHelpers.ScaleAndRound(9), FontStyle.Italic)
-                _lblWelcomeBottomDesc.Font = New Font(_lnkWelcomeBottom.Font.FontFamily, ImageHelpers.ScaleAndRound(9))
-                _lblWelcomeBottomInfo.Font = New Font(_lnkWelcomeBottom.Font.FontFamily, ImageHelpers.ScaleAndRound(9))
+                _lnkWelcomeBottom.Font = New Font(_lnkWelcomeBottom.Font.FontFamily, ImageHelpers.ScaleAndRound(WelcomeFontSize), FontStyle.Italic)
+                _lblWelcomeBottomDesc.Font = New Font(_lnkWelcomeBottom.Font.FontFamily, ImageHelpers.ScaleAndRound(WelcomeFontSize))
+                _lblWelcomeBottomInfo.Font = New Font(_lnkWelcomeBottom.Font.FontFamily, ImageHelpers.ScaleAndRound(WelcomeFontSize))
                 Dim files As New List(Of String)
                 For i As Integer = 0 To 15
                     Dim filePath As String = AppUtilities.ReadRegistryValue(StringPool.ResolveString("", 58996) & i, String.Empty)

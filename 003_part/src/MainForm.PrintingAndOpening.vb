@@ -157,10 +157,7 @@ Partial Friend Class MainForm
         Dim devMode As IntPtr = printerSettings.GetHdevmode(printerSettings.DefaultPageSettings)
         Dim lockedDevMode As IntPtr = GlobalLock(devMode)
         Dim newDevMode As IntPtr = Marshal.AllocHGlobal(DocumentPropertiesW(parentHandle, IntPtr.Zero, printerSettings.PrinterName, IntPtr.Zero, lockedDevMode, 0))
-        Const DM_IN_BUFFER As Integer = 8
-        Const DM_IN_PROMPT As Integer = 4
-        Const DM_OUT_BUFFER As Integer = 2
-        Dim result As Integer = DocumentPropertiesW(parentHandle, IntPtr.Zero, printerSettings.PrinterName, newDevMode, lockedDevMode, DM_IN_BUFFER Or DM_IN_PROMPT Or DM_OUT_BUFFER)
+        Dim result As Integer = DocumentPropertiesW(parentHandle, IntPtr.Zero, printerSettings.PrinterName, newDevMode, lockedDevMode, DmInBuffer Or DmInPrompt Or DmOutBuffer)
         If (result = 1) Then
             ShowPrinterPropertiesDialog = True
             printerSettings.SetHdevmode(newDevMode)
@@ -177,7 +174,7 @@ Partial Friend Class MainForm
 
         With printDialog
             .lStructSize = nsize
-            .Flags = 64
+            .Flags = PdPrintSetup
             .DevMode = printerSettings.GetHdevmode
             .DevNames = printerSettings.GetHdevnames
             .hwndOwner = Me.Handle

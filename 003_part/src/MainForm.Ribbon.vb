@@ -77,8 +77,8 @@ Partial Class MainForm
         Try
             With icons
                 .RemoveAll()
-                Dim IconSize32 As Size = New Size(ImageHelpers.ScaleAndRound(32), ImageHelpers.ScaleAndRound(32))
-                Dim IconSize16 As Size = New Size(ImageHelpers.ScaleAndRound(16), ImageHelpers.ScaleAndRound(16))
+                Dim IconSize32 As Size = New Size(ImageHelpers.ScaleAndRound(IconSizeLarge), ImageHelpers.ScaleAndRound(IconSizeLarge))
+                Dim IconSize16 As Size = New Size(ImageHelpers.ScaleAndRound(IconSizeSmall), ImageHelpers.ScaleAndRound(IconSizeSmall))
                 Dim IconSize17 As Size = New Size(ImageHelpers.ScaleAndRound(17), ImageHelpers.ScaleAndRound(17))
 
                 .AddBitmap(ToPictureHandle(My.Resources.BinaryResource11, IconSize32), 31200, XTPImageState.xtpImageNormal, True)

@@ -224,13 +224,13 @@ Partial Friend Class MainForm
 
             If stepValue <> 0 Then
                 If stepValue < 0 Then
-                    If percent + stepValue < 25 Then
-                        percent = 25
+                    If percent + stepValue < ZoomMinimumPercent Then
+                        percent = ZoomMinimumPercent
                     Else
                         percent += stepValue
                     End If
-                ElseIf percent + stepValue > 1600 Then
-                    percent = 1600
+                ElseIf percent + stepValue > ZoomMaximumPercent Then
+                    percent = ZoomMaximumPercent
                 Else
                     percent += stepValue
                 End If

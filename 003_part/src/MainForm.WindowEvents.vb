@@ -26,13 +26,13 @@ Partial Friend Class MainForm
             Select Case m.Msg
                 Case &H2E0 ' WM_DPICHANGED
                     If _isInitialized Then
-                        If OperatingSystemInfo.Edition >= 20 Then
+                        If OperatingSystemInfo.Edition >= OperatingSystemInfo.OsEdition.Windows81 Then
                             Dim rect As NativeRect = CType(Marshal.PtrToStructure(m.LParam, GetType(NativeRect)), NativeRect)
                             Dim newContext As New AppUtilities.DpiContext(Me)
                             Me.Bounds = New Rectangle(rect.Left, rect.Top, rect.Right - rect.Left, rect.Bottom - rect.Top)
                         End If
                     End If
-                    If _isInitialized AndAlso OperatingSystemInfo.Edition >= 20 Then
+                    If _isInitialized AndAlso OperatingSystemInfo.Edition >= OperatingSystemInfo.OsEdition.Windows81 Then
                         Dim dpiContext As New AppUtilities.DpiContext(Me)
                         Dim screenIndex As Integer = AppUtilities.FindScreenIndex(dpiContext)
                         If screenIndex >= 0 AndAlso screenIndex <> _screenIndex Then
@@ -63,7 +63,7 @@ Partial Friend Class MainForm
                 If screenIndex >= 0 Then
                     If screenIndex <> _screenIndex Then
                         _screenIndex = screenIndex
-                        If _isInitialized AndAlso OperatingSystemInfo.Edition >= 20 Then
+                        If _isInitialized AndAlso OperatingSystemInfo.Edition >= OperatingSystemInfo.OsEdition.Windows81 Then
                             Dim dpiContext As New AppUtilities.DpiContext(Me)
                             If AppUtilities.GetDpi(dpiContext) <> _dpi Then
                                 AppUtilities.CurrentDpiContext = dpiContext
@@ -262,7 +262,7 @@ Partial Friend Class MainForm
 
             'initialisieren eines einzelnen RibbonBar Objekts
             Me._cmbRibbon.DeleteAll()
-            Me._cmbRibbon.ScaleMode = CType(1, XTPScaleMode)
+            Me._cmbRibbon.ScaleMode = XTPScaleMode.xtpScalePixel
             Me._ribbonBar = Me._cmbRibbon.AddRibbonBar(StringPool.ResolveString("", 62677))
             Me._ribbonBar.EnableDocking(XTPToolBarFlags.xtpFlagStretched)
             Me._ribbonBar.AllowQuickAccessCustomization = False
@@ -273,14 +273,14 @@ Partial Friend Class MainForm
             Me._ribbonBar.Customizable = False
             Me._ribbonBar.MinimumVisibleWidth = 0
             Me._ribbonBar.TabPaintManager.ClearTypeTextQuality = True
-            Me._ribbonBar.TabPaintManager.Appearance = CType(14, XTPTabAppearanceStyle)
+            Me._ribbonBar.TabPaintManager.Appearance = XTPTabAppearanceStyle.xtpTabThemeOffice2013
             Me._cmbRibbon.Options.SetDPIScallingOptions(True, True)
 
-            Me._cmbRibbon.Options.KeyboardCuesShow = CType(1, XTPKeyboardCuesShow)
-            Me._cmbRibbon.Options.KeyboardCuesUse = CType(2, XTPKeyboardCuesUse)
+            Me._cmbRibbon.Options.KeyboardCuesShow = XTPKeyboardCuesShow.xtpKeyboardCuesShowAlways
+            Me._cmbRibbon.Options.KeyboardCuesUse = XTPKeyboardCuesUse.xtpKeyboardCuesUseAll
             Me._cmbRibbon.Options.ShowExpandButtonAlways = False
-            Me._cmbRibbon.Options.SetIconSize(True, ImageHelpers.ScaleForVersion(32, True), ImageHelpers.ScaleForVersion(32, True))
-            Me._cmbRibbon.Options.SetIconSize(False, ImageHelpers.ScaleForVersion(16, True), ImageHelpers.ScaleForVersion(16, True))
+            Me._cmbRibbon.Options.SetIconSize(True, ImageHelpers.ScaleForVersion(IconSizeLarge, True), ImageHelpers.ScaleForVersion(IconSizeLarge, True))
+            Me._cmbRibbon.Options.SetIconSize(False, ImageHelpers.ScaleForVersion(IconSizeSmall, True), ImageHelpers.ScaleForVersion(IconSizeSmall, True))
             Me._cmbRibbon.PaintManager.AutoResizeIcons = True
             LoadIcons(Me._cmbRibbon.Icons)
             BuildRibbon()
@@ -292,7 +292,7 @@ Partial Friend Class MainForm
             Me._cmbRibbon.AllowFrameTransparency(True)
             Me._cmbRibbon.SetAllCaps(False)
             Me._cmbRibbon.StatusBar.SetAllCaps(True)
-            Me._cmbRibbon.VisualTheme = CType(12, XTPVisualTheme)
+            Me._cmbRibbon.VisualTheme = XTPVisualTheme.xtpThemeOffice2013
             Me._ribbonBar.EnableFrameTheme()
             'höhe des Menübandes
             Me._ribbonBar.GroupsHeight = ImageHelpers.ScaleAndRound(100)
