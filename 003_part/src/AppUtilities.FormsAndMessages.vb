@@ -249,12 +249,10 @@ Partial Module AppUtilities
         Dim Result As String = String.Empty
 
         Try
-            Dim rkeys As RegistryKey = localMachine.OpenSubKey(root)
-
-            Dim rGotKey As RegistryKey = rkeys
-            If (rGotKey IsNot Nothing) Then
-                Result = CStr(rGotKey.GetValue(valueName))
-                rGotKey.Close()
+            Dim key As RegistryKey = localMachine.OpenSubKey(root)
+            If (key IsNot Nothing) Then
+                Result = CStr(key.GetValue(valueName))
+                key.Close()
             End If
         Catch
         End Try

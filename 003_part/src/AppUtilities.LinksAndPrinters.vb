@@ -192,9 +192,7 @@ Partial Module AppUtilities
 
             pHdevmode = GlobalLock(hHdevmode)
 
-            Dim x As Object = Marshal.PtrToStructure(pHdevmode, GetType(DeviceModeHeader))
-
-            Dim dm As DeviceModeHeader = CType(x, DeviceModeHeader)
+            Dim dm As DeviceModeHeader = CType(Marshal.PtrToStructure(pHdevmode, GetType(DeviceModeHeader)), DeviceModeHeader)
 
             Dim sizeDevmode As Int16 = dm.Size + dm.DriverExtra
 
@@ -229,9 +227,7 @@ Partial Module AppUtilities
 
                 Marshal.Copy(data, 0, devModeHandle, data.Length)
 
-                Dim x As Object = Marshal.PtrToStructure(devModeHandle, GetType(DeviceModeHeader))
-
-                devMode = CType(x, DeviceModeHeader)
+                devMode = CType(Marshal.PtrToStructure(devModeHandle, GetType(DeviceModeHeader)), DeviceModeHeader)
                 settings.PrinterName = devMode.DeviceName
 
                 settings.SetHdevmode(devModeHandle)

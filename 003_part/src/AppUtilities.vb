@@ -94,8 +94,7 @@ Partial Module AppUtilities
             If localMachine = True Then
                 key = Registry.LocalMachine.OpenSubKey(_registryKeyPath)
             Else
-                Dim userKey As RegistryKey = Registry.CurrentUser.OpenSubKey(_registryKeyPath)
-                key = userKey
+                key = Registry.CurrentUser.OpenSubKey(_registryKeyPath)
             End If
 
             If key IsNot Nothing Then result = key.GetValue(valueName, defaultValue, RegistryValueOptions.DoNotExpandEnvironmentNames)

@@ -22,8 +22,7 @@ Partial Friend Class ExportDialog
     End Sub
 
     Private Sub Form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim fRes As Single = 96
-        AppUtilities.ScaleForm(Me, fRes)
+        AppUtilities.ScaleForm(Me, 96.0F)
         CenterToParent()
 
         Me.Text = StringCodec.Format("Export", New String() {})

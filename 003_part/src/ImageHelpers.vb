@@ -486,9 +486,7 @@ Module ImageHelpers
     ''' <param name="d">圆角半径</param>
     ''' <returns>圆角图片</returns>
     Function RoundCorners(picture As Image, radius As Single) As Image
-        Dim nm As Image = picture
-        Do While (nm IsNot Nothing)
-            Dim rnm As Image = Nothing
+        Do While (picture IsNot Nothing)
             radius *= 2
             Dim rounded As Bitmap = New Bitmap(picture.Width, picture.Height)
             Using canvas As Graphics = Graphics.FromImage(rounded)
@@ -502,9 +500,8 @@ Module ImageHelpers
                     outline.AddArc(0, rounded.Height - radius, radius, radius, 90, 90)
                     canvas.FillPath(fillBrush, outline)
                 End Using
-                rnm = rounded
             End Using
-            Return rnm
+            Return rounded
         Loop
         Return Nothing
     End Function

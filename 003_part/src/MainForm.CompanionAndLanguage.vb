@@ -116,12 +116,7 @@ Partial Friend Class MainForm
 
             If filedata Is Nothing OrElse filedata.Length = 0 Then Exit Sub
 
-            Dim tpointer As IntPtr
-            Dim newhandler As Integer
-
-            newhandler = BitConverter.ToInt32(filedata, 0)
-            tpointer = New IntPtr(newhandler)
-            document.CompanionWindowHandle = tpointer
+            document.CompanionWindowHandle = New IntPtr(BitConverter.ToInt32(filedata, 0))
 
         Catch exa As Exception
             AppUtilities.LogException(exa, StringPool.ResolveString("", 60917), "")
@@ -155,13 +150,9 @@ Partial Friend Class MainForm
 
     Private Sub UpdateCommandStates()
         Try
-            Dim rribbonBookMode As CommandBarControl = _ribbonBar.FindControl(Nothing, 31400, Nothing, Nothing)
-            Dim rribbonBookModeEnable As Boolean = _documents.Count <> 0
-            rribbonBookMode.Enabled = rribbonBookModeEnable
+            _ribbonBar.FindControl(Nothing, 31400, Nothing, Nothing).Enabled = _documents.Count <> 0
 
-            Dim rribbonBookModeUnlock As CommandBarControl = _ribbonBar.FindControl(Nothing, 32200, Nothing, Nothing)
-            Dim rribbonBookModeUnlockEnable As Boolean = _documents.Count <> 0
-            rribbonBookModeUnlock.Enabled = rribbonBookModeUnlockEnable
+            _ribbonBar.FindControl(Nothing, 32200, Nothing, Nothing).Enabled = _documents.Count <> 0
 
             _ribbonBar.FindControl(Nothing, 32201, Nothing, Nothing).Enabled = _documents.Count <> 0
             _ribbonBar.FindControl(Nothing, 32202, Nothing, Nothing).Enabled = _documents.Count <> 0

@@ -52,12 +52,10 @@ Partial Friend Class MainForm
     End Sub
 
     Private Sub OnSidebarNavigating(sender As Object, e As WebBrowserNavigatingEventArgs) Handles _wbSidebar.Navigating
-        Dim eUrl As Boolean = True
-
         Try
             Dim url As String = e.Url.ToString.ToLower
 
-            If eUrl = url.Contains("eldano.example") Then
+            If url.Contains("eldano.example") Then
                 ToggleSidebar()
                 e.Cancel = True
             End If

@@ -170,10 +170,9 @@ Partial Friend Class MainForm
 
     Private Function ShowPrintSetupDialog(ByVal printerSettings As System.Drawing.Printing.PrinterSettings) As Boolean
         Dim printDialog As New PrintDialogData
-        Dim nsize As Integer = Marshal.SizeOf(GetType(PrintDialogData))
 
         With printDialog
-            .lStructSize = nsize
+            .lStructSize = Marshal.SizeOf(GetType(PrintDialogData))
             .Flags = PdPrintSetup
             .DevMode = printerSettings.GetHdevmode
             .DevNames = printerSettings.GetHdevnames

@@ -18,11 +18,9 @@ Partial Friend Class MainForm
 
         Try
 
-            Dim defaultCursor As Cursor = Cursors.Default
-            Dim newCursor As Cursor = defaultCursor
+            Dim newCursor As Cursor = Cursors.Default
 
-            Dim hitEntry As PrintLayout = FindEntryAt(e.Location)
-            Dim hoveredEntry As PrintLayout = hitEntry
+            Dim hoveredEntry As PrintLayout = FindEntryAt(e.Location)
             If hoveredEntry IsNot Nothing Then
                 _closeTargetPath = hoveredEntry.FilePath
                 newCursor = Cursors.Hand
@@ -52,8 +50,7 @@ Partial Friend Class MainForm
     Private Sub ResetHoverCursor(sender As Object, e As EventArgs) Handles _tabDocuments.MouseLeave
 
         Try
-            Dim defaultCursor As Cursor = Cursors.Default
-            Me._tabDocuments.Cursor = defaultCursor
+            Me._tabDocuments.Cursor = Cursors.Default
             Me._closeTargetPath = String.Empty
             If Me._highlightedClosePath <> String.Empty Then
                 Me._highlightedClosePath = String.Empty
@@ -80,10 +77,9 @@ Partial Friend Class MainForm
 
         Try
 
-            Dim documents As Dictionary(Of String, PrintLayout) = Me._documents
-            If documents.Count = 0 Then Return Nothing
+            If Me._documents.Count = 0 Then Return Nothing
 
-            For Each pair As KeyValuePair(Of String, PrintLayout) In documents
+            For Each pair As KeyValuePair(Of String, PrintLayout) In Me._documents
                 If (Not pair.Value.CloseIconBounds.IsEmpty) Then
                     If (pair.Value.CloseIconBounds.Contains(location)) Then
                         foundEntry = pair.Value
@@ -128,20 +124,19 @@ Partial Friend Class MainForm
     Private Sub CloseTabs(onlySelected As Boolean)
 
         Try
-            Dim documents As Dictionary(Of String, PrintLayout) = Me._documents
-            If documents.Count = 0 Then Return
+            If Me._documents.Count = 0 Then Return
             If onlySelected Then
                 Dim selectedPage As TabPage = Me._tabDocuments.SelectedTab
                 If selectedPage Is Nothing Then Return
                 Dim key As String = CStr(selectedPage.Tag)
                 If key = String.Empty Then Return
-                If Not documents.ContainsKey(key) Then Return
-                Dim entry As PrintLayout = documents.Item(key)
+                If Not Me._documents.ContainsKey(key) Then Return
+                Dim entry As PrintLayout = Me._documents.Item(key)
                 Me.RemoveEntry(entry)
             Else
                 Me._suppressSidePanelUpdate = True
                 Dim entries As New List(Of PrintLayout)
-                For Each pair As KeyValuePair(Of String, PrintLayout) In documents
+                For Each pair As KeyValuePair(Of String, PrintLayout) In Me._documents
                     entries.Add(pair.Value)
                 Next
                 For Each entry As PrintLayout In entries
@@ -277,13 +272,10 @@ Partial Friend Class MainForm
             Dim page As TabPage = TryCast(sender, TabPage)
             If page Is Nothing Then Return
 
-            Dim documents As Dictionary(Of String, PrintLayout) = Me._documents
-            If Not documents.ContainsKey(CStr(page.Tag)) Then Return
+            If Not Me._documents.ContainsKey(CStr(page.Tag)) Then Return
 
-            Dim entry As PrintLayout = documents.Item(CStr(page.Tag))
+            Dim entry As PrintLayout = Me._documents.Item(CStr(page.Tag))
             If entry Is Nothing Then Return
-            Dim layout As PrintLayout = entry
-            If layout Is Nothing Then Return
 
             Dim tipText As String = String.Empty
             For Each area As PrintLayout.PageArea In entry._pageAreas

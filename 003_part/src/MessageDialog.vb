@@ -90,17 +90,16 @@ Partial Friend Class MessageDialog
 
         Dim iconSize As New Size(ImageHelpers.ScaleAndRound(32), ImageHelpers.ScaleAndRound(32))
 
-        Dim isInfo As Boolean = True
-        If isInfo = ((Me.shownButtons And IconAsterisk) = IconAsterisk) Then
+        If (Me.shownButtons And IconAsterisk) = IconAsterisk Then
             beepType = IconAsterisk
             Me.IconPicture.Image = AppUtilities.LoadImage(My.Resources.BinaryResource41, RotateFlipType.RotateNoneFlipNone, iconSize, Nothing, True, 0)
-        ElseIf isInfo = ((Me.shownButtons And IconExclamation) = IconExclamation) Then
+        ElseIf (Me.shownButtons And IconExclamation) = IconExclamation Then
             beepType = IconExclamation
             Me.IconPicture.Image = AppUtilities.LoadImage(My.Resources.BinaryResource42, RotateFlipType.RotateNoneFlipNone, iconSize, Nothing, True, 0)
-        ElseIf isInfo = ((Me.shownButtons And IconQuestion) = IconQuestion) Then
+        ElseIf (Me.shownButtons And IconQuestion) = IconQuestion Then
             beepType = IconQuestion
             Me.IconPicture.Image = AppUtilities.LoadImage(My.Resources.BinaryResource40, RotateFlipType.RotateNoneFlipNone, iconSize, Nothing, True, 0)
-        ElseIf isInfo = ((Me.shownButtons And IconHand) = IconHand) Then
+        ElseIf (Me.shownButtons And IconHand) = IconHand Then
             beepType = IconHand
             Me.IconPicture.Image = AppUtilities.LoadImage(My.Resources.BinaryResource39, RotateFlipType.RotateNoneFlipNone, iconSize, Nothing, True, 0)
         End If

@@ -249,9 +249,7 @@ Friend Class PrintLayout
 
         ' 解密。
         RecordHelpers.ApplyXorKey(binHeaderBytes)
-        Dim header As RecordHelpers.ScanRecord = Me.Info
-        Dim blnIsValid As Boolean = RecordHelpers.TryReadHeader(binHeaderBytes, header)
-        Me.m_mapHeader = header
+        Dim blnIsValid As Boolean = RecordHelpers.TryReadHeader(binHeaderBytes, Me.m_mapHeader)
         If Not blnIsValid Then
             Throw New Exception(StringCodec.Format("文件结构不符！", New String() {}))
         End If

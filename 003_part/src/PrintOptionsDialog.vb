@@ -35,8 +35,7 @@ Partial Friend Class PrintOptionsDialog
     End Sub
 
     Private Sub Form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim fRes As Single = 96
-        AppUtilities.ScaleForm(Me, fRes)
+        AppUtilities.ScaleForm(Me, 96.0F)
         CenterToParent()
 
         Me.Text = StringCodec.Format("Print", New String() {})

@@ -18,8 +18,7 @@ Partial Friend Class PrintProgressForm
     End Sub
 
     Private Sub Form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim fRes As Single = 96
-        AppUtilities.ScaleForm(Me, fRes)
+        AppUtilities.ScaleForm(Me, 96.0F)
         CenterToParent()
 
         PicIcon.Image = AppUtilities.LoadImage(My.Resources.BinaryResource26, RotateFlipType.RotateNoneFlipNone, PicIcon.ClientSize, Color.Empty, True, 0)
@@ -71,9 +70,8 @@ Partial Friend Class PrintProgressForm
     Private Sub PicProgress_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PicProgress.Paint
         Try
             ' background
-            Dim clr As Color = SystemColors.Window
             With e.Graphics
-                .Clear(clr)
+                .Clear(SystemColors.Window)
             End With
 
             ' border

@@ -124,7 +124,6 @@ Friend Module StringCodec
 
 	' DecompressBytes: Dekomprimiert einen mit CompressBytes erstellten Bytearray
 	Public Function DecompressBytes(ByVal parBytes As Byte()) As Byte()
-		Dim result() As Byte
 		Using ms As New MemoryStream()
 			Dim header(CompressionMarker.Length - 1) As Byte
 			Buffer.BlockCopy(parBytes, 4, header, 0, CompressionMarker.Length)
@@ -143,9 +142,8 @@ Friend Module StringCodec
 			Using gz As New GZipStream(ms, CompressionMode.Decompress)
 				gz.CopyTo(New MemoryStream(decompressed))
 			End Using
-			result = decompressed
+			Return decompressed
 		End Using
-		Return result
 	End Function
 
 	' BytesEqual: Vergleicht den Inhalt zweier Byte-Arrays im Bereich from bis howmany - 1
