@@ -715,14 +715,14 @@ Friend Class PrintLayout
     Private Sub SaveSettings()
         Try
             ' 只有在释放时再执行，以免每次反复累积。
-            ' 1 根据参数生成输出文件名
+            ' 根据参数生成输出文件名
             Dim strSettingFile As String = Path.Combine(AppUtilities.AppDataFolder, Me.Info.Summary & ConPathGlobal.ConSettingsFileExtension)
 
             If Me.Info.Summary = String.Empty Then
                 Return
             End If
 
-            ' 2 创建新内存文本并写入文件
+            ' 创建新内存文本并写入文件
             Using oSet As New DataSet(Me.Info.Summary)
                 Using oTable As New DataTable(Me.Info.Summary)
                     oTable.Columns.Add(ConFieldNameGlobal.ConPicZoom, GetType(Single))
