@@ -192,9 +192,7 @@ Partial Module AppUtilities
         Dim Result As New List(Of String)
 
         Try
-            Parameter = Parameter.Trim()
-            Dim nullIndex As Integer = Parameter.IndexOf(vbNullChar)
-            If nullIndex >= 0 Then Parameter = Parameter.Substring(0, nullIndex)
+            Parameter = TrimAtNullChar(Parameter)
             Dim regPath As String = String.Empty
             If OperatingSystemInfo.Edition > OperatingSystemInfo.OsEdition.WindowsMe Then
                 regPath = ""

@@ -414,24 +414,7 @@ Partial Friend Module AppUtilities
     'the start text include:
     'data:image/jpeg;base64, or data:image/png;base64,
     Public Function LoadDataUriImage(s As String) As Image
-        Const start_text_tmp = "base64,"
-        'find tmp text's start index
-        Dim start_index = s.IndexOf(start_text_tmp, StringComparison.InvariantCultureIgnoreCase)
-
-        If start_index >= 0 Then
-            'has tmp text, remove string start_text_tmp
-            'take substring from start_index + start_text_tmp.Length
-            s = s.Substring(start_index + start_text_tmp.Length)
-        End If
-
-        'get bytes from base64 string
-        Dim bytes As Byte() = Convert.FromBase64String(s)
-
-        'create image from bytes
-        Dim img As Image = Image.FromStream(New MemoryStream(bytes))
-        bytes = Nothing
-
-        Return img
+        Return Image.FromStream(DecodeDataUriStream(s))
     End Function
 
 #End Region
